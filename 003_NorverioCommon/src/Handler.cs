@@ -1,0 +1,6 @@
+namespace Norverio.Common
+{
+    public delegate void LogMessageHandler(string message);
+    public delegate void WindowDisplayHandler();
+
+}

@@ -1,0 +1,10 @@
+using Norverio.LicenseService.Interfaces;
+
+namespace Norverio.Common
+{
+    interface IServerFactory
+    {
+        ILicenseServer GetLicenseServer();
+        void Reset();
+    }
+}

@@ -1,0 +1,6 @@
+Namespace Talratra.Testplan.Common
+Public Enum EnumThreadFullDepthType
+    No
+    Yes
+End Enum
+End Namespace

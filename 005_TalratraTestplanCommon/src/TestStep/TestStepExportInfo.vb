@@ -1,0 +1,5 @@
+Namespace Talratra.Testplan.Common.TestStep
+    Public Class TestStepExportInfo
+
+    End Class
+End Namespace

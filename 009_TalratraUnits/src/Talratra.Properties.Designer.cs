@@ -1,0 +1,10 @@
+namespace Talratra.Units {
+    
+    
+    public enum EnumUnitClass {
+        
+        Length = 0,
+        
+        Degree = 1,
+    }
+}
