@@ -3,11 +3,9 @@ using Talratra.Testplan.Common.CommonTolerances;
 using Talratra.Testplan.Common.CustomProperties;
 using Talratra.Testplan.Common.Export;
 using Talratra.Testplan.Common.Export.Attributes;
-using Talratra.Testplan.Common.Export.Process.Translator;
 using Talratra.Testplan.Common.Export.Translators;
 using Talratra.Testplan.Common.TestStep.Attributes;
 using Talratra.Units;
-using static Talratra.Settings.Forms.Controls.ValueComboBox.ValueComboBoxV2;
 
 namespace Talratra.Testplan.Common.TestStep
 {

@@ -2,7 +2,6 @@ using Talratra.Testplan.Common.CommonTolerances;
 using Talratra.Testplan.Common.CustomProperties;
 using Talratra.Testplan.Common.Export;
 using Talratra.Testplan.Common.Export.Attributes;
-using Talratra.Testplan.Common.Export.Process.Translator;
 using Talratra.Testplan.Common.Export.Translators;
 using Talratra.Units;
 

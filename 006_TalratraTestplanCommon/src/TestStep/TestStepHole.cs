@@ -1,8 +1,5 @@
-using Talratra.Export;
-using Talratra.Settings.TestplanCommon;
 using Talratra.Standards;
 using Talratra.Testplan.Common.CommonTolerances;
-using Talratra.Testplan.Common.CommonTolerances.TypeInfos;
 using Talratra.Testplan.Common.Export.Attributes;
 using Talratra.Testplan.Common.Export.Translators;
 using Talratra.Testplan.Common.TestStep.Attributes;

@@ -10,6 +10,7 @@ using Talratra.Testplan.Common.TestStep;
 using Talratra.Units;
 using DevExpress.XtraEditors;
 using DevExpress.XtraEditors.Controls;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.CommonTolerances.UI
 {

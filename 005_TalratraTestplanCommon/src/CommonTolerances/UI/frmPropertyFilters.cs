@@ -8,6 +8,7 @@ using System;
 using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
+using SettingsHandler = Talratra.Testplan.Common.CustomProperties.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.CommonTolerances.UI
 {

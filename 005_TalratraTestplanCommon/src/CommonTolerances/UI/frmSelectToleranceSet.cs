@@ -6,6 +6,7 @@ using Talratra.Testplan.Common.Properties;
 using System.Collections.Generic;
 using System.Linq;
 using System.Windows.Forms;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.CommonTolerances.UI
 {

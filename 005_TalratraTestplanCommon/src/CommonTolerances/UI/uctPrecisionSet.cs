@@ -7,6 +7,7 @@ using DevExpress.XtraGrid.Views.Base;
 using Talratra.Testplan.Common.CommonTolerances.Settings;
 using Talratra.Testplan.Common.Forms.Settings;
 using Talratra.Testplan.Common.Properties;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.CommonTolerances.UI
 {

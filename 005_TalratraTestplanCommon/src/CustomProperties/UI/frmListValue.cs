@@ -3,6 +3,7 @@ using Talratra.Testplan.Common.Forms.Settings;
 using Talratra.Testplan.Common.Properties;
 using System;
 using System.Windows.Forms;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.CustomProperties.UI
   {

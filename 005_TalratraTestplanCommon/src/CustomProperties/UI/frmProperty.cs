@@ -9,6 +9,7 @@ using Talratra.Settings.Forms;
 using Talratra.Testplan.Common.Forms.Settings;
 using Talratra.Testplan.Common.Properties;
 using Talratra.Testplan.Common.TestStep;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.CustomProperties.UI
 {

@@ -1,4 +1,3 @@
-using Talratra.Testplan.Common.Helper;
 
 namespace Talratra.Testplan.Common.Export.Settings
 {

@@ -1,4 +1,3 @@
-using Talratra.Testplan.Common.Helper;
 using Talratra.Units;
 using System.Collections.Generic;
 using System.Linq;

@@ -2,7 +2,6 @@ using DevExpress.XtraEditors;
 using DevExpress.XtraEditors.Controls;
 using Talratra.Testplan.Common.CommonTolerances.Settings;
 using Talratra.Testplan.Common.Export.Settings;
-using Talratra.Testplan.Common.Export.Settings.Testplans;
 using Talratra.Testplan.Common.Extensions;
 using Talratra.Testplan.Common.Forms.Settings;
 using Talratra.Testplan.Common.Properties;

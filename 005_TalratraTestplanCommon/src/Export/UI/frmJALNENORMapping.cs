@@ -9,6 +9,7 @@ using Talratra.Testplan.Common.Calculations.Settings;
 using Talratra.Testplan.Common.CustomProperties;
 using Talratra.Testplan.Common.Export.Settings.JALNENOR;
 using Talratra.Testplan.Common.Forms.Settings;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.Export.UI
 {

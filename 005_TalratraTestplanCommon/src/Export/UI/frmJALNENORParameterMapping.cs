@@ -5,6 +5,7 @@ using System.Windows.Forms;
 using Talratra.Testplan.Common.Export.Settings.JALNENOR;
 using Talratra.Testplan.Common.JALNENOR;
 using Talratra.Testplan.Common.Forms.Settings;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.Export.UI
 {

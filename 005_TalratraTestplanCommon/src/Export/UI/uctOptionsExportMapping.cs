@@ -11,6 +11,7 @@ using System.ComponentModel;
 using System.Linq;
 using System.Windows.Forms;
 using static Talratra.Testplan.Common.Export.Settings.MappingDefinition;
+using SettingsHandler = Talratra.Testplan.Common.Export.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.Export.UI
 {

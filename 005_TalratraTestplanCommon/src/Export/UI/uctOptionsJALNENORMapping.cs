@@ -7,7 +7,6 @@ using DevExpress.XtraGrid.Views.Grid;
 using DevExpress.XtraGrid.Views.Grid.ViewInfo;
 using Talratra.Testplan.Common.JALNENOR;
 using Talratra.Testplan.Common.Export.Settings.JALNENOR;
-using Talratra.Testplan.Common.Forms.Interfaces;
 using Talratra.Testplan.Common.Options;
 using Talratra.Testplan.Common.Project;
 using Talratra.Testplan.Common.Properties;

@@ -8,6 +8,7 @@ using System.Windows.Forms;
 using Talratra.Testplan.Common.Forms.Settings;
 using Talratra.Settings.Forms;
 using Talratra.Testplan.Common.Properties;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.Options.UI
 {

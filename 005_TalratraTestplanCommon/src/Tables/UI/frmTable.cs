@@ -5,6 +5,7 @@ using Talratra.Testplan.Common.Tables.Settings;
 using Talratra.Settings.Forms;
 using DevExpress.XtraEditors;
 using DevExpress.XtraEditors.Controls;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.Tables.UI
 {

@@ -2,6 +2,7 @@ using Talratra.Testplan.Common.Forms.Settings;
 using Talratra.Testplan.Common.Tables.Settings;
 using System;
 using System.Windows.Forms;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.Tables.UI
 {

@@ -10,6 +10,7 @@ using Talratra.Testplan.Common.Forms.Settings;
 using Talratra.Testplan.Common.Properties;
 using DevExpress.XtraEditors;
 using Talratra.Settings.Forms;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.TestStep.UI
 {

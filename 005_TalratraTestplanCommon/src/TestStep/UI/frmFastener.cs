@@ -9,6 +9,7 @@ using Talratra.Standards;
 using Talratra.Settings.Forms;
 using System.Globalization;
 using Talratra.Testplan.Common.Forms.Settings;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 namespace Talratra.Testplan.Common.TestStep.UI
 {
     public class frmFastener : XtraFormExt

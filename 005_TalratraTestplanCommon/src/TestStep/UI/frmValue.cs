@@ -4,6 +4,7 @@ using Talratra.Testplan.Common.Forms.Settings;
 using Talratra.Units;
 using System;
 using System.Collections.Generic;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.TestStep.UI
 {

@@ -6,6 +6,7 @@ using Talratra.Testplan.Common.CommonTolerances.Settings;
 using Talratra.Testplan.Common.Forms.Settings;
 using Talratra.Testplan.Common.TestStep.Validation;
 using Talratra.Units;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.TestStep.UI
 {

@@ -9,6 +9,7 @@ using System.Collections.Generic;
 using System.Drawing;
 using System.Linq;
 using System.Windows.Forms;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.TestplanTypes.UI
 {
