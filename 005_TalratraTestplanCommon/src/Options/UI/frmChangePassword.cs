@@ -10,7 +10,7 @@ namespace Talratra.Testplan.Common.Options.UI
     /// <summary>
     /// Form zum Ändern des Benutzerpasswortes
     /// </summary>
-    public partial class frmChangePassword : Settings.Forms.XtraFormExt
+    public partial class frmChangePassword : Talratra.Settings.Forms.XtraFormExt
     {
         public frmChangePassword(SettingsHandler formSettings)
         {

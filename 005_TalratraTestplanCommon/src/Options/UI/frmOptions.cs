@@ -14,7 +14,7 @@ namespace Talratra.Testplan.Common.Options.UI
     /// <summary>
     /// Formular zum Editieren der Optionen
     /// </summary>
-    public partial class frmOptions : Settings.Forms.XtraFormExt
+    public partial class frmOptions : Talratra.Settings.Forms.XtraFormExt
     {
         SettingsHandler _formSettings;
         List<IOptionsControl> _controlList = new List<IOptionsControl>();
