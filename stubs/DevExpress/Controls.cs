@@ -207,9 +207,17 @@ namespace DevExpress.XtraEditors
 
         public void SetItemValue(object value, int index) => Items[index] = value;
 
+        private bool refreshing;
+
+        /// <summary>Asks CustomItemDisplayText for every item text again.</summary>
         public override void Refresh()
         {
-            RefreshItems();
+            if (!refreshing)
+            {
+                refreshing = true;
+                try { RefreshItems(); }
+                finally { refreshing = false; }
+            }
             base.Refresh();
         }
 

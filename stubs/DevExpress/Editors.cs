@@ -23,7 +23,6 @@ namespace DevExpress.XtraEditors
         internal BaseEdit(RepositoryItem properties, Control inner)
         {
             this.properties = properties;
-            properties.Owner = this;
             Inner = inner;
             inner.Dock = DockStyle.Fill;
             Controls.Add(inner);
@@ -34,6 +33,7 @@ namespace DevExpress.XtraEditors
             inner.DoubleClick += (s, e) => OnDoubleClick(e);
             inner.LostFocus += (s, e) => OnLostFocus(e);
             inner.TextChanged += (s, e) => OnTextChanged(e);
+            properties.Owner = this;
         }
 
         internal Control Inner { get; }
@@ -224,9 +224,10 @@ namespace DevExpress.XtraEditors
         {
             Box.SelectedIndexChanged += (s, e) =>
             {
+                if (Showing)
+                    return;
                 UserChanged(Box.SelectedItem);
-                if (!Showing)
-                    SelectedIndexChanged?.Invoke(this, e);
+                SelectedIndexChanged?.Invoke(this, e);
             };
             Box.TextUpdate += (s, e) => UserChanged(Box.Text);
             LoadItems();
@@ -295,11 +296,7 @@ namespace DevExpress.XtraEditors
 
         internal SpinEdit(RepositoryItemSpinEdit properties) : base(properties, new NumericUpDown())
         {
-            Box.ValueChanged += (s, e) =>
-            {
-                UserChanged(Box.Value);
-                ValueChanged?.Invoke(this, e);
-            };
+            Box.ValueChanged += (s, e) => UserChanged(Box.Value);
             EditValue = 0m;
             ApplyProperties();
         }
@@ -309,6 +306,12 @@ namespace DevExpress.XtraEditors
         public new RepositoryItemSpinEdit Properties => (RepositoryItemSpinEdit)base.Properties;
 
         public event EventHandler ValueChanged;
+
+        protected override void RaiseEditValueChanged()
+        {
+            base.RaiseEditValueChanged();
+            ValueChanged?.Invoke(this, EventArgs.Empty);
+        }
 
         public decimal Value
         {
@@ -353,13 +356,7 @@ namespace DevExpress.XtraEditors
 
         internal CheckEdit(RepositoryItemCheckEdit properties) : base(properties, new CheckBox())
         {
-            Box.CheckedChanged += (s, e) =>
-            {
-                UserChanged(Box.Checked);
-                if (Box.Checked)
-                    UncheckGroup();
-                CheckedChanged?.Invoke(this, e);
-            };
+            Box.CheckedChanged += (s, e) => UserChanged(Box.Checked);
             EditValue = false;
         }
 
@@ -368,6 +365,14 @@ namespace DevExpress.XtraEditors
         public new RepositoryItemCheckEdit Properties => (RepositoryItemCheckEdit)base.Properties;
 
         public event EventHandler CheckedChanged;
+
+        protected override void RaiseEditValueChanged()
+        {
+            if (Checked)
+                UncheckGroup();
+            base.RaiseEditValueChanged();
+            CheckedChanged?.Invoke(this, EventArgs.Empty);
+        }
 
         public bool Checked
         {

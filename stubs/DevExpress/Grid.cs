@@ -282,6 +282,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         private int suspended;
         private int lastHandle = GridControl.InvalidRowHandle;
         private object lastRow;
+        private Type boundItemType;
 
         public GridView()
         {
@@ -319,7 +320,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             {
                 if (!IsDataRow(value))
                     return;
-                var column = grid.Columns.GetFirstColumn(DataGridViewElementStates.Visible);
+                var column = grid.Columns.Cast<DataGridViewColumn>().Where(c => c.Visible).OrderBy(c => c.DisplayIndex).FirstOrDefault();
                 if (column != null)
                     grid.CurrentCell = grid.Rows[value].Cells[column.Index];
                 grid.Rows[value].Selected = true;
@@ -440,8 +441,10 @@ namespace DevExpress.XtraGrid.Views.Grid
                 if (Columns.Count == 0 && properties != null)
                     foreach (PropertyDescriptor property in properties)
                         Columns.Add(new GridColumn { FieldName = property.Name, Caption = property.DisplayName, Name = "col" + property.Name });
-                if (grid.Columns.Count != Columns.Count || Columns.Any(c => c.GridColumnOf == null))
+                var itemType = source == null ? null : ListBindingHelper.GetListItemType(source);
+                if (grid.Columns.Count != Columns.Count || Columns.Any(c => c.GridColumnOf == null) || (itemType != null && itemType != boundItemType))
                 {
+                    boundItemType = itemType;
                     grid.DataSource = null;
                     grid.Columns.Clear();
                     foreach (var column in Columns)
@@ -514,9 +517,10 @@ namespace DevExpress.XtraGrid.Views.Grid
 
         private void RaiseFocusChanged()
         {
-            if (suspended > 0)
-                return;
             var handle = FocusedRowHandle;
+            // The DataGridView drops its current cell for a moment while it (re)binds; the focus stays.
+            if (suspended > 0 || (handle == GridControl.InvalidRowHandle && RowCount > 0))
+                return;
             var row = GetRow(handle);
             if (handle != lastHandle)
             {
