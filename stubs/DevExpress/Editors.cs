@@ -150,6 +150,8 @@ namespace DevExpress.XtraEditors
 
         public void Paste(string text) => Box.Paste(text);
 
+        public void Paste() => Box.Paste();
+
         protected override void ShowValue(object value) => Box.Text = Properties.DisplayFormat.Format(value);
 
         internal override void ApplyProperties()
@@ -581,7 +583,13 @@ namespace DevExpress.XtraEditors.Controls
     {
         internal Action OnChanged;
 
-        public void AddRange(object[] items)
+        public new int Add(object item)
+        {
+            base.Add(item);
+            return Count - 1;
+        }
+
+        public void AddRange(System.Collections.ICollection items)
         {
             foreach (var item in items)
                 base.InsertItem(Count, item);

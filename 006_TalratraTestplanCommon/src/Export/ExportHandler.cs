@@ -1003,8 +1003,8 @@ namespace Talratra.Testplan.Common.Export
             SaveResult result = document.Save(exportOptions.TargetFileName);
             switch (result.ResultType)
             {
-                case EnumSaveResultType.Warning:
-                case EnumSaveResultType.ErrorsNotFixed:
+                case EnumSaveResultType.SuccessWithWarning:
+                case EnumSaveResultType.ValidationFailed:
                     if (!silent)
                     {
                         frmJalnenorValidationResult frm = new frmJalnenorValidationResult(_formSettings);
@@ -1013,7 +1013,7 @@ namespace Talratra.Testplan.Common.Export
 
                         // After showing the details, warnings still count as success but unfixed
                         // errors count as failure.
-                        return result.ResultType == EnumSaveResultType.Warning;
+                        return result.ResultType == EnumSaveResultType.SuccessWithWarning;
                     }
                     else
                     {
@@ -1021,7 +1021,7 @@ namespace Talratra.Testplan.Common.Export
                         return true;
                     }
 
-                case EnumSaveResultType.Unexpected:
+                case EnumSaveResultType.UnexpectedFailure:
                     if (!silent)
                     {
                         XtraMessageBox.Show(Resources.Msg_Error_JALNENORUnexpected.Replace("{n}", Environment.NewLine).Replace("{MESSAGE}", result.Exception.Message),

@@ -29,7 +29,7 @@ namespace Talratra.Testplan.Common.TestStep
             switch (ValueType)
             {
                 case EnumDimensionType.Angle:
-                    Unit = UnitHandler.Instance.GetDefaultUnitByClass(EnumUnitClass.Angle);
+                    Unit = UnitHandler.Instance.GetDefaultUnitByClass(EnumUnitClass.Degree);
                     break;
                 case EnumDimensionType.Other:
                     Unit = null;

@@ -107,7 +107,7 @@ namespace Talratra.Testplan.Common.Calculations.Settings {
             }
             
             private void InitClass() {
-                this.columnId = new global::System.Data.DataColumn("Id", typeof(string), null, global::System.Data.MappingType.Element);
+                this.columnId = new global::System.Data.DataColumn("Id", typeof(global::System.Guid), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnId);
                 this.columnName = new global::System.Data.DataColumn("Name", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnName);
@@ -145,10 +145,10 @@ namespace Talratra.Testplan.Common.Calculations.Settings {
                 this.tableCalculations = ((CalculationsDataTable)(this.Table));
             }
             
-            public string Id {
+            public global::System.Guid Id {
                 get {
                     try {
-                        return ((string)(this[this.tableCalculations.IdColumn]));
+                        return ((global::System.Guid)(this[this.tableCalculations.IdColumn]));
                     }
                     catch (global::System.InvalidCastException e) {
                         throw new global::System.Data.StrongTypingException("The value for column \'Id\' in table \'Calculations\' is DBNull.", e);

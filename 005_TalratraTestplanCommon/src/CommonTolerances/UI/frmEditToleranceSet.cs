@@ -213,11 +213,11 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
             // for length dimension class we have universal units
             if (cl.Type == EnumDimensionClass.Angle)
             {
-                units = UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Angle);
+                units = UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Degree);
             }
             else
             {
-                units = UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Universal);
+                units = UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Length);
             }
 
             // The unit list is rebuilt on every class change. Angle classes get angle units and

@@ -235,7 +235,7 @@ namespace Talratra.Testplan.Common.Export.Settings {
             }
             
             private void InitClass() {
-                this.columnFileType = new global::System.Data.DataColumn("FileType", typeof(int), null, global::System.Data.MappingType.Element);
+                this.columnFileType = new global::System.Data.DataColumn("FileType", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnFileType);
                 this.columnExportPath = new global::System.Data.DataColumn("ExportPath", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnExportPath);
@@ -249,7 +249,7 @@ namespace Talratra.Testplan.Common.Export.Settings {
                 base.Columns.Add(this.columnExcelHideWorksheet);
                 this.columnExportPDF = new global::System.Data.DataColumn("ExportPDF", typeof(bool), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnExportPDF);
-                this.columnExportPDFSource = new global::System.Data.DataColumn("ExportPDFSource", typeof(int), null, global::System.Data.MappingType.Element);
+                this.columnExportPDFSource = new global::System.Data.DataColumn("ExportPDFSource", typeof(bool), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnExportPDFSource);
                 this.columnExportAuthorData = new global::System.Data.DataColumn("ExportAuthorData", typeof(bool), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnExportAuthorData);
@@ -305,10 +305,10 @@ namespace Talratra.Testplan.Common.Export.Settings {
                 this.tableSettings = ((SettingsDataTable)(this.Table));
             }
             
-            public int FileType {
+            public string FileType {
                 get {
                     try {
-                        return ((int)(this[this.tableSettings.FileTypeColumn]));
+                        return ((string)(this[this.tableSettings.FileTypeColumn]));
                     }
                     catch (global::System.InvalidCastException e) {
                         throw new global::System.Data.StrongTypingException("The value for column \'FileType\' in table \'Settings\' is DBNull.", e);
@@ -403,10 +403,10 @@ namespace Talratra.Testplan.Common.Export.Settings {
                 }
             }
             
-            public int ExportPDFSource {
+            public bool ExportPDFSource {
                 get {
                     try {
-                        return ((int)(this[this.tableSettings.ExportPDFSourceColumn]));
+                        return ((bool)(this[this.tableSettings.ExportPDFSourceColumn]));
                     }
                     catch (global::System.InvalidCastException e) {
                         throw new global::System.Data.StrongTypingException("The value for column \'ExportPDFSource\' in table \'Settings\' is DBNull.", e);

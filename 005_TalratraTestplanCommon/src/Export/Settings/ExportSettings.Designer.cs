@@ -196,7 +196,7 @@ namespace Talratra.Testplan.Common.Export.Settings {
             private void InitClass() {
                 this.columnColumnID = new global::System.Data.DataColumn("ColumnID", typeof(global::System.Guid), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnColumnID);
-                this.columnValueID = new global::System.Data.DataColumn("ValueID", typeof(string), null, global::System.Data.MappingType.Element);
+                this.columnValueID = new global::System.Data.DataColumn("ValueID", typeof(global::System.Guid), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnValueID);
                 this.columnTypeID = new global::System.Data.DataColumn("TypeID", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnTypeID);
@@ -308,10 +308,10 @@ namespace Talratra.Testplan.Common.Export.Settings {
                 }
             }
             
-            public string ValueID {
+            public global::System.Guid ValueID {
                 get {
                     try {
-                        return ((string)(this[this.tableMappings.ValueIDColumn]));
+                        return ((global::System.Guid)(this[this.tableMappings.ValueIDColumn]));
                     }
                     catch (global::System.InvalidCastException e) {
                         throw new global::System.Data.StrongTypingException("The value for column \'ValueID\' in table \'Mappings\' is DBNull.", e);

@@ -413,7 +413,7 @@ namespace Talratra.Testplan.Common.Export.Settings
             // An unknown or missing unit falls back to the default angle unit.
             if (this.ExportOptions.DefaultToleranceAngle.Unit == null)
             {
-                this.ExportOptions.DefaultToleranceAngle.Unit = UnitHandler.Instance.GetDefaultUnitByClass(EnumUnitClass.Angle);
+                this.ExportOptions.DefaultToleranceAngle.Unit = UnitHandler.Instance.GetDefaultUnitByClass(EnumUnitClass.Degree);
             }
 
             this.ExportOptions.DefaultToleranceLength = new CustomToleranceInfo();

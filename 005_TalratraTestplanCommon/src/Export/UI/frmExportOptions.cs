@@ -145,8 +145,8 @@ namespace Talratra.Testplan.Common.Export.UI
 
             // The angle tolerance uses angle units. Chamfer and length below share the length unit
             // class, so defaultUnit and availableUnits are reassigned only once for both.
-            var defaultUnit = UnitHandler.Instance.GetDefaultUnitByClass(EnumUnitClass.Angle);
-            var availableUnits = UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Angle);
+            var defaultUnit = UnitHandler.Instance.GetDefaultUnitByClass(EnumUnitClass.Degree);
+            var availableUnits = UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Degree);
 
             if (_dialogSettings.DefaultToleranceAngle == null)
             {

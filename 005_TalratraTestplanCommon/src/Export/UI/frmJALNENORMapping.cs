@@ -192,8 +192,8 @@ namespace Talratra.Testplan.Common.Export.UI
                             compatibleTypes.Add(typeof(string));
                             compatibleTypes.Add(typeof(JALNENORPredefinedValue));
                             break;
-                        case EnumResultType.Prefix:
-                        case EnumResultType.Suffix:
+                        case EnumResultType.Integer:
+                        case EnumResultType.Float:
                             compatibleTypes.Add(typeof(string));
                             compatibleTypes.Add(typeof(int?));
                             compatibleTypes.Add(typeof(double?));

@@ -115,7 +115,7 @@ namespace Talratra.Testplan.Common.Licensing.Settings {
             }
             
             private void InitClass() {
-                this.columnMode = new global::System.Data.DataColumn("Mode", typeof(int), null, global::System.Data.MappingType.Element);
+                this.columnMode = new global::System.Data.DataColumn("Mode", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnMode);
                 this.columnServerName = new global::System.Data.DataColumn("ServerName", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnServerName);
@@ -155,10 +155,10 @@ namespace Talratra.Testplan.Common.Licensing.Settings {
                 this.tableLicensing = ((LicensingDataTable)(this.Table));
             }
             
-            public int Mode {
+            public string Mode {
                 get {
                     try {
-                        return ((int)(this[this.tableLicensing.ModeColumn]));
+                        return ((string)(this[this.tableLicensing.ModeColumn]));
                     }
                     catch (global::System.InvalidCastException e) {
                         throw new global::System.Data.StrongTypingException("The value for column \'Mode\' in table \'Licensing\' is DBNull.", e);

@@ -451,7 +451,7 @@ namespace Talratra.Testplan.Common.Tables.Settings {
                 base.Columns.Add(this.columnID);
                 this.columnTableID = new global::System.Data.DataColumn("TableID", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnTableID);
-                this.columnHeader = new global::System.Data.DataColumn("Header", typeof(string), null, global::System.Data.MappingType.Element);
+                this.columnHeader = new global::System.Data.DataColumn("Header", typeof(bool), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnHeader);
                 this.columnValues = new global::System.Data.DataColumn("Values", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnValues);
@@ -904,10 +904,10 @@ namespace Talratra.Testplan.Common.Tables.Settings {
                 }
             }
             
-            public string Header {
+            public bool Header {
                 get {
                     try {
-                        return ((string)(this[this.tableAdditionalRowsDefinitions.HeaderColumn]));
+                        return ((bool)(this[this.tableAdditionalRowsDefinitions.HeaderColumn]));
                     }
                     catch (global::System.InvalidCastException e) {
                         throw new global::System.Data.StrongTypingException("The value for column \'Header\' in table \'AdditionalRowsDefinitions\' is DBNull.", e);

@@ -22,7 +22,7 @@ namespace Talratra.Testplan.Common.TestStep.UI
 
         public void Init(List<Relation> relations, TestStepBase currentTestStep, List<TestStepBase> existingTestSteps)
         {
-            _relations.Init(relations, currentTestStep, existingTestSteps, (SettingsHandler)_formSettingsHandler);
+            _relations.Init(relations, currentTestStep, existingTestSteps, _formSettingsHandler);
         }
 
         public void Save(List<Relation> relations)

@@ -1,7 +1,7 @@
 using System.Collections.Generic;
 using System.Windows.Forms;
 using Talratra.Settings.Forms;
-using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
+using SettingsHandler = Talratra.Settings.Forms.SettingsHandler;
 
 namespace Talratra.Testplan.Common.TestStep.UI
 {

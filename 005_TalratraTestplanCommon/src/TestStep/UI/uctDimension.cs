@@ -134,17 +134,17 @@ namespace Talratra.Testplan.Common.TestStep.UI
             switch (dimensionClass.Type)
             {
                 case EnumDimensionClass.Length:
-                    units.AddRange(UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Distance));
+                    units.AddRange(UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Length));
                     break;
                 case EnumDimensionClass.Angle:
-                    units.AddRange(UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Angle));
+                    units.AddRange(UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Degree));
                     break;
                 case EnumDimensionClass.Undefined:
                 // BrokenEdges is not one of the combo items, but if selected it offers both unit
                 // classes, while its dimension types fall to the distance-only default below.
                 case EnumDimensionClass.BrokenEdges:
-                    units.AddRange(UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Distance));
-                    units.AddRange(UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Angle));
+                    units.AddRange(UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Length));
+                    units.AddRange(UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Degree));
                     break;
             }
 

@@ -26,7 +26,7 @@ namespace Talratra.Testplan.Common.TestStep.UI
 
         public uctProperties()
         {
-            _grid.Columns.Add(new DataGridViewTextBoxColumn { Name = "colName", HeaderText = Properties.Resources.property, ReadOnly = true });
+            _grid.Columns.Add(new DataGridViewTextBoxColumn { Name = "colName", HeaderText = "Property", ReadOnly = true });
             _grid.Columns.Add(new DataGridViewTextBoxColumn { Name = "colValue", HeaderText = "" });
             Controls.Add(_grid);
             _grid.CellValueChanged += Grid_CellValueChanged;

@@ -565,7 +565,7 @@ namespace Talratra.Testplan.Common.TestStep.UI
             int[] allowedKeys = new int[] { '0', '1', '2', '3', '4', '5', '6', '7', '8', '9', 8, 22, 3 }; //0 to 9, backspace, ctrl+v, ctrl+c
             // The separator can be more than one character, and each of its characters is allowed
             // on its own.
-            int[] separatorKeys = Thread.CurrentThread.CurrentCulture.NumberFormat.CurrencyDecimalSeparator.ToList().Select(c => (int)c).ToArray();
+            int[] separatorKeys = System.Threading.Thread.CurrentThread.CurrentCulture.NumberFormat.CurrencyDecimalSeparator.ToList().Select(c => (int)c).ToArray();
 
             allowedKeys = allowedKeys.Concat(separatorKeys).ToArray();
 

@@ -21,4 +21,6 @@ public class TestStepEditSettings
     public bool MultiSelectAutoNumberActive { get; set; }
 
     public bool ShowRelationsButton { get; set; } = true;
+
+    public bool ActiveSheetOnly { get; set; }
 }

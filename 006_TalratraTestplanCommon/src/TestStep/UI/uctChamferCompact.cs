@@ -39,7 +39,7 @@ public partial class uctChamferCompact : ITestStepControl
         valueAngle.DataValidated += Value_DataValidated;
 
         valueDistance.Init(DimensionTypeInfo.GetLengthTypes(), false, Units.UnitHandler.Instance.GetUnitsByClass(Units.EnumUnitClass.Length), DeviationTypeInfo.GetListSimple(), false, _formSettings);
-        valueAngle.Init(DimensionTypeInfo.GetAngleTypes(), false, Units.UnitHandler.Instance.GetUnitsByClass(Units.EnumUnitClass.Angle), DeviationTypeInfo.GetListSimple(), false, _formSettings);
+        valueAngle.Init(DimensionTypeInfo.GetAngleTypes(), false, Units.UnitHandler.Instance.GetUnitsByClass(Units.EnumUnitClass.Degree), DeviationTypeInfo.GetListSimple(), false, _formSettings);
     }
 
     public int AutoScrollHeight { get; private set; }

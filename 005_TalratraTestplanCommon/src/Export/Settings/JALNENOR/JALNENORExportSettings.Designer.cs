@@ -157,7 +157,7 @@ namespace Talratra.Testplan.Common.Export.Settings.JALNENOR {
             private void InitClass() {
                 this.columnMappingId = new global::System.Data.DataColumn("MappingId", typeof(int), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnMappingId);
-                this.columnValueID = new global::System.Data.DataColumn("ValueID", typeof(int), null, global::System.Data.MappingType.Element);
+                this.columnValueID = new global::System.Data.DataColumn("ValueID", typeof(global::System.Guid), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnValueID);
                 this.columnTypeID = new global::System.Data.DataColumn("TypeID", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnTypeID);
@@ -481,10 +481,10 @@ namespace Talratra.Testplan.Common.Export.Settings.JALNENOR {
                 }
             }
             
-            public int ValueID {
+            public global::System.Guid ValueID {
                 get {
                     try {
-                        return ((int)(this[this.tableMappings.ValueIDColumn]));
+                        return ((global::System.Guid)(this[this.tableMappings.ValueIDColumn]));
                     }
                     catch (global::System.InvalidCastException e) {
                         throw new global::System.Data.StrongTypingException("The value for column \'ValueID\' in table \'Mappings\' is DBNull.", e);
