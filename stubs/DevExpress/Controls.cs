@@ -54,6 +54,11 @@ namespace DevExpress.XtraEditors
     {
         private LabelAutoSizeMode autoSizeMode;
 
+        public LabelControl()
+        {
+            AutoSize = true;
+        }
+
         public AppearanceObject Appearance { get; } = new AppearanceObject();
 
         public LabelAutoSizeMode AutoSizeMode
@@ -139,11 +144,14 @@ namespace DevExpress.XtraEditors
 
     public enum SplitFixedPanel { None, Panel1, Panel2 }
 
-    /// <summary>A Windows Forms SplitContainer whose two sides are SplitGroupPanels.</summary>
+    /// <summary>A Windows Forms SplitContainer whose two sides are SplitGroupPanels; the first side keeps its size.</summary>
     public class SplitContainerControl : SplitContainer
     {
+        private int position = -1;
+
         public SplitContainerControl()
         {
+            base.FixedPanel = System.Windows.Forms.FixedPanel.Panel1;
             Panel1 = new SplitGroupPanel { Dock = DockStyle.Fill };
             Panel2 = new SplitGroupPanel { Dock = DockStyle.Fill };
             base.Panel1.Controls.Add(Panel1);
@@ -161,10 +169,31 @@ namespace DevExpress.XtraEditors
             set => Orientation = value ? Orientation.Vertical : Orientation.Horizontal;
         }
 
+        /// <summary>A position beyond the current size is kept until the control has grown to it.</summary>
         public int SplitterPosition
         {
             get => SplitterDistance;
-            set => SplitterDistance = value;
+            set
+            {
+                position = value;
+                ApplyPosition();
+            }
+        }
+
+        private void ApplyPosition()
+        {
+            if (position < 0)
+                return;
+            var room = (Horizontal ? Width : Height) - SplitterWidth - Panel2MinSize;
+            SplitterDistance = Math.Max(Panel1MinSize, Math.Min(position, room));
+            if (position <= room)
+                position = -1;
+        }
+
+        protected override void OnSizeChanged(EventArgs e)
+        {
+            base.OnSizeChanged(e);
+            ApplyPosition();
         }
 
         public new SplitFixedPanel FixedPanel

@@ -431,7 +431,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         {
             if (grid == null || GridControl.MainView != this)
                 return;
-            var source = GridControl.DataSource;
+            var source = ShownSource(GridControl.DataSource);
             var focused = keepFocus ? FocusedRowHandle : 0;
             suspended++;
             try
@@ -457,7 +457,7 @@ namespace DevExpress.XtraGrid.Views.Grid
                         grid.Columns.Add(column.GridColumnOf);
                     }
                 }
-                grid.DataSource = SortedSource(source);
+                grid.DataSource = source;
                 ApplyOptions();
                 var sort = SortInfo.FirstOrDefault(s => s.SortOrder != ColumnSortOrder.None);
                 if (sort != null && grid.DataSource is IBindingList bindingList && bindingList.SupportsSorting && sort.Column.GridColumnOf != null)
@@ -472,31 +472,32 @@ namespace DevExpress.XtraGrid.Views.Grid
             RaiseFocusChanged();
         }
 
-        /// <summary>A plain list is copied into a typed list in SortInfo order; lists that sort themselves are left to the grid.</summary>
-        private object SortedSource(object source)
+        /// <summary>
+        /// What the DataGridView binds: a list that sorts itself (or needs no sorting) as it is; a plain list
+        /// or a query is copied into a typed list in SortInfo order.
+        /// </summary>
+        private object ShownSource(object source)
         {
+            var items = ListBindingHelper.GetList(source) as IEnumerable;
             var sorts = SortInfo.Where(s => s.SortOrder != ColumnSortOrder.None).ToList();
-            if (source == null || sorts.Count == 0 || ListBindingHelper.GetList(source) is IBindingList || !(ListBindingHelper.GetList(source) is IList list))
+            if (items == null || items is IBindingList || (items is IList && sorts.Count == 0))
                 return source;
-            var properties = ListBindingHelper.GetListItemProperties(source);
-            IOrderedEnumerable<object> ordered = null;
-            foreach (var sort in sorts)
+            var properties = ListBindingHelper.GetListItemProperties(items);
+            var ordered = items.Cast<object>();
+            foreach (var sort in Enumerable.Reverse(sorts))
             {
                 var property = properties.Find(sort.Column.FieldName ?? "", true);
-                if (property == null)
-                    continue;
-                Func<object, object> key = item => property.GetValue(item);
-                var descending = sort.SortOrder == ColumnSortOrder.Descending;
-                ordered = ordered == null
-                    ? (descending ? list.Cast<object>().OrderByDescending(key, Comparer<object>.Default) : list.Cast<object>().OrderBy(key, Comparer<object>.Default))
-                    : (descending ? ordered.ThenByDescending(key, Comparer<object>.Default) : ordered.ThenBy(key, Comparer<object>.Default));
+                if (property != null)
+                    ordered = sort.SortOrder == ColumnSortOrder.Descending
+                        ? ordered.OrderByDescending(property.GetValue, Comparer<object>.Default)
+                        : ordered.OrderBy(property.GetValue, Comparer<object>.Default);
             }
-            if (ordered == null)
-                return source;
-            var sorted = (IList)Activator.CreateInstance(typeof(List<>).MakeGenericType(ListBindingHelper.GetListItemType(source)));
+            var itemType = items.GetType().GetInterfaces().FirstOrDefault(i => i.IsGenericType && i.GetGenericTypeDefinition() == typeof(IEnumerable<>))?.GetGenericArguments()[0]
+                ?? ListBindingHelper.GetListItemType(items);
+            var shown = (IList)Activator.CreateInstance(typeof(List<>).MakeGenericType(itemType));
             foreach (var item in ordered)
-                sorted.Add(item);
-            return sorted;
+                shown.Add(item);
+            return shown;
         }
 
         internal void ApplyOptions()
