@@ -15,6 +15,21 @@ namespace DevExpress.XtraEditors
 
     public class XtraForm : Form
     {
+        public FormIconOptions IconOptions => new FormIconOptions(this);
+    }
+
+    /// <summary>The form's icon, as the form's IconOptions.</summary>
+    public class FormIconOptions
+    {
+        private readonly Form _form;
+
+        internal FormIconOptions(Form form) => _form = form;
+
+        public System.Drawing.Icon Icon
+        {
+            get => _form.Icon;
+            set => _form.Icon = value;
+        }
     }
 
     public class XtraUserControl : UserControl

@@ -150,6 +150,8 @@ namespace DevExpress.XtraEditors
 
         public void Paste(string text) => Box.Paste(text);
 
+        public void Paste() => Box.Paste();
+
         protected override void ShowValue(object value) => Box.Text = Properties.DisplayFormat.Format(value);
 
         internal override void ApplyProperties()
@@ -581,11 +583,17 @@ namespace DevExpress.XtraEditors.Controls
     {
         internal Action OnChanged;
 
-        public void AddRange(object[] items)
+        public void AddRange(System.Collections.ICollection items)
         {
             foreach (var item in items)
                 base.InsertItem(Count, item);
             OnChanged?.Invoke();
+        }
+
+        public new int Add(object item)
+        {
+            base.Add(item);
+            return Count - 1;
         }
 
         protected override void InsertItem(int index, object item)
