@@ -30,6 +30,13 @@ namespace DevExpress.XtraEditors
             get => _form.Icon;
             set => _form.Icon = value;
         }
+
+        /// <summary>An image shown as the form's icon.</summary>
+        public Image Image
+        {
+            get => _form.Icon?.ToBitmap();
+            set => _form.Icon = value == null ? null : System.Drawing.Icon.FromHandle(new Bitmap(value).GetHicon());
+        }
     }
 
     public class XtraUserControl : UserControl
