@@ -583,17 +583,17 @@ namespace DevExpress.XtraEditors.Controls
     {
         internal Action OnChanged;
 
-        public new int Add(object item)
-        {
-            base.Add(item);
-            return Count - 1;
-        }
-
         public void AddRange(System.Collections.ICollection items)
         {
             foreach (var item in items)
                 base.InsertItem(Count, item);
             OnChanged?.Invoke();
+        }
+
+        public new int Add(object item)
+        {
+            base.Add(item);
+            return Count - 1;
         }
 
         protected override void InsertItem(int index, object item)
