@@ -342,9 +342,9 @@ namespace Talratra.Testplan.Common.Export
             writer.Close();
 
          
-            // The XmlWriter was created over a StringBuilder, so File.WriteAllText writes the text
-            // with its own UTF-8 encoding regardless of the Encoding setting above.
-            File.WriteAllText(exportOptions.TargetFileName, output.ToString());
+            // The XmlWriter was created over a StringBuilder, so the text declares UTF-16 whatever
+            // the Encoding setting above says; it is written in that encoding.
+            File.WriteAllText(exportOptions.TargetFileName, output.ToString(), Encoding.Unicode);
 
             return true;
         }
