@@ -14,9 +14,10 @@ namespace Norverio.Common.Key
         private List<string> _hashes;
         private ILicenseServer _localLicenseServer;
 
-        private byte[] COMMKEY = new byte[] { 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00 };
+        // Placeholder values, as in the VB LicenseHandler (an all-zero key is a weak TripleDES key that is refused).
+        private byte[] COMMKEY = new byte[] { 1, 2, 3, 4, 5, 6, 7, 8, 9, 10, 11, 12, 13, 14, 15, 16, 17, 18, 19, 20, 21, 22, 23, 24 };
 
-        private byte[] COMMIV = new byte[] { 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00, 0x00 };
+        private byte[] COMMIV = new byte[] { 1, 2, 3, 4, 5, 6, 7, 8 };
 
         public LicenseServer(Settings settings, List<string> hashes, ILicenseServer localLicenseServer)
         {
