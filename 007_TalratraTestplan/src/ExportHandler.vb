@@ -302,7 +302,7 @@ Public Class ExportHandler
       If Not Silent Then
         ' The resource text holds "{\n}" and "{ERROR}" placeholders, which are replaced with a
         ' line break and the exception message.
-        MessageBox.Show(My.Resources.Resources.Msg_ErrorPDFExport.Replace("{\n}", Environment.NewLine).Replace("{ERROR}", ex.Message), My.Resources.Resources.Msg_TitleError, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        MessageBox.Show(My.Resources.Resources.Msg_ErrorPDFExport.Replace("{\n}", System.Environment.NewLine).Replace("{ERROR}", ex.Message), My.Resources.Resources.Msg_TitleError, MessageBoxButtons.OK, MessageBoxIcon.Error)
       End If
     End Try
     Return tmpSuccess

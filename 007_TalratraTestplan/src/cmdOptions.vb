@@ -158,7 +158,7 @@ Friend Class cmdOptions
     ''' The first call builds all pages. Later calls only refresh the layer list, because the
     ''' active document may have changed since then.
     ''' </summary>
-    Public Sub ExecuteCommand(ByVal Control As Common.IOptionsControl)
+    Public Overloads Sub ExecuteCommand(ByVal Control As Common.IOptionsControl)
         If mOptionsHandler Is Nothing Then
             InitOptionsHandler()
         Else 'Einstellungsoberfläche aktualisieren  (Testplantypes werden bei jedem Öffnen neu gelesen)

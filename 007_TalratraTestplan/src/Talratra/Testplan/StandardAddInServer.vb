@@ -7,7 +7,7 @@ Imports Talratra.Testplan.Common.Export
 Imports System.IO
 
 
-Namespace Talratra.Testplan
+Namespace Global.Talratra.Testplan
     ''' <summary>
     ''' Talratra.Testplan.Inventor.StandardAddInServer
     ''' </summary>
