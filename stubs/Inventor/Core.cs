@@ -7,6 +7,8 @@ using System.Globalization;
 using System.Linq;
 using System.Xml.Linq;
 
+[assembly: System.Runtime.CompilerServices.InternalsVisibleTo("InventorHost")]
+
 namespace Inventor
 {
     /// <summary>Every object of the in-memory drawing: named values, child objects, attribute sets.</summary>
