@@ -206,7 +206,7 @@ namespace Inventor
             get
             {
                 var a = Owner as Annotation;
-                var curve = a?.Curve("Curve");
+                var curve = S("Curve") == "" ? null : a?.View?.Of<DrawingCurve>().ElementAtOrDefault(I("Curve"));
                 if (curve != null) return new GeometryIntent(curve, Position);
                 var sheet = a?.Owner as Sheet;
                 var target = S("Target") == "" ? null : sheet?.Kids.FirstOrDefault(k => k.S("Name") == S("Target"));

@@ -111,7 +111,7 @@ namespace InventorHost
 
         Control RibbonStrip(RibbonTab tab)
         {
-            var strip = new ToolStrip { Dock = DockStyle.Top, GripStyle = ToolStripGripStyle.Hidden, ImageScalingSize = new Size(16, 16) };
+            var strip = new ToolStrip { Dock = DockStyle.Top, GripStyle = ToolStripGripStyle.Hidden, ImageScalingSize = new Size(16, 16), LayoutStyle = ToolStripLayoutStyle.Flow };
             strip.Items.Add(new ToolStripLabel(tab.DisplayName) { Font = new Font(Font, FontStyle.Bold) });
             foreach (RibbonPanel panel in tab.RibbonPanels)
             {
