@@ -167,6 +167,127 @@ namespace Talratra.Tests
             }
         }
 
+        [Fact]
+        public void IsoFitFillsLowerAndUpperDeviationThroughTheStandards()
+        {
+            var dimension = new TestStepDimension();
+            dimension.NominalValue.Value = 25;
+            dimension.NominalValue.Deviation.DeviationType = EnumDeviationType.ISO;
+            dimension.NominalValue.Deviation.ISODeviation = "H7";
+            DimensionClassInfo length = DimensionClassInfo.GetByType(EnumDimensionClass.Length);
+
+            Assert.Equal(0.0, Deviation.GetDeviationValueNative(dimension, dimension.NominalValue, "LowerDeviation", length, null).Value, 6);
+            Assert.Equal(0.021, Deviation.GetDeviationValueNative(dimension, dimension.NominalValue, "UpperDeviation", length, null).Value, 6);
+        }
+
+        [Fact]
+        public void CommonToleranceClassFillsAnUntoleracedDimension()
+        {
+            Unit mm = UnitHandler.Instance.GetUnitByIdentifier("mm");
+            var set = new SetDefinition(1, "ISO 2768-m", DimensionClassInfo.GetByType(EnumDimensionClass.Length), mm, SetDefinitionTypeInfo.GetByType(EnumSetDefinitionType.TableBased), false);
+            set.TableRows.Add(new TableRowDefinition { MinValue = 6, MaxValue = 30, LowerDeviation = -0.2, UpperDeviation = 0.2 });
+            set.TableRows.Add(new TableRowDefinition { MinValue = 30, MaxValue = 120, LowerDeviation = -0.3, UpperDeviation = 0.3 });
+            var toleranceClass = new ClassDefinition(1, "m", false);
+            toleranceClass.Sets.Add(set);
+            var dimension = new TestStepDimension();
+            dimension.NominalValue.Value = 40;
+            dimension.NominalValue.Unit = mm;
+            DimensionClassInfo length = DimensionClassInfo.GetByType(EnumDimensionClass.Length);
+
+            Assert.Equal(-0.3, Deviation.GetDeviationValueNative(dimension, dimension.NominalValue, "LowerDeviation", length, toleranceClass).Value, 6);
+            Assert.Equal(0.3, Deviation.GetDeviationValueNative(dimension, dimension.NominalValue, "UpperDeviation", length, toleranceClass).Value, 6);
+            Assert.Null(Deviation.GetDeviationValueNative(dimension, dimension.NominalValue, "UpperDeviation", length, null));
+        }
+
+        [Fact]
+        public void CalculationFormulaGivesItsValueAndABadOneAnError()
+        {
+            using (var setup = new CommonSetup())
+            {
+                var nominal = new Talratra.Testplan.Common.Calculations.TestValue(CommonSetup.Value(EnumTestStepType.Dimension, "C41209CE-B261-48AE-896F-1C8EB2F47378")) { ValueDouble = 25 };
+                var values = new List<Talratra.Testplan.Common.Calculations.TestValue> { nominal };
+                string name = nominal.ExportValue.CalculationShortName;
+
+                var expression = Talratra.Testplan.Common.Calculations.CalculationSolver.CreateExpression(name + " * 2 + 1", values);
+                Assert.Equal(51.0, Convert.ToDouble(expression.Evaluate()));
+                Assert.True(Talratra.Testplan.Common.Calculations.CalculationSolver.CreateExpression(name + " * (2 +", values).HasErrors());
+            }
+        }
+
+        [Fact]
+        public void SettingsWrittenByTheirHandlersReadBackEqual()
+        {
+            using (var setup = new CommonSetup())
+            {
+                var column = new ColumnDefinition { Name = "Nominal", Position = 0 };
+                setup.Export.Columns.Add(column);
+                setup.Export.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Dimension, "C41209CE-B261-48AE-896F-1C8EB2F47378")).Column = column;
+                setup.Export.Save();
+                var export = new ExportSettingsHandler(setup.Folder, setup.Folder, new CustomExportOptions());
+                Assert.Equal("Nominal", export.Columns.Single().Name);
+                Assert.Equal(column.Id, export.Mappings.Single(m => m.Column != null).Column.Id);
+
+                var tables = new Talratra.Testplan.Common.Tables.Settings.SettingsHandler(setup.Folder, setup.Folder, true);
+                var table = new Talratra.Testplan.Common.Tables.Settings.TableDefinitionInfo("T1", "Inspection") { Title = "Inspection plan" };
+                table.Columns.Add(new Talratra.Testplan.Common.Tables.Settings.ColumnDefinitionInfo { Id = "C1", Name = "No.", Width = 12, Rank = 0, ValueLine1 = "{no}" });
+                tables.TableDefinitionList.Add(table);
+                tables.Save();
+                var readTable = new Talratra.Testplan.Common.Tables.Settings.SettingsHandler(setup.Folder, setup.Folder, true).TableDefinitionList.Single();
+                Assert.Equal(new object[] { "T1", "Inspection", "Inspection plan" }, new object[] { readTable.TableID, readTable.DisplayName, readTable.Title });
+                Assert.Equal(new object[] { "C1", "No.", 12.0, "{no}" }, readTable.Columns.Select(c => new object[] { c.Id, c.Name, c.Width, c.ValueLine1 }).Single());
+
+                var symbol = new SymbolDefinition { Id = "S1", DisplayName = "Circle", Radius = 2.5, SymbolType = Talratra.Testplan.Common.TestplanTypes.Settings.SymbolTypeInfo.GetByType(Talratra.Testplan.Common.TestplanTypes.Settings.EnumSymbolType.Circle) };
+                var fallback = new TestplanType { DisplayName = "Default", Layer = "TESTPLAN", SymbolDefinition = symbol };
+                var types = new Talratra.Testplan.Common.TestplanTypes.Settings.SettingsHandler(setup.Folder, fallback, setup.Tolerances, setup.Properties);
+                types.TestplanTypes.Add(new TestplanType { Key = types.GetNextTestplanTypeKey(), DisplayName = "Incoming", Layer = "IN", SymbolDefinition = symbol });
+                types.Save();
+                var read = new Talratra.Testplan.Common.TestplanTypes.Settings.SettingsHandler(setup.Folder, fallback, setup.Tolerances, setup.Properties);
+                Assert.Equal(types.TestplanTypes.Select(t => t.Key + t.DisplayName + t.Layer + t.SymbolDefinition.Id), read.TestplanTypes.Select(t => t.Key + t.DisplayName + t.Layer + t.SymbolDefinition.Id));
+                Assert.Equal(2.5, read.Symbols.Single().Radius);
+            }
+        }
+
+        [Fact]
+        public void NumberValidatorReportsADuplicateStepNumber()
+        {
+            Project project = NewProject();
+            project.TestSteps[0].Page = 2;
+
+            Assert.False(project.ValidateNumber(2));
+            Assert.True(project.ValidateNumber(4));
+            Assert.True(project.ValidateNumber(3, 1));
+            Assert.False(project.ValidateNumber(3, 2));
+            Assert.Equal(4, project.GetNextTestStepNumber(-1));
+        }
+
+        [Fact]
+        public void ProjectFactoryWritesAProjectAndReadsItBack()
+        {
+            using (var setup = new CommonSetup())
+            {
+                setup.ProjectSettings.ParameterDefinitions.Add(new ParameterDefinition("DRAWING") { DisplayName = "Drawing", ParameterType = EnumParameterType.Text, SourceType = SourceTypeInfo.GetByKey(-1), DefaultValue = "" });
+                var symbol = new SymbolDefinition { Id = "S1", SymbolType = Talratra.Testplan.Common.TestplanTypes.Settings.SymbolTypeInfo.GetByType(Talratra.Testplan.Common.TestplanTypes.Settings.EnumSymbolType.Circle) };
+                var types = new Talratra.Testplan.Common.TestplanTypes.Settings.SettingsHandler(setup.Folder, new TestplanType { DisplayName = "Default", Layer = "L", SymbolDefinition = symbol }, setup.Tolerances, setup.Properties);
+                var factory = new ProjectFactory(setup.ProjectSettings, setup.Properties, types);
+                Project project = NewProject();
+                project.TestSteps[0].Relations.Add(new Relation { TestStep = project.TestSteps[2], Order = 0 });
+                ((TestStepDimension)project.TestSteps[2]).NominalValue.Deviation.UpperDeviation = null;
+
+                var stream = new MemoryStream();
+                factory.SaveProject(project, stream);
+                Project read = factory.LoadProject(new MemoryStream(stream.ToArray()));
+
+                var dimension = read.TestSteps.OfType<TestStepDimension>().Single();
+                Assert.Equal(25.0, dimension.NominalValue.Value);
+                Assert.Equal(-0.1, dimension.NominalValue.Deviation.LowerDeviation);
+                Assert.Null(dimension.NominalValue.Deviation.UpperDeviation);
+                Assert.Equal("mm", dimension.NominalValue.Unit.Identifier);
+                Assert.Equal(0.5, read.TestSteps.OfType<TestStepChamfer>().Single().Distance.Value);
+                Assert.Same(dimension, read.TestSteps.OfType<TestStepText>().Single().Relations.Single().TestStep);
+                Assert.Equal("D-4711", read.Parameters.Single().Value);
+            }
+        }
+
         private static void CreateWorkbook(string file)
         {
             using (SpreadsheetDocument book = SpreadsheetDocument.Create(file, DocumentFormat.OpenXml.SpreadsheetDocumentType.Workbook))

@@ -33,11 +33,11 @@ namespace Talratra.Testplan.Common.Tables.Settings {
             this.tableAdditionalRowsDefinitions = new AdditionalRowsDefinitionsDataTable();
             base.Tables.Add(this.tableAdditionalRowsDefinitions);
             this.relationTableDefinitions_ColumnDefinitions = new global::System.Data.DataRelation("TableDefinitions_ColumnDefinitions", new global::System.Data.DataColumn[] {
-                        this.tableTableDefinitions.TableIDColumn}, new global::System.Data.DataColumn[] {
+                        this.tableTableDefinitions.IDColumn}, new global::System.Data.DataColumn[] {
                         this.tableColumnDefinitions.TableIDColumn}, false);
             this.Relations.Add(this.relationTableDefinitions_ColumnDefinitions);
             this.relationTableDefinitions_AdditionalRowsDefinitions = new global::System.Data.DataRelation("TableDefinitions_AdditionalRowsDefinitions", new global::System.Data.DataColumn[] {
-                        this.tableTableDefinitions.TableIDColumn}, new global::System.Data.DataColumn[] {
+                        this.tableTableDefinitions.IDColumn}, new global::System.Data.DataColumn[] {
                         this.tableAdditionalRowsDefinitions.TableIDColumn}, false);
             this.Relations.Add(this.relationTableDefinitions_AdditionalRowsDefinitions);
         }
@@ -69,11 +69,9 @@ namespace Talratra.Testplan.Common.Tables.Settings {
         [global::System.Serializable()]
         public partial class TableDefinitionsDataTable : global::System.Data.TypedTableBase<TableDefinitionsRow> {
             
-            private global::System.Data.DataColumn columnTableID;
             private global::System.Data.DataColumn columnID;
             private global::System.Data.DataColumn columnName;
             private global::System.Data.DataColumn columnTitle;
-            private global::System.Data.DataColumn columnDisplayName;
             private global::System.Data.DataColumn columnSwitchColumnsRows;
             private global::System.Data.DataColumn columnSwitchFirstColumnWidth;
             private global::System.Data.DataColumn columnSwitchFirstColumnAlignment;
@@ -85,12 +83,6 @@ namespace Talratra.Testplan.Common.Tables.Settings {
                 this.BeginInit();
                 this.InitClass();
                 this.EndInit();
-            }
-            
-            public global::System.Data.DataColumn TableIDColumn {
-                get {
-                    return this.columnTableID;
-                }
             }
             
             public global::System.Data.DataColumn IDColumn {
@@ -108,12 +100,6 @@ namespace Talratra.Testplan.Common.Tables.Settings {
             public global::System.Data.DataColumn TitleColumn {
                 get {
                     return this.columnTitle;
-                }
-            }
-            
-            public global::System.Data.DataColumn DisplayNameColumn {
-                get {
-                    return this.columnDisplayName;
                 }
             }
             
@@ -168,11 +154,9 @@ namespace Talratra.Testplan.Common.Tables.Settings {
             }
             
             internal void InitVars() {
-                this.columnTableID = base.Columns["TableID"];
                 this.columnID = base.Columns["ID"];
                 this.columnName = base.Columns["Name"];
                 this.columnTitle = base.Columns["Title"];
-                this.columnDisplayName = base.Columns["DisplayName"];
                 this.columnSwitchColumnsRows = base.Columns["SwitchColumnsRows"];
                 this.columnSwitchFirstColumnWidth = base.Columns["SwitchFirstColumnWidth"];
                 this.columnSwitchFirstColumnAlignment = base.Columns["SwitchFirstColumnAlignment"];
@@ -181,16 +165,12 @@ namespace Talratra.Testplan.Common.Tables.Settings {
             }
             
             private void InitClass() {
-                this.columnTableID = new global::System.Data.DataColumn("TableID", typeof(string), null, global::System.Data.MappingType.Element);
-                base.Columns.Add(this.columnTableID);
                 this.columnID = new global::System.Data.DataColumn("ID", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnID);
                 this.columnName = new global::System.Data.DataColumn("Name", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnName);
                 this.columnTitle = new global::System.Data.DataColumn("Title", typeof(string), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnTitle);
-                this.columnDisplayName = new global::System.Data.DataColumn("DisplayName", typeof(string), null, global::System.Data.MappingType.Element);
-                base.Columns.Add(this.columnDisplayName);
                 this.columnSwitchColumnsRows = new global::System.Data.DataColumn("SwitchColumnsRows", typeof(bool), null, global::System.Data.MappingType.Element);
                 base.Columns.Add(this.columnSwitchColumnsRows);
                 this.columnSwitchFirstColumnWidth = new global::System.Data.DataColumn("SwitchFirstColumnWidth", typeof(double), null, global::System.Data.MappingType.Element);
@@ -487,20 +467,6 @@ namespace Talratra.Testplan.Common.Tables.Settings {
                 this.tableTableDefinitions = ((TableDefinitionsDataTable)(this.Table));
             }
             
-            public string TableID {
-                get {
-                    try {
-                        return ((string)(this[this.tableTableDefinitions.TableIDColumn]));
-                    }
-                    catch (global::System.InvalidCastException e) {
-                        throw new global::System.Data.StrongTypingException("The value for column \'TableID\' in table \'TableDefinitions\' is DBNull.", e);
-                    }
-                }
-                set {
-                    this[this.tableTableDefinitions.TableIDColumn] = value;
-                }
-            }
-            
             public string ID {
                 get {
                     try {
@@ -540,20 +506,6 @@ namespace Talratra.Testplan.Common.Tables.Settings {
                 }
                 set {
                     this[this.tableTableDefinitions.TitleColumn] = value;
-                }
-            }
-            
-            public string DisplayName {
-                get {
-                    try {
-                        return ((string)(this[this.tableTableDefinitions.DisplayNameColumn]));
-                    }
-                    catch (global::System.InvalidCastException e) {
-                        throw new global::System.Data.StrongTypingException("The value for column \'DisplayName\' in table \'TableDefinitions\' is DBNull.", e);
-                    }
-                }
-                set {
-                    this[this.tableTableDefinitions.DisplayNameColumn] = value;
                 }
             }
             
@@ -627,10 +579,6 @@ namespace Talratra.Testplan.Common.Tables.Settings {
                 }
             }
             
-            public bool IsTableIDNull() {
-                return this.IsNull(this.tableTableDefinitions.TableIDColumn);
-            }
-            
             public bool IsIDNull() {
                 return this.IsNull(this.tableTableDefinitions.IDColumn);
             }
@@ -641,10 +589,6 @@ namespace Talratra.Testplan.Common.Tables.Settings {
             
             public bool IsTitleNull() {
                 return this.IsNull(this.tableTableDefinitions.TitleColumn);
-            }
-            
-            public bool IsDisplayNameNull() {
-                return this.IsNull(this.tableTableDefinitions.DisplayNameColumn);
             }
             
             public bool IsSwitchColumnsRowsNull() {
