@@ -656,7 +656,7 @@ namespace DevExpress.XtraGrid.Columns
             if (visibleIndex >= 0 && column.DataGridView != null)
                 column.DisplayIndex = Math.Min(visibleIndex, column.DataGridView.Columns.Count - 1);
             column.MinimumWidth = Math.Max(2, MinWidth);
-            column.Width = MaxWidth > 0 ? Math.Min(width, MaxWidth) : Math.Max(width, column.MinimumWidth);
+            column.Width = Math.Max(column.MinimumWidth, MaxWidth > 0 ? Math.Min(width, MaxWidth) : width);
             if (MaxWidth > 0 && MaxWidth == MinWidth)
                 column.AutoSizeMode = DataGridViewAutoSizeColumnMode.None;
             column.ReadOnly = OptionsColumn.ReadOnly || !OptionsColumn.AllowEdit || column.DataGridView?.ReadOnly == true;
