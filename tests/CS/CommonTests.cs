@@ -92,6 +92,8 @@ namespace Talratra.Tests
         /// </summary>
         private static void MapColumns(CommonSetup setup)
         {
+            setup.Export.Columns.Clear();
+            setup.Export.Mappings.Clear();
             string[] names = { "Number", "Nominal", "Lower", "Upper" };
             for (int i = 0; i < names.Length; i++) setup.Export.Columns.Add(new ColumnDefinition { Name = names[i], Position = i });
             void Map(EnumTestStepType type, string value, int column) => setup.Export.GetMappingByValue(CommonSetup.Value(type, value)).Column = setup.Export.Columns[column];
@@ -244,6 +246,29 @@ namespace Talratra.Tests
                 var read = new Talratra.Testplan.Common.TestplanTypes.Settings.SettingsHandler(setup.Folder, fallback, setup.Tolerances, setup.Properties);
                 Assert.Equal(types.TestplanTypes.Select(t => t.Key + t.DisplayName + t.Layer + t.SymbolDefinition.Id), read.TestplanTypes.Select(t => t.Key + t.DisplayName + t.Layer + t.SymbolDefinition.Id));
                 Assert.Equal(2.5, read.Symbols.Single().Radius);
+            }
+        }
+
+        [Fact]
+        public void HandlersSeedFromTheShippedDefaultFiles()
+        {
+            using (var setup = new CommonSetup())
+            {
+                string shipped = AppDomain.CurrentDomain.BaseDirectory;
+                var tolerances = new Talratra.Testplan.Common.CommonTolerances.Settings.SettingsHandler(setup.Folder, shipped, setup.Properties);
+                ClassDefinition medium = tolerances.CommonToleranceClasses.Single(c => c.Name == "ISO 2768-m");
+                var dimension = new TestStepDimension();
+                dimension.NominalValue.Value = 50;
+                dimension.NominalValue.Unit = UnitHandler.Instance.GetUnitByIdentifier("mm");
+                Assert.Equal(0.3, Deviation.GetDeviationValueNative(dimension, dimension.NominalValue, "UpperDeviation", DimensionClassInfo.GetByType(EnumDimensionClass.Length), medium).Value, 6);
+
+                var tables = new Talratra.Testplan.Common.Tables.Settings.SettingsHandler(setup.Folder, shipped, true);
+                tables.ReloadSettings();
+                Assert.Equal("Test plan", tables.TableDefinitionList.Single().DisplayName);
+                File.Copy(Path.Combine(shipped, "Export.Settings.xml"), Path.Combine(setup.Folder, "Export.settings"), true);
+                setup.Export.ReloadSettings();
+                Assert.Equal("Number", setup.Export.Columns.OrderBy(c => c.Position).First().Name);
+                Assert.Contains(setup.Export.Mappings, m => m.Column != null && m.Value.TypeInfo.TestStepType == EnumTestStepType.Dimension);
             }
         }
 
