@@ -3,6 +3,8 @@ Namespace Talratra.Testplan.Common
 ''' Implementers have to map a method to ToString with an explicit Implements clause.
 ''' </summary>
 Public Interface IEnumTypeInfo
+    ReadOnly Property Id As Integer
+    ReadOnly Property DisplayName As String
     Function ToString() As String
 End Interface
 End Namespace

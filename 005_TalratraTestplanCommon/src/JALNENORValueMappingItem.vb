@@ -8,13 +8,13 @@ Namespace Talratra.Testplan.Common
 
 #Region "Private Fields"
 
-        Private _Mapping As ValueMappingDefinition
+        Private _Mapping As ValueMappingInfo
 
 #End Region 'Private Fields
 
 #Region "Public Constructors"
 
-        Public Sub New(ByVal ValueMapping As ValueMappingDefinition)
+        Public Sub New(ByVal ValueMapping As ValueMappingInfo)
             _Mapping = ValueMapping
 
             ' Index 0 of SubItems is the item's own text, so this adds index 1 for the target
@@ -28,7 +28,7 @@ Namespace Talratra.Testplan.Common
 
 #Region "Public Properties"
 
-        Public ReadOnly Property Mapping As ValueMappingDefinition
+        Public ReadOnly Property Mapping As ValueMappingInfo
             Get
                 Return _Mapping
             End Get

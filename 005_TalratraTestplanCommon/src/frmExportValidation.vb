@@ -11,12 +11,12 @@ Public Class frmExportValidation
     ''' constructor are not saved straight back.
     ''' </summary>
     Private IsLoading As Boolean = True
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Forms.SettingsHandler
     Const FORM_NAME As String = "Testplan.ExportValidation"
 
 #End Region
 
-    Public Sub New(FormSettingsHandler As SettingsHandler)
+    Public Sub New(FormSettingsHandler As Forms.SettingsHandler)
 
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()

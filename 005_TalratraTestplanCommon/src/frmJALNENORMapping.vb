@@ -17,7 +17,7 @@ Public Class frmJALNENORMapping
     Private mFormSettingsHandler As Forms.SettingsHandler
     Private Const FORM_NAME As String = "Testplan.JALNENORMapping"
 
-    Private mMapping As MappingInfo
+    Private mMapping As Export.JALNENOR.MappingInfo
 
     Public Sub New(FormSettingsHandler As Forms.SettingsHandler)
 
@@ -38,7 +38,7 @@ Public Class frmJALNENORMapping
     ''' AvailableValues fills the combo box as given, and Mapping.JALNENORValues fills the list box as
     ''' given. Value mappings are later edited directly on this Mapping.
     ''' </summary>
-    Public Sub Init(ByVal Mapping As MappingInfo, ByVal AvailableValues As List(Of ValueInfo))
+    Public Sub Init(ByVal Mapping As Export.JALNENOR.MappingInfo, ByVal AvailableValues As List(Of ValueInfo))
         mMapping = Mapping
         cmbJALNENORValue.Items.AddRange(AvailableValues.ToArray())
         If cmbJALNENORValue.Items.Count > 0 Then cmbJALNENORValue.SelectedIndex = 0
@@ -48,7 +48,7 @@ Public Class frmJALNENORMapping
         UpdateButtonStatus()
     End Sub
 
-    Public Sub Save(ByVal Mapping As MappingInfo)
+    Public Sub Save(ByVal Mapping As Export.JALNENOR.MappingInfo)
         ' Only the list of target fields is copied here. ValueMappings were already changed on the
         ' Init mapping by Add, Delete and the value mapping dialog.
         Mapping.JALNENORValues.Clear()

@@ -26,8 +26,8 @@ Public Class frmJALNENORValidation
 
     Public Sub Init(SaveResult As SaveResult)
 
-        ' Every result type other than SuccessWithWarnings gets the failure heading.
-        If SaveResult.ResultType = EnumSaveResultType.SuccessWithWarnings Then
+        ' Every result type other than SuccessWithWarning gets the failure heading.
+        If SaveResult.ResultType = EnumSaveResultType.SuccessWithWarning Then
             lblHeading.Text = My.Resources.JALNENOR_SuccessWithWarnings
         Else
             lblHeading.Text = My.Resources.JALNENOR_ValidationFailed

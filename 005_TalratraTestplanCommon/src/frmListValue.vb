@@ -8,11 +8,11 @@ Public Class frmListValue
     ''' constructor are not saved straight back.
     ''' </summary>
     Private IsLoading As Boolean = True
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Forms.SettingsHandler
 
     Private Const FORM_NAME As String = "Testplan.ListValue"
 
-    Public Sub New(FormSettingsHandler As SettingsHandler)
+    Public Sub New(FormSettingsHandler As Forms.SettingsHandler)
         ' Dieser Aufruf ist für Designer erforderlich.
         InitializeComponent()
         Icon = My.Resources.logo

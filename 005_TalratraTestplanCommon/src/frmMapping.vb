@@ -12,11 +12,11 @@ Public Class frmMapping
     ''' overwrite the stored values.
     ''' </summary>
     Private IsLoading As Boolean = True
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Forms.SettingsHandler
 
     Private Const FORM_NAME As String = "Testplan.Mapping"
 
-    Public Sub New(FormSettingsHandler As SettingsHandler)
+    Public Sub New(FormSettingsHandler As Forms.SettingsHandler)
 
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()

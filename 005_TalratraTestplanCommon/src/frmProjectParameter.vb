@@ -15,10 +15,10 @@ Public Class frmProjectParameter
     ''' </summary>
     Private IsLoading As Boolean = True
 
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Forms.SettingsHandler
     Private Const FORM_NAME As String = "Testplan.ProjectParameter"
 
-    Public Sub New(displayRefreshButton As Boolean, FormSettingsHandler As SettingsHandler)
+    Public Sub New(displayRefreshButton As Boolean, FormSettingsHandler As Forms.SettingsHandler)
 
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()

@@ -89,11 +89,11 @@ Public Class frmSelectToleranceSet
     ''' </summary>
     Private IsLoading As Boolean = True
 
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Forms.SettingsHandler
     Private Const FORM_NAME As String = "Testplan.SelectToleranceSet"
 
 
-    Public Sub New(ByVal FormSettingsHandler As SettingsHandler)
+    Public Sub New(ByVal FormSettingsHandler As Forms.SettingsHandler)
 
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()

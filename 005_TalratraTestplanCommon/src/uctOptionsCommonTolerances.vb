@@ -108,7 +108,7 @@ Public Class uctOptionsCommonTolerances
             Dim lNewSetInfo As New SetInfo(-1, lDialog.SetName, lDialog.DimensionClass, lDialog.Unit, lDialog.DefinitionType, lDialog.BuildIn)
             ' Only the row list that matches the definition type is filled.
             Select Case lNewSetInfo.DefinitionType.Type
-                Case EnumSetDefinitionType.StandardTable
+                Case EnumSetDefinitionType.TableBased
                     lNewSetInfo.TableRows.AddRange(lDialog.TableRows)
                 Case EnumSetDefinitionType.PrecisionBased
                     lNewSetInfo.PrecisionRows.AddRange(lDialog.PrecisionRows)
@@ -140,7 +140,7 @@ Public Class uctOptionsCommonTolerances
             lSetInfo.BuildIn = lDialog.BuildIn
             lSetInfo.Unit = lDialog.Unit
             Select Case lSetInfo.DefinitionType.Type
-                Case EnumSetDefinitionType.StandardTable
+                Case EnumSetDefinitionType.TableBased
                     ' Clearing first makes the dialog rows replace the stored rows instead of
                     ' being appended to them.
                     lSetInfo.TableRows.Clear()

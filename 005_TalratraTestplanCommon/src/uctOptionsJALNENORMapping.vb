@@ -115,7 +115,7 @@ Public Class uctOptionsJALNENORMapping
 
         Dim mappingEntryList As New List(Of JALNENORMappingItem)
         For Each value In selectedType.Values
-            Dim mapping As MappingInfo = mJALNENORExportSettingsHandler.GetMappingByValue(value)
+            Dim mapping As Export.JALNENOR.MappingInfo = mJALNENORExportSettingsHandler.GetMappingByValue(value)
             Dim mappingEntry As New JALNENORMappingItem(mapping)
             mappingEntryList.Add(mappingEntry)
         Next

@@ -10,13 +10,13 @@ Namespace Talratra.Testplan.Common
 Public Class uctPrecisionSet
     Private mRows As List(Of PrecisionRowInfo)
     Private mBuildIn As Boolean
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Forms.SettingsHandler
 
     ''' <summary>
     ''' Keeps a reference to Rows, not a copy, so new, edited and deleted rows change the caller's
     ''' list. BuildIn True makes the control read-only.
     ''' </summary>
-    Sub Init(Rows As List(Of PrecisionRowInfo), BuildIn As Boolean, FormSettingsHandler As SettingsHandler)
+    Sub Init(Rows As List(Of PrecisionRowInfo), BuildIn As Boolean, FormSettingsHandler As Forms.SettingsHandler)
         mRows = Rows
         mBuildIn = BuildIn
         mFormSettingsHandler = FormSettingsHandler

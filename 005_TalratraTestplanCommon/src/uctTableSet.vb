@@ -9,12 +9,12 @@ Namespace Talratra.Testplan.Common
 Public Class uctTableSet
     Private mRows As List(Of TableRowInfo)
     Private mBuildIn As Boolean
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Forms.SettingsHandler
 
     ''' <summary>
     ''' Keeps a reference to Rows, not a copy. BuildIn True leaves every button disabled.
     ''' </summary>
-    Sub Init(Rows As List(Of TableRowInfo), BuildIn As Boolean, FormSettingsHandler As SettingsHandler)
+    Sub Init(Rows As List(Of TableRowInfo), BuildIn As Boolean, FormSettingsHandler As Forms.SettingsHandler)
         mRows = Rows
         mBuildIn = BuildIn
         mFormSettingsHandler = FormSettingsHandler

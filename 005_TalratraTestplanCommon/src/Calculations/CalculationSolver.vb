@@ -92,10 +92,10 @@ Namespace Talratra.Testplan.Common.Calculations
             Dim resultOK As Boolean = False
 
             Select Case ResultType
-                Case EnumResultType.XSD_ANY_TYPE
+                Case EnumResultType.Text
                     ' Any type other than String fails this check.
                     If Result.GetType Is GetType(String) Then resultOK = True
-                Case EnumResultType.XSD_DOUBLE, EnumResultType.XSD_INT
+                Case EnumResultType.Integer, EnumResultType.Float
                     If Result.GetType Is GetType(Integer) OrElse Result.GetType Is GetType(Double) Then resultOK = True
             End Select
 

@@ -11,12 +11,12 @@ Public Class frmCalculation
     ''' LocationChanged and SizeChanged, does not immediately save the layout back.
     ''' </summary>
     Private IsLoading As Boolean = True
-    Dim mFormSettingsHandler As SettingsHandler
+    Dim mFormSettingsHandler As Forms.SettingsHandler
     Const FORM_NAME As String = "Testplan.Calculation"
     Private mTestValues As List(Of TestValue) = New List(Of TestValue) ' List of Testvalues depending on the formula
     Private mExportType As ExportTypeInfo
 
-    Public Sub New(FormSettingsHandler As SettingsHandler)
+    Public Sub New(FormSettingsHandler As Forms.SettingsHandler)
         ' Dieser Aufruf ist für den Designer erforderlich.
         InitializeComponent()
         ' Fügen Sie Initialisierungen nach dem InitializeComponent()-Aufruf hinzu.

@@ -1,4 +1,10 @@
+Imports Talratra.Testplan.Common.Units
+
 Namespace Talratra.Testplan.Common.CommonTolerances
+''' <summary>
+''' Named group of tolerance sets. BuildIn marks classes loaded from the defaults file beside
+''' the assembly.
+''' </summary>
 Public Class ClassInfo
     Private mSets As New List(Of SetInfo)
 

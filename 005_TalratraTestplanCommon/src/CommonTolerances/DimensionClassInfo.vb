@@ -15,9 +15,9 @@ Namespace Talratra.Testplan.Common.CommonTolerances
             _InternalName = InternalName
         End Sub
 
-        Public ReadOnly Property Id As Integer
+        Public ReadOnly Property Id As Integer Implements IEnumTypeInfo.Id
         Public ReadOnly Property Type As EnumDimensionClass
-        Public ReadOnly Property DisplayName As String
+        Public ReadOnly Property DisplayName As String Implements IEnumTypeInfo.DisplayName
         Public ReadOnly Property InternalName As String
 
         Public Overrides Function ToString() As String Implements IEnumTypeInfo.ToString

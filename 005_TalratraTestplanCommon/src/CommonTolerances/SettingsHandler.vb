@@ -217,7 +217,7 @@ Namespace Talratra.Testplan.Common.CommonTolerances
             ToleranceSet.Name = SetInfo.Name
             ToleranceSet.SetType = SetInfo.DefinitionType.InternalName
             ToleranceSet.DimensionClass = SetInfo.DimensionClass.InternalName
-            ToleranceSet.Unit = SetInfo.Unit.Symbol
+            ToleranceSet.Unit = SetInfo.Unit.Unit
 
             ' Rows of both kinds are removed, so a set whose definition type changed keeps no
             ' leftover rows.

@@ -90,7 +90,7 @@ Namespace Talratra.Testplan.Common.Export
 
                     Dim projectData As Project.Project = Nothing
 
-                    If optionsForm.ExportOptions.FileType.Value = EnumExportFileType.JALNENOR Then
+                    If optionsForm.ExportOptions.FileType.ExportFileType = EnumExportFileType.JALNENOR Then
                         projectData = ProjectDataRequestCallback.Invoke(optionsForm.ExportOptions.TestplanType)
 
                     End If
@@ -191,7 +191,7 @@ Namespace Talratra.Testplan.Common.Export
 
                     Dim projectData As Project.Project = Nothing
 
-                    If .FileType.Value = EnumExportFileType.JALNENOR Then
+                    If .FileType.ExportFileType = EnumExportFileType.JALNENOR Then
                         projectData = ProjectDataRequestCallback.Invoke(.TestplanType)
 
                     End If
@@ -228,7 +228,7 @@ Namespace Talratra.Testplan.Common.Export
 
             Dim isSuccess As Boolean = False
 
-            Select Case ExportOptions.FileType.Value
+            Select Case ExportOptions.FileType.ExportFileType
 
                 Case EnumExportFileType.CSV
 
@@ -555,24 +555,24 @@ Namespace Talratra.Testplan.Common.Export
 
             Dim result As Talratra.Testplan.Common.JALNENOR.SaveResult = jalnenor.Save(ExportOptions.TargetFileName)
 
-            ' In interactive mode a missing type still counts as success once the dialog is
-            ' closed, but a missing value counts as failure. In silent mode both fall through to
+            ' In interactive mode a save with warnings still counts as success once the dialog is
+            ' closed, but a failed validation counts as failure. In silent mode both fall through to
             ' True.
             Select Case result.ResultType
 
-                Case EnumSaveResultType.TypeNotFound, EnumSaveResultType.ValueNotFound
+                Case EnumSaveResultType.SuccessWithWarning, EnumSaveResultType.ValidationFailed
 
                     If Not Silent Then
                         Dim form As New frmJALNENORValidation(mFormSettingsHandler)
                         form.Init(result)
                         form.ShowDialog()
 
-                        Return (result.ResultType = EnumSaveResultType.TypeNotFound)
+                        Return (result.ResultType = EnumSaveResultType.SuccessWithWarning)
                     End If
 
-                Case EnumSaveResultType.Ok
+                Case EnumSaveResultType.Success
 
-                Case EnumSaveResultType.ExceptionOther
+                Case EnumSaveResultType.UnexpectedFailure
 
                     If Not Silent Then
                         MessageBox.Show(My.Resources.Msg_Error_JALNENORUnexpected.Replace("{\n}", Environment.NewLine).Replace("{MESSAGE}", result.Exception.Message), My.Resources.Msg_TitleError, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -106,11 +106,11 @@ Public MustInherit Class ExportValueBase
     ''' <summary>
     ''' Must be set before any ExportTypeInfo.Values is read.
     ''' </summary>
-    Public Shared Property PropertySettingsHandler() As SettingsHandler
+    Public Shared Property PropertySettingsHandler() As Properties.SettingsHandler
         Get
             Return _PropertySettingsHandler
         End Get
-        Set(ByVal value As SettingsHandler)
+        Set(ByVal value As Properties.SettingsHandler)
 
             _PropertySettingsHandler = value
         End Set

@@ -283,17 +283,17 @@ Public Class SettingsHandler
             If Not mExportOptionsSettings.DefaultToleranceAngle Is Nothing Then
                 Row.CustomAngle_MinValue = mExportOptionsSettings.DefaultToleranceAngle.MinValue
                 Row.CustomAngle_MaxValue = mExportOptionsSettings.DefaultToleranceAngle.MaxValue
-                Row.CustomAngle_Unit = mExportOptionsSettings.DefaultToleranceAngle.Unit.wu
+                Row.CustomAngle_Unit = mExportOptionsSettings.DefaultToleranceAngle.Unit.Unit
             End If
             If Not mExportOptionsSettings.DefaultToleranceChamfer Is Nothing Then
                 Row.CustomChamfer_MinValue = mExportOptionsSettings.DefaultToleranceChamfer.MinValue
                 Row.CustomChamfer_MaxValue = mExportOptionsSettings.DefaultToleranceChamfer.MaxValue
-                Row.CustomChamfer_Unit = mExportOptionsSettings.DefaultToleranceChamfer.Unit.wu
+                Row.CustomChamfer_Unit = mExportOptionsSettings.DefaultToleranceChamfer.Unit.Unit
             End If
             If Not mExportOptionsSettings.DefaultToleranceLength Is Nothing Then
                 Row.CustomLength_MinValue = mExportOptionsSettings.DefaultToleranceLength.MinValue
                 Row.CustomLength_MaxValue = mExportOptionsSettings.DefaultToleranceLength.MaxValue
-                Row.CustomLength_Unit = mExportOptionsSettings.DefaultToleranceLength.Unit.wu
+                Row.CustomLength_Unit = mExportOptionsSettings.DefaultToleranceLength.Unit.Unit
             End If
 
             Settings.Settings.AddSettingsRow(Row)

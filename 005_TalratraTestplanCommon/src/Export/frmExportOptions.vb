@@ -108,7 +108,7 @@ Public Class frmExportOptions
         If FormSettings.EnableTestplanSelection = False Then
             DeltaHeight += HideRow(1, tlpMain)
         End If
-        If FormSettings.SupportedFileTypes.Where(Function(t) t.FileType = EnumExportFileType.Excel).Count = 0 Then
+        If FormSettings.SupportedFileTypes.Where(Function(t) t.ExportFileType = EnumExportFileType.Excel).Count = 0 Then
             DeltaHeight += HideRow(4, tlpFile)
             DeltaHeight += HideRow(5, tlpFile)
         End If

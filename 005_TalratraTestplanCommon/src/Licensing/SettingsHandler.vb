@@ -102,7 +102,7 @@ Namespace Talratra.Testplan.Common.Licensing
             setting.WriteXml(FileName)
         End Sub
 
-        Public Sub ReloadSettings() Implements ICustomSettingsHandler.ReloadSettings
+        Public Sub ReloadSettings()
             InitSettings()
         End Sub
 

@@ -44,7 +44,7 @@ Namespace Talratra.Testplan.Common.Project
                 Try
                     DataList.AddRange(TestStep.ToDataArray(mappings, columns, addIdColumns, toleranceClass))
                 Catch ex As Exception
-                    Errors.Add(New Export.ExportErrorInfo(TestStep.Number, Common.TestStep.TestStepInfo.GetByType(TestStep.TestStepType).DisplayName, ex.Message))
+                    Errors.Add(New Export.ExportErrorInfo(TestStep.Number, Common.TestStep.TestStepInfo.GetByType(TestStep.TestStepType).DisplayName, ex.Message, Nothing))
                 End Try
             Next
 

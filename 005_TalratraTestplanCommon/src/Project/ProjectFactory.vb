@@ -100,7 +100,7 @@ Namespace Talratra.Testplan.Common.Project
                         row.Distance = testStepChamfer.Distance.Value.Value
                         row.DistancePrecision = testStepChamfer.Distance.Precision
                         row.DistanceDeviationType = CInt(testStepChamfer.Distance.Deviation.DeviationType)
-                        row.DistanceUnit = testStepChamfer.Distance.Unit.wu
+                        row.DistanceUnit = testStepChamfer.Distance.Unit.Unit
                         row.DistanceTolPrecision = testStepChamfer.Distance.Deviation.Precision
 
                         ' Nullable limits are written only when set. Otherwise the column stays
@@ -116,7 +116,7 @@ Namespace Talratra.Testplan.Common.Project
                         row.Angle = testStepChamfer.Angle.Value.Value
                         row.AnglePrecision = testStepChamfer.Angle.Precision
                         row.AngleDeviationType = CInt(testStepChamfer.Angle.Deviation.DeviationType)
-                        row.AngleUnit = testStepChamfer.Angle.Unit.wu
+                        row.AngleUnit = testStepChamfer.Angle.Unit.Unit
                         row.AngleTolPrecision = testStepChamfer.Angle.Deviation.Precision
 
                         If testStepChamfer.Angle.Deviation.LowerDeviation.HasValue Then
@@ -131,7 +131,7 @@ Namespace Talratra.Testplan.Common.Project
                         ' reference unit set without a value is not kept.
                         If testStepChamfer.Angle.Deviation.ReferenceValue.HasValue Then
                             row.AngleRefValue = testStepChamfer.Angle.Deviation.ReferenceValue.Value
-                            row.AngleRefUnit = testStepChamfer.Angle.Deviation.ReferenceUnit?.wu
+                            row.AngleRefUnit = testStepChamfer.Angle.Deviation.ReferenceUnit?.Unit
                         End If
 
                         projectStore.TestStepChamfer.AddTestStepChamferRow(row)
@@ -168,11 +168,11 @@ Namespace Talratra.Testplan.Common.Project
                         row.ISODeviation = testStepDimension.NominalValue.Deviation.ISODeviation
                         row.Precision = testStepDimension.NominalValue.Precision
                         row.TolerancePrecision = testStepDimension.NominalValue.Deviation.Precision
-                        row.Unit = testStepDimension.NominalValue.Unit?.wu
+                        row.Unit = testStepDimension.NominalValue.Unit?.Unit
 
                         If testStepDimension.NominalValue.Deviation.ReferenceValue.HasValue Then
                             row.ReferenceValue = testStepDimension.NominalValue.Deviation.ReferenceValue.Value
-                            row.ReferenceUnit = testStepDimension.NominalValue.Deviation.ReferenceUnit?.wu
+                            row.ReferenceUnit = testStepDimension.NominalValue.Deviation.ReferenceUnit?.Unit
                         End If
 
                         projectStore.TestStepDimension.AddTestStepDimensionRow(row)
@@ -314,11 +314,11 @@ Namespace Talratra.Testplan.Common.Project
                         End If
 
                         row.DrillPointAngleTolPrecision = testStepHole.DrillPointAngle.Deviation.Precision
-                        row.DrillPointAngleUnit = testStepHole.DrillPointAngle.Unit.wu
+                        row.DrillPointAngleUnit = testStepHole.DrillPointAngle.Unit.Unit
 
                         If testStepHole.DrillPointAngle.Deviation.ReferenceValue.HasValue Then
                             row.DrillPointAngleRefValue = testStepHole.DrillPointAngle.Deviation.ReferenceValue.Value
-                            row.DrillPointAngleRefUnit = testStepHole.DrillPointAngle.Deviation.ReferenceUnit?.wu
+                            row.DrillPointAngleRefUnit = testStepHole.DrillPointAngle.Deviation.ReferenceUnit?.Unit
                         End If
 
                         If testStepHole.CenterHoleDepth.Value.HasValue Then
@@ -338,7 +338,7 @@ Namespace Talratra.Testplan.Common.Project
                         End If
 
                         row.CenterHoleDepthTolPrecision = testStepHole.CenterHoleDepth.Deviation.Precision
-                        row.CenterHoleDepthUnit = testStepHole.CenterHoleDepth.Unit.wu
+                        row.CenterHoleDepthUnit = testStepHole.CenterHoleDepth.Unit.Unit
 
                         If testStepHole.CenterHoleDiameter.Value.HasValue Then
                             row.CenterHoleDiameter = testStepHole.CenterHoleDiameter.Value.Value
@@ -357,7 +357,7 @@ Namespace Talratra.Testplan.Common.Project
                         End If
 
                         row.CenterHoleDiameterTolPrecision = testStepHole.CenterHoleDiameter.Deviation.Precision
-                        row.CenterHoleDiameterUnit = testStepHole.CenterHoleDiameter.Unit.wu
+                        row.CenterHoleDiameterUnit = testStepHole.CenterHoleDiameter.Unit.Unit
 
                         If testStepHole.ThreadDepth.Value.HasValue Then
                             row.ThreadDepth = testStepHole.ThreadDepth.Value.Value
@@ -376,7 +376,7 @@ Namespace Talratra.Testplan.Common.Project
                         End If
 
                         row.ThreadDepthTolPrecision = testStepHole.ThreadDepth.Deviation.Precision
-                        row.ThreadDepthUnit = testStepHole.ThreadDepth.Unit.wu
+                        row.ThreadDepthUnit = testStepHole.ThreadDepth.Unit.Unit
 
                         If testStepHole.CountersunkHeadDepth.Value.HasValue Then
                             row.CountersunkHeadDepth = testStepHole.CountersunkHeadDepth.Value.Value
@@ -395,7 +395,7 @@ Namespace Talratra.Testplan.Common.Project
                         End If
 
                         row.CountersunkHeadDepthTolPrecision = testStepHole.CountersunkHeadDepth.Deviation.Precision
-                        row.CountersunkHeadDepthUnit = testStepHole.CountersunkHeadDepth.Unit.wu
+                        row.CountersunkHeadDepthUnit = testStepHole.CountersunkHeadDepth.Unit.Unit
 
                         If testStepHole.CountersunkHeadDiameter.Value.HasValue Then
                             row.CountersunkHeadDiameter = testStepHole.CountersunkHeadDiameter.Value.Value
@@ -414,7 +414,7 @@ Namespace Talratra.Testplan.Common.Project
                         End If
 
                         row.CountersunkHeadDiameterTolPrecision = testStepHole.CountersunkHeadDiameter.Deviation.Precision
-                        row.CountersunkHeadDiameterUnit = testStepHole.CountersunkHeadDiameter.Unit.wu
+                        row.CountersunkHeadDiameterUnit = testStepHole.CountersunkHeadDiameter.Unit.Unit
 
                         If testStepHole.CountersunkHeadAngle.Value.HasValue Then
                             row.CountersunkHeadAngle = testStepHole.CountersunkHeadAngle.Value.Value
@@ -433,11 +433,11 @@ Namespace Talratra.Testplan.Common.Project
                         End If
 
                         row.CountersunkHeadAngleTolPrecision = testStepHole.CountersunkHeadAngle.Deviation.Precision
-                        row.CountersunkHeadAngleUnit = testStepHole.CountersunkHeadAngle.Unit.wu
+                        row.CountersunkHeadAngleUnit = testStepHole.CountersunkHeadAngle.Unit.Unit
 
                         If testStepHole.CountersunkHeadAngle.Deviation.ReferenceValue.HasValue Then
                             row.CountersunkHeadAngleRefValue = testStepHole.CountersunkHeadAngle.Deviation.ReferenceValue.Value
-                            row.CountersunkHeadAngleRefUnit = testStepHole.CountersunkHeadAngle.Deviation.ReferenceUnit?.wu
+                            row.CountersunkHeadAngleRefUnit = testStepHole.CountersunkHeadAngle.Deviation.ReferenceUnit?.Unit
                         End If
 
                         ' Only the data matching the hole type is written: fastener data for

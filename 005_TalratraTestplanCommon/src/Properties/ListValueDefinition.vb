@@ -13,10 +13,10 @@ Namespace Talratra.Testplan.Common.Properties
       Rank = 0
     End Sub
 
-    Public Property Id As Integer
+    Public Property Id As Integer Implements IEnumTypeInfo.Id
 
     Private _DisplayText As String
-    Public Property DisplayName As String
+    Public Property DisplayName As String Implements IEnumTypeInfo.DisplayName
       Get
         Return _DisplayText
       End Get

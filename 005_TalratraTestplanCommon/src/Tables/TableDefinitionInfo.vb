@@ -25,9 +25,9 @@ Namespace Talratra.Testplan.Common.Tables
         Public Property Title As String = ""
         Public Property SwitchColumnsRows As Boolean = False
         Public Property SwitchFirstColumnWidth As Double = 5
-        Public Property SwitchFirstColumnAlignment As Common.EnumColumnAlignment = EnumColumnAlignment.Left
+        Public Property SwitchFirstColumnAlignment As EnumColumnAlignment = EnumColumnAlignment.Left
         Public Property SwitchOtherColumnsWidth As Double = 5
-        Public Property SwitchOtherColumnsAlignment As Common.EnumColumnAlignment = EnumColumnAlignment.Right
+        Public Property SwitchOtherColumnsAlignment As EnumColumnAlignment = EnumColumnAlignment.Right
 
         ''' <summary>
         ''' The lists themselves cannot be replaced, only filled or cleared.

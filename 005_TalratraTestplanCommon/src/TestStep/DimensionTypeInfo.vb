@@ -20,7 +20,7 @@ Namespace Talratra.Testplan.Common.TestStep
             Me._DisplayName = DisplayName
         End Sub
 
-        Public ReadOnly Property Id As Integer
+        Public ReadOnly Property Id As Integer Implements IEnumTypeInfo.Id
             Get
                 Return _Id
             End Get
@@ -32,7 +32,7 @@ Namespace Talratra.Testplan.Common.TestStep
             End Get
         End Property
 
-        Public ReadOnly Property DisplayName As String
+        Public ReadOnly Property DisplayName As String Implements IEnumTypeInfo.DisplayName
             Get
                 Return _DisplayName
             End Get
@@ -108,13 +108,13 @@ Namespace Talratra.Testplan.Common.TestStep
             Me._ShortCut = ShortCut
         End Sub
 
-        Public ReadOnly Property Id As Integer
+        Public ReadOnly Property Id As Integer Implements IEnumTypeInfo.Id
             Get
                 Return _Id
             End Get
         End Property
 
-        Public ReadOnly Property DisplayName As String
+        Public ReadOnly Property DisplayName As String Implements IEnumTypeInfo.DisplayName
             Get
                 Return _DisplayName
             End Get

@@ -21,13 +21,13 @@ Namespace Talratra.Testplan.Common.TestStep
             _DisplayName = DisplayName
         End Sub
 
-        Public ReadOnly Property Id As Integer
+        Public ReadOnly Property Id As Integer Implements IEnumTypeInfo.Id
             Get
                 Return _Id
             End Get
         End Property
 
-        <Talratra.DisplayTypeHelperAttribute(DisplayTypeHelperAttribute.EnumElementType.TypeProperty)>
+        <DisplayTypeHelper(DisplayTypeHelperAttribute.EnumElementType.TypeProperty)>
         Public ReadOnly Property DrillPointType As EnumDrillPointType
             Get
                 Return _DrillPointType
@@ -35,7 +35,7 @@ Namespace Talratra.Testplan.Common.TestStep
         End Property
 
 
-        Public ReadOnly Property DisplayName As String
+        Public ReadOnly Property DisplayName As String Implements IEnumTypeInfo.DisplayName
             Get
                 Return _DisplayName
             End Get
@@ -46,7 +46,7 @@ Namespace Talratra.Testplan.Common.TestStep
             Return DisplayName
         End Function
 
-        <Talratra.DisplayTypeHelperAttribute(DisplayTypeHelperAttribute.EnumElementType.ListFunction)>
+        <DisplayTypeHelper(DisplayTypeHelperAttribute.EnumElementType.ListFunction)>
         Public Shared Function GetList() As List(Of DrillPointTypeInfo)
             ' Built on the first call and then kept. Names are read from resources at that moment,
             ' so the culture active then fixes them for the rest of the process.
@@ -61,7 +61,7 @@ Namespace Talratra.Testplan.Common.TestStep
             Return mList
         End Function
 
-        <Talratra.DisplayTypeHelperAttribute(DisplayTypeHelperAttribute.EnumElementType.ConvertFunction)>
+        <DisplayTypeHelper(DisplayTypeHelperAttribute.EnumElementType.ConvertFunction)>
         Public Shared Function GetByType(DrillPointType As EnumDrillPointType) As Object
             ' Returns Nothing when the type has no entry in the list.
             Return GetList().FirstOrDefault(Function(t) t.DrillPointType = DrillPointType)

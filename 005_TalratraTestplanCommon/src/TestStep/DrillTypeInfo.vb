@@ -21,20 +21,20 @@ Namespace Talratra.Testplan.Common.TestStep
             _DisplayName = DisplayName
         End Sub
 
-        Public ReadOnly Property Id As Integer
+        Public ReadOnly Property Id As Integer Implements IEnumTypeInfo.Id
             Get
                 Return _Id
             End Get
         End Property
 
-        <Talratra.DisplayTypeHelperAttribute(DisplayTypeHelperAttribute.EnumElementType.TypeProperty)>
+        <DisplayTypeHelper(DisplayTypeHelperAttribute.EnumElementType.TypeProperty)>
         Public ReadOnly Property HoleType As EnumDrillType
             Get
                 Return _HoleType
             End Get
         End Property
 
-        Public ReadOnly Property DisplayName As String
+        Public ReadOnly Property DisplayName As String Implements IEnumTypeInfo.DisplayName
             Get
                 Return _DisplayName
             End Get
@@ -44,7 +44,7 @@ Namespace Talratra.Testplan.Common.TestStep
             Return DisplayName
         End Function
 
-        <Talratra.DisplayTypeHelperAttribute(DisplayTypeHelperAttribute.EnumElementType.ListFunction)>
+        <DisplayTypeHelper(DisplayTypeHelperAttribute.EnumElementType.ListFunction)>
         Public Shared Function GetList() As List(Of DrillTypeInfo)
             ' Filled once on the first call. Display names come from resources in the culture
             ' current at that moment and do not follow later culture changes.
@@ -60,7 +60,7 @@ Namespace Talratra.Testplan.Common.TestStep
             Return mList
         End Function
 
-        <Talratra.DisplayTypeHelperAttribute(DisplayTypeHelperAttribute.EnumElementType.ConvertFunction)>
+        <DisplayTypeHelper(DisplayTypeHelperAttribute.EnumElementType.ConvertFunction)>
         Public Shared Function GetByType(HoleType As EnumDrillType) As DrillTypeInfo
             ' Returns Nothing if no entry matches, for example an enum value that has no line in
             ' GetList.

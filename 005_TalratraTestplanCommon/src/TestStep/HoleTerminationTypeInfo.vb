@@ -26,7 +26,7 @@ Public Class HoleTerminationTypeInfo
     Private _Id As Integer
 
     ' Id, [int]: Eindeutiges Kennzeichen für alle Datenbanken.
-    Public ReadOnly Property Id As Integer
+    Public ReadOnly Property Id As Integer Implements IEnumTypeInfo.Id
         Get
             Return _Id
         End Get
@@ -54,7 +54,7 @@ Public Class HoleTerminationTypeInfo
     Private _DisplayName As String
 
     ' Endanzeigetext.
-    Public ReadOnly Property DisplayName As String
+    Public ReadOnly Property DisplayName As String Implements IEnumTypeInfo.DisplayName
         Get
             Return _DisplayName
         End Get

@@ -28,7 +28,7 @@ Public Class SurfaceDirectionInfo
     Private _Id As Integer
 
     ' Id, [int]: Eindeutiges Kennzeichen für alle Datenbanken.
-    Public ReadOnly Property Id As Integer
+    Public ReadOnly Property Id As Integer Implements IEnumTypeInfo.Id
         Get
             Return _Id
         End Get
@@ -38,7 +38,7 @@ Public Class SurfaceDirectionInfo
 #End Region
 
     ' Endanzeigetext. 
-    Public ReadOnly Property DisplayName As String
+    Public ReadOnly Property DisplayName As String Implements IEnumTypeInfo.DisplayName
         Get
             Return _DisplayName
         End Get

@@ -13,8 +13,8 @@ Namespace Talratra.Testplan.Common.TestStep
         ''' returned. A change made by one caller is seen by all.
         ''' </summary>
         Private Shared mSurfaceTypeList As List(Of SurfaceTypeInfo)
-        Public ReadOnly Property Id As Integer
-        Public ReadOnly Property DisplayName As String
+        Public ReadOnly Property Id As Integer Implements IEnumTypeInfo.Id
+        Public ReadOnly Property DisplayName As String Implements IEnumTypeInfo.DisplayName
         Public ReadOnly Property SurfaceType As EnumSurfaceType
         Public ReadOnly Property Symbol As SymbolInfo
         Private Sub New(ByVal DisplayName As String, ByVal SurfaceType As EnumSurfaceType, ByVal Symbol As SymbolInfo)

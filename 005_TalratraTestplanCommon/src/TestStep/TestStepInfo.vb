@@ -49,11 +49,11 @@ Namespace Talratra.Testplan.Common.TestStep
         ''' Geräteprofil und Software. Wird ein Typ hinzugefügt, entfernt oder geändert, 
         ''' muss daher auch die TypeBehaviorFactory der Software im Testplan.Framework 
         ''' angepasst werden.</remarks>
-        Public ReadOnly Property Id As Integer
+        Public ReadOnly Property Id As Integer Implements IEnumTypeInfo.Id
 
         ''' <summary>Name des Typs, angezeigt im User-Interface.
         ''' Wird aus der Resource gelesen. (Localization)</summary>
-        Public ReadOnly Property DisplayName As String
+        Public ReadOnly Property DisplayName As String Implements IEnumTypeInfo.DisplayName
 
         Public ReadOnly Property TestStepType As EnumTestStepType
 

@@ -361,7 +361,7 @@ Partial Public Class JALNENORExportSettings
         End Sub
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-        Public Overloads Function AddMappingsRow(ByVal MappingId As Integer, ByVal ValueID As Integer, ByVal TypeID As String, ByVal TestStepType As Integer) As MappingsRow
+        Public Overloads Function AddMappingsRow(ByVal MappingId As Integer, ByVal ValueID As Guid, ByVal TypeID As String, ByVal TestStepType As Integer) As MappingsRow
             Dim rowMappingsRow As MappingsRow = CType(Me.NewRow,MappingsRow)
             Dim columnValuesArray() As Object = New Object() {MappingId, ValueID, TypeID, TestStepType}
             rowMappingsRow.ItemArray = columnValuesArray
@@ -398,7 +398,7 @@ Partial Public Class JALNENORExportSettings
         Private Sub InitClass()
             Me.columnMappingId = New Global.System.Data.DataColumn("MappingId", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnMappingId)
-            Me.columnValueID = New Global.System.Data.DataColumn("ValueID", GetType(Integer), Nothing, Global.System.Data.MappingType.Element)
+            Me.columnValueID = New Global.System.Data.DataColumn("ValueID", GetType(Guid), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnValueID)
             Me.columnTypeID = New Global.System.Data.DataColumn("TypeID", GetType(String), Nothing, Global.System.Data.MappingType.Element)
             MyBase.Columns.Add(Me.columnTypeID)
@@ -1174,9 +1174,9 @@ Partial Public Class JALNENORExportSettings
         End Property
         
         <Global.System.Diagnostics.DebuggerNonUserCodeAttribute()>  _
-        Public Property ValueID() As Integer
+        Public Property ValueID() As Guid
             Get
-                Return CType(Me(Me.tableMappings.ValueIDColumn),Integer)
+                Return CType(Me(Me.tableMappings.ValueIDColumn),Guid)
             End Get
             Set
                 Me(Me.tableMappings.ValueIDColumn) = value
