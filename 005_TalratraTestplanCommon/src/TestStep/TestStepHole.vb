@@ -292,7 +292,7 @@ Namespace Talratra.Testplan.Common.TestStep
         <ExportValueComplex("{20088EFB-05F4-4C3F-98DE-DFEF41D5D3B1}", "CountersunkHeadDepth", "ExportValue_Hole_CountersunkHeadDepth_ISO", "Deviation.ISODeviation", "{iso}")>
         <ExportValueComplex("{D4BD26C7-9C73-435C-AFFD-4A05C5B11BC0}", "CountersunkHeadDepth", "ExportValue_Hole_CountersunkHeadDepth_DeviationType", "Deviation.DeviationType", "{det}", GetType(DeviationTypeTranslator))>
         <ExportValueComplex("{E114517D-9752-4AB4-97C4-7907FC383669}", "CountersunkHeadDepth", "ExportValue_Hole_CountersunkHeadDepth_DeviationPrecision", "Deviation.Precision", "{dp}")>
-        <ExportValueComplex("{007FF309-0484-4E83-B62D-JALNENOR874CF7609}", "CountersunkHeadDepth", "ExportValue_Precision", "Precision", "{p}")>
+        <ExportValueComplex("{007FF309-0484-4E83-B62D-000874CF7609}", "CountersunkHeadDepth", "ExportValue_Precision", "Precision", "{p}")>
         <ExportValueComplex("{AEE5D790-ECBA-4E55-84DB-FF13D85E3336}", "CountersunkHeadDepth", "ExportValue_DimensionType", "ValueType", "{vt}", GetType(DimensionTypeTranslator))>
         <ExportValueComplex("{8A2DC9DA-C9FA-4EB1-81C3-69EC499841C3}", "CountersunkHeadDepth", "ExportValue_UnitSign", "Unit.Unit", "{us}")>
         <ExportValueComplex("{0556AF00-C6E9-48F0-B4EC-3D45780CF8A6}", "CountersunkHeadDepth", "ExportValue_UnitText", "Unit.Text", "{ut}")>
