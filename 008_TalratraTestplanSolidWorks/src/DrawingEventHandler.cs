@@ -23,6 +23,30 @@ namespace Talratra.Testplan.SolidWorks
             doc = (DrawingDoc)document;
         }
 
+        public override bool AttachEventHandlers()
+        {
+            doc.DestroyNotify += OnDestroy;
+            doc.NewSelectionNotify += OnNewSelection;
+            doc.UserSelectionPostNotify += OnSelectionPostNotify;
+            doc.DeleteSelectionPreNotify += OnDeleteSelectionPreNotify;
+            doc.LoadFromStorageNotify += OnLoadFromStorageNotify;
+            doc.SaveToStorageNotify += OnSaveToStorageNotify;
+            iSwApp.OnIdleNotify += OnIdleNotify;
+            return true;
+        }
+
+        public override bool DetachEventHandlers()
+        {
+            doc.DestroyNotify -= OnDestroy;
+            doc.NewSelectionNotify -= OnNewSelection;
+            doc.UserSelectionPostNotify -= OnSelectionPostNotify;
+            doc.DeleteSelectionPreNotify -= OnDeleteSelectionPreNotify;
+            doc.LoadFromStorageNotify -= OnLoadFromStorageNotify;
+            doc.SaveToStorageNotify -= OnSaveToStorageNotify;
+            iSwApp.OnIdleNotify -= OnIdleNotify;
+            return base.DetachEventHandlers();
+        }
+
         private int OnSelectionPostNotify()
         {
             return 0;
