@@ -443,7 +443,8 @@ Class LicenseHandler
 
     Friend Sub Close()
         mLicenseServer = Nothing
-        System.Runtime.Remoting.Channels.ChannelServices.UnregisterChannel(mChannel)
+        ' Local mode registers no channel.
+        If mChannel IsNot Nothing Then System.Runtime.Remoting.Channels.ChannelServices.UnregisterChannel(mChannel)
         mChannel = Nothing
     End Sub
 

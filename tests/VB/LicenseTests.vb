@@ -83,7 +83,7 @@ Public Class LicenseTests
     End Sub
 
     <Fact>
-    Public Sub LocalModeWithoutTheLocalComponentGivesTheLocalMessage()
+    Public Sub LocalModeWithoutTheLocalComponentGivesTheLocalMessageAndCloses()
         Dim lSettings As Settings = NetworkSettings(0)
         lSettings.LocalMode = True
         lSettings.LicenseFile = IO.Path.Combine(IO.Path.GetTempPath(), "none.lic")
@@ -93,6 +93,7 @@ Public Class LicenseTests
         Assert.True(lResult.Error)
         Assert.Equal("The local license component could not be loaded.", lResult.ErrorMessage)
         Assert.Equal(EnumLicenseState.NotLicensed, lManager.LicenseData.State)
+        lManager.Close()
     End Sub
 
     <Fact>
