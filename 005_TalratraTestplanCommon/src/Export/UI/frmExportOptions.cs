@@ -2,7 +2,6 @@ using DevExpress.XtraEditors;
 using DevExpress.XtraEditors.Controls;
 using Talratra.Testplan.Common.CommonTolerances.Settings;
 using Talratra.Testplan.Common.Export.Settings;
-using Talratra.Testplan.Common.Export.Settings.Testplans;
 using Talratra.Testplan.Common.Extensions;
 using Talratra.Testplan.Common.Forms.Settings;
 using Talratra.Testplan.Common.Properties;
@@ -146,8 +145,8 @@ namespace Talratra.Testplan.Common.Export.UI
 
             // The angle tolerance uses angle units. Chamfer and length below share the length unit
             // class, so defaultUnit and availableUnits are reassigned only once for both.
-            var defaultUnit = UnitHandler.Instance.GetDefaultUnitByClass(EnumUnitClass.Angle);
-            var availableUnits = UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Angle);
+            var defaultUnit = UnitHandler.Instance.GetDefaultUnitByClass(EnumUnitClass.Degree);
+            var availableUnits = UnitHandler.Instance.GetUnitsByClass(EnumUnitClass.Degree);
 
             if (_dialogSettings.DefaultToleranceAngle == null)
             {
