@@ -9,6 +9,7 @@ using Talratra.Testplan.Common.Calculations.Settings;
 using Talratra.Testplan.Common.CustomProperties;
 using Talratra.Testplan.Common.Export.Settings.JALNENOR;
 using Talratra.Testplan.Common.Forms.Settings;
+using SettingsHandler = Talratra.Testplan.Common.Forms.Settings.SettingsHandler;
 
 namespace Talratra.Testplan.Common.Export.UI
 {
@@ -191,8 +192,8 @@ namespace Talratra.Testplan.Common.Export.UI
                             compatibleTypes.Add(typeof(string));
                             compatibleTypes.Add(typeof(JALNENORPredefinedValue));
                             break;
-                        case EnumResultType.Prefix:
-                        case EnumResultType.Suffix:
+                        case EnumResultType.Integer:
+                        case EnumResultType.Float:
                             compatibleTypes.Add(typeof(string));
                             compatibleTypes.Add(typeof(int?));
                             compatibleTypes.Add(typeof(double?));
