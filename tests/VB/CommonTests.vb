@@ -64,7 +64,7 @@ Public Class CommonTests
     ''' <summary>
     ''' Dimension 1 (12.5 -0.05/+0.1 mm), chamfer 2 (1.5 mm x 45°), tapped hole 3 and clearance hole 4.
     ''' </summary>
-    Private Shared Function NewProject(settings As CommonSettings) As Project
+    Friend Shared Function NewProject(settings As CommonSettings) As Project
         Dim project As New Project
         Dim dimension As New TestStepDimension With {.Number = 1, .Name = "D1", .Page = 1}
         Value(EnumDimensionType.Diameter, 12.5, -0.05, 0.1).CopyTo(dimension.NominalValue)
