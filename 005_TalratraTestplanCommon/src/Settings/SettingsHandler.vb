@@ -224,7 +224,12 @@ Public Class SettingsHandler
         If Not Directory.Exists(p) Then
             Directory.CreateDirectory(p)
         End If
-        Directory.GetAccessControl(p)
+        ' Reading the folder's access list fails for a folder the user may not use. Folders have
+        ' access lists on Windows only; elsewhere the write below stands alone.
+        Try
+            Directory.GetAccessControl(p)
+        Catch ex As PlatformNotSupportedException
+        End Try
 
         Try
             SettingsStore.WriteXml(FullFileName)
