@@ -273,6 +273,31 @@ namespace Talratra.Tests
         }
 
         [Fact]
+        public void EditDialogSavesTheChangedTextOfAStep()
+        {
+            using (var setup = new CommonSetup())
+            {
+                Project project = NewProject();
+                TestStepBase step = project.TestSteps.OfType<TestStepDimension>().Single();
+                var symbol = new SymbolDefinition { Id = "S1", DisplayName = "Circle", SymbolType = Talratra.Testplan.Common.TestplanTypes.Settings.SymbolTypeInfo.GetByType(Talratra.Testplan.Common.TestplanTypes.Settings.EnumSymbolType.Circle) };
+                var dialog = new Talratra.Testplan.Common.TestStep.UI.frmEditTestStep(new Talratra.Testplan.Common.TestStep.UI.TestStepEditSettings(), new Talratra.Testplan.Common.Forms.Settings.SettingsHandler(setup.Folder));
+                dialog.DisplayData(step, step.Copy(), false, project, project.TestSteps, symbol, new List<SymbolDefinition> { symbol });
+                var timer = new System.Windows.Forms.Timer { Interval = 200 };
+                timer.Tick += (s, e) =>
+                {
+                    timer.Stop();
+                    dialog.Controls.Find("txtText", true).Single().Text = "Bore";
+                    ((System.Windows.Forms.Button)dialog.Controls.Find("btnSave", true).Single()).PerformClick();
+                };
+                timer.Start();
+
+                Assert.Equal(System.Windows.Forms.DialogResult.OK, dialog.ShowDialog());
+                Assert.Equal("Bore", step.Text);
+                Assert.Equal(25.0, ((TestStepDimension)step).NominalValue.Value);
+            }
+        }
+
+        [Fact]
         public void NumberValidatorReportsADuplicateStepNumber()
         {
             Project project = NewProject();
