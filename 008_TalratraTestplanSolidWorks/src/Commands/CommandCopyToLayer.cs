@@ -1,13 +1,10 @@
 using System;
 using System.Collections.Generic;
 using System.Windows.Forms;
-using Talratra.Testplan.Common.Exceptions;
 using Talratra.Testplan.Common.Project;
-using Talratra.Testplan.Common.SymbolDefinition;
 using Talratra.Testplan.Common.TestplanTypes;
 using Talratra.Testplan.Common.TestStep;
 using Talratra.Testplan.Common.TestStep.UI;
-using Talratra.Testplan.Common.UI;
 using Talratra.Testplan.SolidWorks.Data;
 using Talratra.Testplan.SolidWorks.UI;
 using SolidWorks.Interop.sldworks;

@@ -24,6 +24,38 @@ namespace Talratra.Testplan.SolidWorks.Commands
         }
 
         /// <summary>
+        /// Asks for the step type, waits for a point picked on the sheet and places a stamp there
+        /// whose test step belongs to no drawing element.
+        /// </summary>
+        public void Execute()
+        {
+            global::SolidWorks.Interop.sldworks.ModelDoc2 document = _swxApplication.ActiveDoc;
+            if (document == null || document.GetType() != (int)global::SolidWorks.Interop.swconst.swDocumentTypes_e.swDocDRAWING)
+            {
+                return;
+            }
+
+            var typeDialog = new UI.frmSelectTestStepType(_addinApplication.SettingsHandler.FormSettings);
+            if (typeDialog.ShowDialog() != System.Windows.Forms.DialogResult.OK)
+            {
+                return;
+            }
+
+            var mouse = document.ActiveView.GetMouse();
+            mouse.MouseSelectNotify += Mouse_MouseSelectNotify;
+            _waitForPoint = true;
+            while (_waitForPoint)
+            {
+                System.Windows.Forms.Application.DoEvents();
+            }
+            mouse.MouseSelectNotify -= Mouse_MouseSelectNotify;
+
+            var element = new Data.DrawingElement();
+            element.StampPosition = new Data.Point(_pointSelected);
+            _addinApplication.StampHandler.InsertStamp(element, false, typeDialog.SelectedTestStepType);
+        }
+
+        /// <summary>
         /// Stores the picked point in sheet coordinates and clears the wait flag; Z is always
         /// forced to 0 because stamps lie in the sheet plane.
         /// </summary>

@@ -54,6 +54,128 @@ namespace Talratra.Testplan.SolidWorks.Commands
 
         #endregion Constructors
 
+        #region Execute
+
+        /// <summary>
+        /// Asks for the table definition and tolerance class (kept in the settings), waits for a point
+        /// picked on the sheet and places the table of the test steps there.
+        /// </summary>
+        public void Execute()
+        {
+            ModelDoc2 document = _swxApplication.ActiveDoc;
+            if (document == null || document.GetType() != (int)swDocumentTypes_e.swDocDRAWING)
+            {
+                return;
+            }
+
+            var settings = _addinApplication.SettingsHandler;
+            var tableOptions = new Common.Tables.UI.frmTableOptions(settings.FormSettings);
+            tableOptions.Init(settings, settings.TableAddCommonTolerances, settings.TableToleranceClass, settings.TableTableDefinition, settings.TableSettingsHandler.TableDefinitionList);
+            if (tableOptions.ShowDialog() == System.Windows.Forms.DialogResult.Cancel)
+            {
+                return;
+            }
+
+            settings.TableAddCommonTolerances = tableOptions.AddCommonTolerances;
+            settings.TableToleranceClass = tableOptions.SelectedToleranceClass?.Name;
+            settings.TableTableDefinition = tableOptions.SelectedTableDefinition.TableID;
+
+            var mouse = document.ActiveView.GetMouse();
+            mouse.MouseSelectNotify += Mouse_MouseSelectNotify;
+            _waitForPoint = true;
+            while (_waitForPoint)
+            {
+                System.Windows.Forms.Application.DoEvents();
+            }
+            mouse.MouseSelectNotify -= Mouse_MouseSelectNotify;
+
+            CreateTable((DrawingDoc)document, tableOptions.SelectedTableDefinition, tableOptions.AddCommonTolerances ? tableOptions.SelectedToleranceClass : null);
+        }
+
+        /// <summary>
+        /// Every value of a column gets a table column of its own; the column name heads them. Each
+        /// test step fills one row with value line 1 and, where columns have one, a row with value
+        /// line 2. The additional rows of the definition go above (header rows) and below.
+        /// </summary>
+        private void CreateTable(DrawingDoc drawing, TableDefinitionInfo tableDefinition, Common.CommonTolerances.Settings.ClassDefinition toleranceClass)
+        {
+            _additionalRows.Clear();
+            _additionalRowsAlign.Clear();
+            _additionalRowsHeader.Clear();
+            if (_addinApplication.SettingsHandler.TableSettingsHandler.SupportAdditionalRows)
+            {
+                foreach (var row in tableDefinition.Rows.OrderBy(r => r.Rank))
+                {
+                    _additionalRows.Add(row.Values);
+                    _additionalRowsAlign.Add(row.Alignment);
+                    _additionalRowsHeader.Add(row.Header);
+                }
+            }
+
+            var project = _addinApplication.ProjectHandler.GetProject();
+            var columnCount = GetValueLineColumns(tableDefinition.Columns, 1);
+            var lines = new List<List<string[]>>
+            {
+                project.GetTestStepData(GetMappingDefinitionsFromValueLine(1, tableDefinition, true), columnCount, toleranceClass, false)
+            };
+            if (_addinApplication.SettingsHandler.TableSettingsHandler.SupportValueLine2 && tableDefinition.Columns.Any(c => !string.IsNullOrEmpty(c.ValueLine2)))
+            {
+                lines.Add(project.GetTestStepData(GetMappingDefinitionsFromValueLine(2, tableDefinition, true), GetValueLineColumns(tableDefinition.Columns, 2), toleranceClass, false));
+            }
+
+            var rowCount = _additionalRows.Count + 1 + lines[0].Count * lines.Count;
+            var table = drawing.InsertTableAnnotation2(false, _pointSelected[0], _pointSelected[1], 1, "", rowCount, columnCount);
+            table.Title = tableDefinition.Title;
+            table.TitleVisible = !string.IsNullOrEmpty(tableDefinition.Title);
+
+            var currentRow = InsertAdditionalRows(true, table, 0);
+
+            // Column names, each over the table columns of its values
+            var position = 0;
+            foreach (var column in tableDefinition.Columns)
+            {
+                var width = column.ValueLine1.Count(v => v == ';') + 1;
+                table[currentRow, position] = column.Name;
+                if (width > 1)
+                {
+                    table.MergeCells(currentRow, position, currentRow, position + width - 1);
+                }
+                for (var i = position; i < position + width; i++)
+                {
+                    table.SetColumnWidth(i, column.Width / 1000 / width, 0);
+                }
+                position += width;
+            }
+            currentRow++;
+
+            for (var step = 0; step < lines[0].Count; step++)
+            {
+                foreach (var line in lines)
+                {
+                    position = 0;
+                    foreach (var column in tableDefinition.Columns)
+                    {
+                        var width = column.ValueLine1.Count(v => v == ';') + 1;
+                        for (var i = position; i < position + width; i++)
+                        {
+                            if (i < line[step].Length)
+                            {
+                                table[currentRow, i] = line[step][i].Trim();
+                            }
+                            table.set_CellTextHorizontalJustification(currentRow, i, GetTextAlignment(column.Alignment));
+                        }
+                        position += width;
+                    }
+                    currentRow++;
+                }
+            }
+
+            InsertAdditionalRows(false, table, currentRow);
+            ((ModelDoc2)drawing).GraphicsRedraw2();
+        }
+
+        #endregion Execute
+
         #region Mapping
 
         /// <summary>

@@ -107,7 +107,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
             object symbol = document.Extension.GetObjectByPersistReference3(Convert.FromBase64String(testStep.GetElementId()), out status);
                        
             // Create entity drawing object from selection
-            DrawingElement element = DrawingElement.FromSwxObject(document, symbol, _swxApplication.GetMathUtility());
+            DrawingElement element = DrawingElement.FromSwxObject(symbol, document, _swxApplication.GetMathUtility());
 
             // If the referenced element can't be resolved, the dialog compares against a plain
             // copy of the step instead.

@@ -1,4 +1,3 @@
-using Talratra.Testplan.Common.Commands;
 using Talratra.Testplan.SolidWorks.Data;
 using Talratra.Testplan.SolidWorks.Properties;
 using SolidWorks.Interop.sldworks;

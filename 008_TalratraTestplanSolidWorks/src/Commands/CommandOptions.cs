@@ -162,7 +162,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
 
             valid = PasswordHash.ValidatePassword(OldPassword, _addinApplication.SettingsHandler.OptionsPassword);
             if (valid) {
-                _addinApplication.SettingsHandler.OptionsPassword = PasswordHash.CreateHash(NewPassword);
+                _addinApplication.SettingsHandler.OptionsPassword = (string)PasswordHash.CreateHash(NewPassword);
             }
             Valid = valid;
         }

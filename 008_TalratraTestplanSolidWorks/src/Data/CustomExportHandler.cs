@@ -129,12 +129,12 @@ namespace Talratra.Testplan.SolidWorks.Data
 
             // The built-in entries use negative ranks and ids -1, -2 and -3, so they never collide
             // with project parameters numbered from 1.
-            var sourceFileDefinition = new ParameterDefinition("SOURCEFILE") { DisplayName = "SOURCEFILE", ParameterType = EnumParameterType.String, Rank = -1, SourceType = SourceTypeInfo.GetByKey(-1) };
+            var sourceFileDefinition = new ParameterDefinition("SOURCEFILE") { DisplayName = "SOURCEFILE", ParameterType = EnumParameterType.Text, Rank = -1, SourceType = SourceTypeInfo.GetByKey(-1) };
             var sourceFileParameter = new ProjectParameter(sourceFileDefinition) { Value = System.IO.Path.GetFileName(activeDoc.GetPathName()) };
             var md = new MetaDataInfo(-1, sourceFileParameter.Definition.DisplayName, sourceFileParameter.Value.ToString(), sourceFileParameter.Definition);
             metaDataInfos.Add(md);
 
-            var sourcePathDefinition = new ParameterDefinition("SOURCEPATH") { DisplayName = "SOURCEPATH", ParameterType = EnumParameterType.String, Rank = -2, SourceType = SourceTypeInfo.GetByKey(-1) };
+            var sourcePathDefinition = new ParameterDefinition("SOURCEPATH") { DisplayName = "SOURCEPATH", ParameterType = EnumParameterType.Text, Rank = -2, SourceType = SourceTypeInfo.GetByKey(-1) };
             var sourcePathParameter = new ProjectParameter(sourcePathDefinition) { Value = System.IO.Path.GetDirectoryName(activeDoc.GetPathName()) };
             md = new MetaDataInfo(-2, sourcePathParameter.Definition.DisplayName, sourcePathParameter.Value.ToString(), sourcePathParameter.Definition);
             metaDataInfos.Add(md);
@@ -146,7 +146,7 @@ namespace Talratra.Testplan.SolidWorks.Data
             {
                 tolerancePage = exportOptions.ToleranceClass.Name;
             }
-            var toleranceDefinition = new ParameterDefinition("COMMONTOLERANCE") { DisplayName = "COMMONTOLERANCE", ParameterType = EnumParameterType.String, Rank = -3, SourceType = SourceTypeInfo.GetByKey(-1) };
+            var toleranceDefinition = new ParameterDefinition("COMMONTOLERANCE") { DisplayName = "COMMONTOLERANCE", ParameterType = EnumParameterType.Text, Rank = -3, SourceType = SourceTypeInfo.GetByKey(-1) };
             var toleranceParameter = new ProjectParameter(toleranceDefinition) { Value = tolerancePage };
             md = new MetaDataInfo(-3, toleranceParameter.Definition.DisplayName, toleranceParameter.Value.ToString(), toleranceParameter.Definition);
             metaDataInfos.Add(md);

@@ -14,8 +14,8 @@ using Talratra.Testplan.Common.TestplanTypes;
 using Talratra.Testplan.Common.TestplanTypes.Settings;
 using Talratra.Testplan.Common.TestStep;
 using Talratra.Testplan.SolidWorks.FileProperties.Settings;
-using Talratra.Testplan.SolidWorks.ToolbarEvents;
 using Talratra.Units;
+using EnumSymbolType = Talratra.Testplan.Common.Symbols.EnumSymbolType;
 using SolidWorks.Interop.sldworks;
 using SolidWorks.Interop.swconst;
 
@@ -447,13 +447,13 @@ namespace Talratra.Testplan.SolidWorks.Data
                     
                     switch(testStepType)
                     {
-                        case EnumTestStepType.FreeText:
+                        case EnumTestStepType.Text:
                             
                             testStep = new TestStepText();
 
                             break;
 
-                        case EnumTestStepType.FreeValue:
+                        case EnumTestStepType.Value:
 
                             testStep = new TestStepValue();
 
@@ -483,13 +483,13 @@ namespace Talratra.Testplan.SolidWorks.Data
 
                             break;
 
-                        case EnumTestStepType.SurfaceSymbol:
+                        case EnumTestStepType.Surface:
 
                             testStep = CreateSurfaceSymbolTestStep(drawingElement);
 
                             break;
 
-                        case EnumTestStepType.SimpleHole:
+                        case EnumTestStepType.HoleSimple:
 
                             testStep = new TestStepHoleSimple();
 
@@ -705,67 +705,67 @@ namespace Talratra.Testplan.SolidWorks.Data
 
             if (symbolString.EndsWith("ANGULAR"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.AngularityTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Angularity).Placeholder;
             }
             else if (symbolString.EndsWith("BETW"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.SymmetryTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Symmetry).Placeholder;
             }
             else if (symbolString.EndsWith("CIRC"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.RoundnessTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Roundness).Placeholder;
             }
             else if (symbolString.EndsWith("CONC"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.ConcentricityTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Concentricity).Placeholder;
             }
             else if (symbolString.EndsWith("CYL"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.CylindrictyTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Cylendricity).Placeholder;
             }
             else if (symbolString.EndsWith("FLAT"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.FlatnessTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Flatness).Placeholder;
             }
             else if (symbolString.EndsWith("LPROF"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.ProfileTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.ProfileOfALine).Placeholder;
             }
             else if (symbolString.EndsWith("PARA"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.ParallelismTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Parallelism).Placeholder;
             }
             else if (symbolString.EndsWith("PERP"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.PerpendicularityTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Perpendiularity).Placeholder;
             }
             else if (symbolString.EndsWith("POSI"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.PositionTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Position).Placeholder;
             }
             else if (symbolString.EndsWith("SPROF"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.ProfileTolerance2).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.ProfileOfASurface).Placeholder;
             }
             else if (symbolString.EndsWith("SRUN"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.CircularRunoutTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Runout).Placeholder;
             }
             else if (symbolString.EndsWith("SORUN"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.CircularRunoutTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Runout).Placeholder;
             }
             else if (symbolString.EndsWith("STRAIGHT"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.StraightnessTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.Straightness).Placeholder;
             }
             else if (symbolString.EndsWith("TRUN"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.TotalRunoutTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.TotalRunOut).Placeholder;
             }
             else if (symbolString.EndsWith("TORUN"))
             {
-                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.TotalRunoutTolerance).Placeholder;
+                testStep.Symbol = SymbolInfo.GetByType(EnumSymbolType.TotalRunOut).Placeholder;
             }
 
             List<string> frameValues = new List<string>();
@@ -801,19 +801,19 @@ namespace Talratra.Testplan.SolidWorks.Data
             switch ((swSFLaySym_e)note.GetDirectionOfLay())
             {
                 case swSFLaySym_e.swSFNone:
-                    testStep.Direction = EnumSurfaceDirection.None;
+                    testStep.Direction = EnumSurfaceDirection.Undefined;
                     break;
 
                 case swSFLaySym_e.swSFCircular:
-                    testStep.Direction = EnumSurfaceDirection.Circular;
+                    testStep.Direction = EnumSurfaceDirection.Centric;
                     break;
 
                 case swSFLaySym_e.swSFCross:
-                    testStep.Direction = EnumSurfaceDirection.Cross;
+                    testStep.Direction = EnumSurfaceDirection.Crossed;
                     break;
 
                 case swSFLaySym_e.swSFMultiDir:
-                    testStep.Direction = EnumSurfaceDirection.MultiDir;
+                    testStep.Direction = EnumSurfaceDirection.MultipleDirection;
                     break;
 
                 case swSFLaySym_e.swSFParallel:
@@ -821,7 +821,7 @@ namespace Talratra.Testplan.SolidWorks.Data
                     break;
 
                 case swSFLaySym_e.swSFPerp:
-                    testStep.Direction = EnumSurfaceDirection.Perp;
+                    testStep.Direction = EnumSurfaceDirection.Rectangular;
                     break;
 
                 case swSFLaySym_e.swSFRadial:
@@ -829,7 +829,7 @@ namespace Talratra.Testplan.SolidWorks.Data
                     break;
 
                 case swSFLaySym_e.swSFParticulate:
-                    testStep.Direction = EnumSurfaceDirection.Particulate;
+                    testStep.Direction = EnumSurfaceDirection.Undirected;
                     break;
             }
 
@@ -848,21 +848,21 @@ namespace Talratra.Testplan.SolidWorks.Data
                 case swSFSymType_e.swSFJIS_Surface_Texture_4:
                 case swSFSymType_e.swSFJIS_Basic:
 
-                    testStep.SurfaceType = EnumSurfaceType.To_Be_Machined;
+                    testStep.SurfaceType = EnumSurfaceType.Default;
 
                     break;
 
                 case swSFSymType_e.swSFMachining_Req:
                 case swSFSymType_e.swSFJIS_Machining_Req:
 
-                    testStep.SurfaceType = EnumSurfaceType.Must_Be_Machined;
+                    testStep.SurfaceType = EnumSurfaceType.MachiningRequired;
 
                     break;
 
                 case swSFSymType_e.swSFDont_Machine:
                 case swSFSymType_e.swSFJIS_No_Machining:
 
-                    testStep.SurfaceType = EnumSurfaceType.Not_To_Be_Machined;
+                    testStep.SurfaceType = EnumSurfaceType.MaterialRemovalProhibited;
 
                     break;
             }
@@ -901,18 +901,18 @@ namespace Talratra.Testplan.SolidWorks.Data
             switch ((swDimensionType_e)displayDimension.Type2)
             {
                 case swDimensionType_e.swAngularDimension:
-                    testStep.DimensionClass = Common.CommonTolerances.EnumDimensionClass.AngularSize;
+                    testStep.DimensionClass = Common.CommonTolerances.EnumDimensionClass.Angle;
                     break;
 
                 default:
-                    testStep.DimensionClass = Common.CommonTolerances.EnumDimensionClass.LinearSize;
+                    testStep.DimensionClass = Common.CommonTolerances.EnumDimensionClass.Length;
                     break;
             }
 
             switch ((swDimensionType_e)displayDimension.Type2)
             {
                 case swDimensionType_e.swAngularDimension:
-                    testStep.NominalValue.ValueType = EnumDimensionType.Angular;
+                    testStep.NominalValue.ValueType = EnumDimensionType.Angle;
                     break;
 
                 case swDimensionType_e.swDiameterDimension:
@@ -924,7 +924,7 @@ namespace Talratra.Testplan.SolidWorks.Data
                     break;
 
                 default:
-                    testStep.NominalValue.ValueType = EnumDimensionType.Linear;
+                    testStep.NominalValue.ValueType = EnumDimensionType.Length;
                     break;
             }
 
@@ -1055,7 +1055,7 @@ namespace Talratra.Testplan.SolidWorks.Data
             switch ((swTolType_e)dimension.Tolerance.Type)
             {
                 case swTolType_e.swTolBASIC:
-                    deviation.DeviationType = EnumDeviationType.Symmetrical;
+                    deviation.DeviationType = EnumDeviationType.Value;
 
 
                     // A BASIC dimension has no deviation, so any values read earlier are cleared.
@@ -1064,7 +1064,7 @@ namespace Talratra.Testplan.SolidWorks.Data
                     break;
 
                 case swTolType_e.swTolSYMMETRIC:
-                    deviation.DeviationType = EnumDeviationType.Symmetrical;
+                    deviation.DeviationType = EnumDeviationType.Value;
 
                     // A symmetric tolerance is read through its max value only, so the lower
                     // deviation mirrors it: an upper value of 0.1 gives a lower value of -0.1.
@@ -1075,15 +1075,15 @@ namespace Talratra.Testplan.SolidWorks.Data
                 case swTolType_e.swTolLIMIT:
                 case swTolType_e.swTolBLOCK:
                 case swTolType_e.swTolGeneral:
-                    deviation.DeviationType = EnumDeviationType.Symmetrical;
+                    deviation.DeviationType = EnumDeviationType.Value;
                     break;
 
                 case swTolType_e.swTolMIN:
-                    deviation.DeviationType = EnumDeviationType.MinOnly;
+                    deviation.DeviationType = EnumDeviationType.MIN;
                     break;
 
                 case swTolType_e.swTolMAX:
-                    deviation.DeviationType = EnumDeviationType.MaxOnly;
+                    deviation.DeviationType = EnumDeviationType.MAX;
                     break;
 
                 case swTolType_e.swTolMETRIC:

@@ -364,9 +364,9 @@ namespace Talratra.Testplan.SolidWorks.Data
                     case Common.TestplanTypes.Settings.EnumSymbolType.Triangle: segs = CreatePolygon(3, symbolDefinition.Radius / 1000, swSketchManager, swsele, model); break;
                     case Common.TestplanTypes.Settings.EnumSymbolType.Square: segs = CreatePolygon(4, symbolDefinition.Radius / 1000, swSketchManager, swsele, model); break;
                     case Common.TestplanTypes.Settings.EnumSymbolType.Pentagon: segs = CreatePolygon(5, symbolDefinition.Radius / 1000, swSketchManager, swsele, model); break;
-                    case Common.TestplanTypes.Settings.EnumSymbolType.Hexagon: segs = CreatePolygon(6, symbolDefinition.Radius / 1000, swSketchManager, swsele, model); break;
-                    case Common.TestplanTypes.Settings.EnumSymbolType.Octogon: segs = CreatePolygon(7, symbolDefinition.Radius / 1000, swSketchManager, swsele, model); break;
-                    case Common.TestplanTypes.Settings.EnumSymbolType.Hendecagon: segs = CreatePolygon(8, symbolDefinition.Radius / 1000, swSketchManager, swsele, model); break;
+                    case Common.TestplanTypes.Settings.EnumSymbolType.Hexgon: segs = CreatePolygon(6, symbolDefinition.Radius / 1000, swSketchManager, swsele, model); break;
+                    case Common.TestplanTypes.Settings.EnumSymbolType.Heptagon: segs = CreatePolygon(7, symbolDefinition.Radius / 1000, swSketchManager, swsele, model); break;
+                    case Common.TestplanTypes.Settings.EnumSymbolType.Octagon: segs = CreatePolygon(8, symbolDefinition.Radius / 1000, swSketchManager, swsele, model); break;
                     default:
                         segs = CreateCircle(symbolDefinition, rAngle, swSketchManager);
                         break;

@@ -228,11 +228,11 @@ namespace Talratra.Testplan.SolidWorks.Settings
         {
             get
             {
-                return CommonSettings.GetCommonBoolValue("MultiSelectAutonumber", false);
+                return CommonSettings.GetCommonBoolValue("SymbolsForActiveSheetOnly", false);
             }
             set
             {
-                CommonSettings.SetCommonBoolValue("MultiSelectAutonumber", value);
+                CommonSettings.SetCommonBoolValue("SymbolsForActiveSheetOnly", value);
             }
         }
 
@@ -317,15 +317,15 @@ namespace Talratra.Testplan.SolidWorks.Settings
 
             switch (_nativeLicenseSettings.Mode)
             {
-                case EnumLicenseMode.NETWORK:
+                case EnumLicenseMode.Network:
                     _licenseSettings.LicenseMode = "NETWORK";
                     break;
-                case EnumLicenseMode.REMOTE:
+                case EnumLicenseMode.Cloud:
                     // REMOTE is stored as "CLOUD", the same text that InitLicenseSettings maps
                     // back to REMOTE.
                     _licenseSettings.LicenseMode = "CLOUD";
                     break;
-                case EnumLicenseMode.LOCAL:
+                case EnumLicenseMode.Local:
                 // Any mode without a case of its own is stored as LOCAL.
                 default:
                     _licenseSettings.LicenseMode = "LOCAL";
@@ -395,14 +395,14 @@ namespace Talratra.Testplan.SolidWorks.Settings
             _nativeLicenseSettings.LocalHash = "<LICENSE_LOCAL_HASH>";
             // LOCAL is the fallback. Only the exact, case-sensitive texts "NETWORK" and "CLOUD"
             // select another mode.
-            _nativeLicenseSettings.Mode = EnumLicenseMode.LOCAL;
+            _nativeLicenseSettings.Mode = EnumLicenseMode.Local;
             if (string.Equals(_licenseSettings.LicenseMode, "NETWORK"))
             {
-                _nativeLicenseSettings.Mode = EnumLicenseMode.NETWORK;
+                _nativeLicenseSettings.Mode = EnumLicenseMode.Network;
             }
             if (string.Equals(_licenseSettings.LicenseMode, "CLOUD"))
             {
-                _nativeLicenseSettings.Mode = EnumLicenseMode.REMOTE;
+                _nativeLicenseSettings.Mode = EnumLicenseMode.Cloud;
             }
 
             _nativeLicenseSettings.ServerName = _licenseSettings.ServerName;
@@ -421,9 +421,9 @@ namespace Talratra.Testplan.SolidWorks.Settings
             // once for each time this method runs.
             _nativeLicenseSettings.AvailableModes.AddRange(new List<EnumLicenseMode>()
             {
-                EnumLicenseMode.LOCAL,
-                EnumLicenseMode.NETWORK,
-                EnumLicenseMode.REMOTE
+                EnumLicenseMode.Local,
+                EnumLicenseMode.Network,
+                EnumLicenseMode.Cloud
             });
             _nativeLicenseSettings.WebServiceUrl = "https://license.vendor.example/";
             _nativeLicenseSettings.CustomerNumber = _licenseSettings.CustomerNumber;

@@ -69,7 +69,7 @@ namespace Talratra.Testplan.SolidWorks.UI
 
             switch (_addInApplication.SettingsHandler.NativeLicenseSettings.Mode)
             {
-                case EnumLicenseMode.Hardlock:
+                case EnumLicenseMode.Local:
                     {
                         this.txtComputerId.Text = _addInApplication.LicenseManager.LicenseData.ComputerId;
                         this.txtComputerName.Text = Environment.MachineName;

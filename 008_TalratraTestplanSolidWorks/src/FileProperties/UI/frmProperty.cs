@@ -22,7 +22,7 @@ namespace Talratra.Testplan.SolidWorks.FileProperties.UI
         /// Constructor
         /// </summary>
         /// <param name="formSettings"></param>
-        public frmProperty(SettingsHandler formSettings)
+        public frmProperty(Talratra.Settings.Forms.SettingsHandler formSettings)
         {
             _formSettingsHandler = formSettings;
             WINDOWNAME = "FormFileProperty";
