@@ -24,7 +24,7 @@ namespace SolidWorksHost
         private readonly SldWorks _application = new SldWorks();
         private readonly ISwAddin _addin;
         private readonly DrawingDoc _document;
-        private readonly ToolStrip _commandTab = new ToolStrip { Dock = DockStyle.Top };
+        private readonly ToolStrip _commandTab = new ToolStrip { Dock = DockStyle.Top, LayoutStyle = ToolStripLayoutStyle.Flow };
         private readonly ToolStripComboBox _sheets = new ToolStripComboBox { DropDownStyle = ComboBoxStyle.DropDownList };
         private readonly ListBox _annotations = new ListBox { Dock = DockStyle.Left, Width = 320, SelectionMode = SelectionMode.MultiExtended };
         private readonly SheetPanel _sheet = new SheetPanel { Dock = DockStyle.Fill };
@@ -118,10 +118,13 @@ namespace SolidWorksHost
             ShowDrawing();
         }
 
-        /// <summary>On idle the host asks the enable functions and raises the application's idle notification.</summary>
+        /// <summary>
+        /// On idle the host asks the enable functions and raises the application's idle notification;
+        /// not while a dialog of the add-in is open.
+        /// </summary>
         private void Application_Idle(object sender, EventArgs e)
         {
-            if (ActiveForm != this) return;
+            if (Application.OpenForms.Count > 1) return;
             var manager = _application.GetCommandManager(Cookie);
             foreach (var (button, enable) in _buttons) button.Enabled = manager.Call(enable) != 0;
             _application.RaiseIdle();
