@@ -12,7 +12,7 @@ Public Class DrawingElement
     ''' is -2, and SetNumber replaces it, so later reads return the cached value.
     ''' </summary>
     Dim mNumber As Integer = -2
-    Dim mDefaultDimensionClass As EnumDimensionClass = EnumDimensionClass.NonDimension
+    Dim mDefaultDimensionClass As EnumDimensionClass = EnumDimensionClass.Undefined
 
     Public Sub New(ByVal InventorObject As Object)
         mInventorObject = InventorObject
@@ -81,12 +81,12 @@ Public Class DrawingElement
                 ' NonDimension.
                 Select Case CType(mInventorObject, Inventor.DrawingDimension).Type
                     Case Inventor.ObjectTypeEnum.kAngularGeneralDimensionObject
-                        mDefaultDimensionClass = EnumDimensionClass.AngularGeneral
+                        mDefaultDimensionClass = EnumDimensionClass.Angle
                     Case Else
-                        mDefaultDimensionClass = EnumDimensionClass.LinearGeneral
+                        mDefaultDimensionClass = EnumDimensionClass.Length
                 End Select
             Case Else
-                mDefaultDimensionClass = EnumDimensionClass.NonDimension
+                mDefaultDimensionClass = EnumDimensionClass.Undefined
         End Select
     End Sub
     Private Sub InitPosition()

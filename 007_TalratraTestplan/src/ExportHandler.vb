@@ -169,7 +169,7 @@ Public Class ExportHandler
 
     Dim tmpDefinition = New ParameterDefinition("SOURCEFILE")
     tmpDefinition.DisplayName = "SOURCEFILE"
-    tmpDefinition.ParameterType = EnumParameterType.String
+    tmpDefinition.ParameterType = EnumParameterType.Text
     tmpDefinition.Rank = -1
     tmpDefinition.SourceType = SourceType.GetByKey(-1)
     Dim tmpTestplanParameter = New ProjectParameter(tmpDefinition)
@@ -179,7 +179,7 @@ Public Class ExportHandler
 
     tmpDefinition = New ParameterDefinition("SOURCEPATH")
     tmpDefinition.DisplayName = "SOURCEPATH"
-    tmpDefinition.ParameterType = EnumParameterType.String
+    tmpDefinition.ParameterType = EnumParameterType.Text
     tmpDefinition.Rank = -2
     tmpDefinition.SourceType = SourceType.GetByKey(-1)
     tmpTestplanParameter = New ProjectParameter(tmpDefinition)
@@ -189,7 +189,7 @@ Public Class ExportHandler
 
     tmpDefinition = New ParameterDefinition("COMMONTOLERANCE")
     tmpDefinition.DisplayName = "COMMONTOLERANCE"
-    tmpDefinition.ParameterType = EnumParameterType.String
+    tmpDefinition.ParameterType = EnumParameterType.Text
     tmpDefinition.Rank = -3
     tmpDefinition.SourceType = SourceType.GetByKey(-1)
     Dim tmpTestplanCommonToleranceParameter = New ProjectParameter(tmpDefinition)

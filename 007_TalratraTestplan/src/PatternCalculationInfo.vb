@@ -18,10 +18,10 @@ Public Class PatternCalculationInfo
         ' With a display helper on the target, FixedValue is returned as it is, with precision 0
         ' and no tolerance. All patterns are ignored.
         If TargetValue IsNot Nothing AndAlso TargetValue.DisplayTypeHelper IsNot Nothing Then
-            Return New ParseResultValue(Name, TargetValue, CStr(FixedValue), 0, Common.CommonTolerances.EnumDimensionClass.DimensionClass_Other)
+            Return New ParseResultValue(Name, TargetValue, CStr(FixedValue), 0, Common.CommonTolerances.EnumDimensionClass.Undefined)
         End If
 
-        Dim Result As New ParseResultValue(Name, TargetValue, EvaluateStringPattern(ValuePattern, Values), EvaluateIntegerPattern(PrecisionPattern, Values), Common.CommonTolerances.EnumDimensionClass.DimensionClass_Other)
+        Dim Result As New ParseResultValue(Name, TargetValue, EvaluateStringPattern(ValuePattern, Values), EvaluateIntegerPattern(PrecisionPattern, Values), Common.CommonTolerances.EnumDimensionClass.Undefined)
         ' A tolerance is attached only when at least one tolerance pattern is set. Under VB string
         ' comparison, Nothing counts as empty here.
         If ISOPattern <> "" Or LowerTolerancePattern <> "" Or UpperTolerancePattern <> "" Then

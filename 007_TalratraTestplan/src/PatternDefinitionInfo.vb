@@ -189,7 +189,7 @@ Public Class PatternDefinitionInfo
             Dim Value As Double = CDbl(NominalValue.Value)
             ' Converts only length dimensions whose style is not millimetres. HasValueTranslated
             ' makes the resulting deviations convert back to the style's units.
-            If NominalValue.DimensionClass = EnumDimensionClass.DimensionClass_Length AndAlso NominalValue.DimensionStyle IsNot Nothing AndAlso NominalValue.DimensionStyle.LinearUnits <> Inventor.UnitsTypeEnum.kMillimeterLengthUnits Then
+            If NominalValue.DimensionClass = EnumDimensionClass.Length AndAlso NominalValue.DimensionStyle IsNot Nothing AndAlso NominalValue.DimensionStyle.LinearUnits <> Inventor.UnitsTypeEnum.kMillimeterLengthUnits Then
                 Value = Application.UnitsOfMeasure.ConvertUnits(Value, NominalValue.DimensionStyle.LinearUnits, Inventor.UnitsTypeEnum.kMillimeterLengthUnits)
                 HasValueTranslated = True
             End If

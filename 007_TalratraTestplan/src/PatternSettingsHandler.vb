@@ -116,8 +116,8 @@ Public Class PatternSettingsHandler
                 lElementInfo.Name = lElementRow.Name
                 lElementInfo.Exported = lElementRow.Exported
                 lElementInfo.Quantity = lElementRow.Quantity
-                ' Class3 is the default whenever the DimensionClass column is null.
-                lElementInfo.DimensionClass = CommonTolerances.EnumDimensionClass.Class3
+                ' Length is the default whenever the DimensionClass column is null.
+                lElementInfo.DimensionClass = CommonTolerances.EnumDimensionClass.Length
                 If lElementRow.IsToleranceNull = False Then
                     lElementInfo.Tolerance = lElementRow.Tolerance
                 End If

@@ -390,7 +390,7 @@ Public Class ProjectHandler
                 testStep = CreateChamferTestStep(DrawingElement)
 
             Case EnumObjectType.HoleThreadNote
-                If TestStepType = EnumTestStepType.Automatic Then
+                If TestStepType = EnumTestStepType.Undefined Then
                     If mSettingsHandler.HolePatternMode = EnumPatternMode.Expert Then
                         testStep = CreateHoleThreadTestStep(DrawingElement)
                     Else
@@ -415,13 +415,13 @@ Public Class ProjectHandler
                         testStep = CreateChamferTestStep(DrawingElement)
                     Case EnumTestStepType.Dimension
                         testStep = CreateDimensionTestStep(DrawingElement)
-                    Case EnumTestStepType.Tolerance
+                    Case EnumTestStepType.GeometricTolerance
                         testStep = CreateGeometricToleranceTestStep(DrawingElement)
                     Case EnumTestStepType.Hole
                         testStep = CreateHoleThreadTestStep(DrawingElement)
                     Case EnumTestStepType.Surface
                         testStep = CreateSurfaceTestStep(DrawingElement)
-                    Case EnumTestStepType.SimpleHole
+                    Case EnumTestStepType.HoleSimple
                         testStep = CreateHoleThreadTestStepSimple(DrawingElement)
                 End Select
 
@@ -691,7 +691,7 @@ Public Class ProjectHandler
 
                     ' Only linear, diameter and radius values take their unit from the dimension
                     ' style.
-                    If lNominalValue.ValueType = EnumDimensionType.Linear OrElse
+                    If lNominalValue.ValueType = EnumDimensionType.Length OrElse
                         lNominalValue.ValueType = EnumDimensionType.Diameter OrElse
                         lNominalValue.ValueType = EnumDimensionType.Radius Then
                         Dim lUnitText As String = mInventorApplication.UnitsOfMeasure.GetLocaleCorrectedExpression("1", DimensionStyle.LinearUnits)
@@ -759,7 +759,7 @@ Public Class ProjectHandler
                 CurrentDeviation.DeviationType = EnumDeviationType.ISO
                 CurrentDeviation.ISODeviation = Value.Tolerance.ISO
             Else
-                CurrentDeviation.DeviationType = EnumDeviationType.Deviation
+                CurrentDeviation.DeviationType = EnumDeviationType.Value
                 CurrentDeviation.LowerDeviation = Value.Tolerance.LowerTolerance
                 CurrentDeviation.UpperDeviation = Value.Tolerance.UpperTolerance
             End If
@@ -881,14 +881,14 @@ Public Class ProjectHandler
 
         Select Case modHelperFunctions.GetValueFromFormattedNote(valueText, "ToleranceType")
             Case "kSymmetricTolerance"
-                testStep.Distance.Deviation.DeviationType = EnumDeviationType.Deviation
+                testStep.Distance.Deviation.DeviationType = EnumDeviationType.Value
                 ' Tolerance limits from the formatted note are scaled by 10. A symmetric tolerance
                 ' stores lower as the negated upper, e.g. 0.01 becomes ±0.1.
                 testStep.Distance.Deviation.UpperDeviation = modHelperFunctions.ConvertToDouble(modHelperFunctions.GetValueFromFormattedNote(valueText, "UpperTolerance")) * 10
                 testStep.Distance.Deviation.LowerDeviation = -testStep.Distance.Deviation.UpperDeviation
                 testStep.Distance.Deviation.Precision = modHelperFunctions.ConvertToDouble(modHelperFunctions.GetValueFromFormattedNote(valueText, "TolerancePrecision"))
             Case "kDeviationTolerance", "kLimitsStackedTolerance"
-                testStep.Distance.Deviation.DeviationType = EnumDeviationType.Deviation
+                testStep.Distance.Deviation.DeviationType = EnumDeviationType.Value
                 testStep.Distance.Deviation.UpperDeviation = modHelperFunctions.ConvertToDouble(modHelperFunctions.GetValueFromFormattedNote(valueText, "UpperTolerance")) * 10
                 testStep.Distance.Deviation.LowerDeviation = modHelperFunctions.ConvertToDouble(modHelperFunctions.GetValueFromFormattedNote(valueText, "LowerTolerance")) * 10
                 testStep.Distance.Deviation.Precision = modHelperFunctions.ConvertToDouble(modHelperFunctions.GetValueFromFormattedNote(valueText, "TolerancePrecision"))
@@ -898,7 +898,7 @@ Public Class ProjectHandler
 
         ' A Deviation with both limits 0 is replaced by a fresh Deviation at precision 2 instead
         ' of keeping 0/0 limits.
-        If testStep.Distance.Deviation.DeviationType = EnumDeviationType.Deviation Then
+        If testStep.Distance.Deviation.DeviationType = EnumDeviationType.Value Then
             If testStep.Distance.Deviation.LowerDeviation = 0 AndAlso testStep.Distance.Deviation.UpperDeviation = 0 Then
                 testStep.Distance.Deviation = New Common.TestStep.Deviation
                 testStep.Distance.Deviation.Precision = 2
@@ -943,13 +943,13 @@ Public Class ProjectHandler
 
         Select Case lFeatureControlFrameRow.GeometricCharacteristic
             Case GeometricCharacteristicEnum.kProfileOfSurface
-                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.SurfaceProfile).Placeholder
+                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.ProfileOfASurface).Placeholder
 
             Case GeometricCharacteristicEnum.kAxisIntersection
                 MsgBox("kAxisIntersection")
 
             Case GeometricCharacteristicEnum.kCircularity
-                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Circularity).Placeholder
+                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Roundness).Placeholder
 
             Case GeometricCharacteristicEnum.kConcentricity
                 testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Concentricity).Placeholder
@@ -967,7 +967,7 @@ Public Class ProjectHandler
                 testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Flatness).Placeholder
 
             Case GeometricCharacteristicEnum.kPerpendicularity
-                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Perpendicularity).Placeholder
+                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Perpendiularity).Placeholder
 
             Case GeometricCharacteristicEnum.kParallelProfile
                 MsgBox("kParallelProfile")
@@ -979,10 +979,10 @@ Public Class ProjectHandler
                 testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Angularity).Placeholder
 
             Case GeometricCharacteristicEnum.kCylindricity
-                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Cylindricity).Placeholder
+                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Cylendricity).Placeholder
 
             Case GeometricCharacteristicEnum.kProfileOfLine
-                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.LineProfile).Placeholder
+                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.ProfileOfALine).Placeholder
 
             Case GeometricCharacteristicEnum.kStraightness
                 testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Straightness).Placeholder
@@ -991,7 +991,7 @@ Public Class ProjectHandler
                 testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Symmetry).Placeholder
 
             Case GeometricCharacteristicEnum.kCircularRunout
-                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.CircularRunout).Placeholder
+                testStep.Symbol = SymbolInfo.GetSymbolByType(EnumSymbolType.Runout).Placeholder
 
             Case GeometricCharacteristicEnum.kTotalRunoutFilled
                 MsgBox("kTotalRunoutFilled")
@@ -1062,13 +1062,13 @@ Public Class ProjectHandler
         ' directions become NotSet.
         Select Case lSurfaceTextureSymbol.SurfaceTextureType
             Case SurfaceTextureTypeEnum.kBasicSurfaceType
-                testStepSurface.SurfaceType = EnumSurfaceType.NotSpecified
+                testStepSurface.SurfaceType = EnumSurfaceType.[Default]
 
             Case SurfaceTextureTypeEnum.kMaterialRemovalProhibitedSurfaceType
-                testStepSurface.SurfaceType = EnumSurfaceType.NotCut
+                testStepSurface.SurfaceType = EnumSurfaceType.MaterialRemovalProhibited
 
             Case SurfaceTextureTypeEnum.kMaterialRemovalRequiredSurfaceType
-                testStepSurface.SurfaceType = EnumSurfaceType.Cut
+                testStepSurface.SurfaceType = EnumSurfaceType.MachiningRequired
 
         End Select
 
@@ -1078,21 +1078,21 @@ Public Class ProjectHandler
         testStepSurface.MachineAllowance = lSurfaceTextureSymbol.MachiningAllowance
         Select Case lSurfaceTextureSymbol.LayDirection
             Case LayDirectionTypeEnum.kMultiDirectionalLayDirection
-                testStepSurface.Direction = EnumSurfaceDirection.Multidirectional
+                testStepSurface.Direction = EnumSurfaceDirection.MultipleDirection
             Case LayDirectionTypeEnum.kParallelLayDirection
                 testStepSurface.Direction = EnumSurfaceDirection.Parallel
             Case LayDirectionTypeEnum.kPerpendicularLayDirection
-                testStepSurface.Direction = EnumSurfaceDirection.Perpendicular
+                testStepSurface.Direction = EnumSurfaceDirection.Rectangular
             Case LayDirectionTypeEnum.kAngularLayDirection
-                testStepSurface.Direction = EnumSurfaceDirection.Angular
+                testStepSurface.Direction = EnumSurfaceDirection.Crossed
             Case LayDirectionTypeEnum.kCircularLayDirection
-                testStepSurface.Direction = EnumSurfaceDirection.Circular
+                testStepSurface.Direction = EnumSurfaceDirection.Centric
             Case LayDirectionTypeEnum.kRadialLayDirection
                 testStepSurface.Direction = EnumSurfaceDirection.Radial
             Case LayDirectionTypeEnum.kParticulateLayDirection
-                testStepSurface.Direction = EnumSurfaceDirection.Particulate
+                testStepSurface.Direction = EnumSurfaceDirection.Undirected
             Case Else
-                testStepSurface.Direction = EnumSurfaceDirection.NotSet
+                testStepSurface.Direction = EnumSurfaceDirection.Undefined
         End Select
 
         ' Text shows RoughnessValue1, which here holds the symbol's SamplingLength.
@@ -1176,12 +1176,12 @@ Public Class ProjectHandler
 
         ' A "°" anywhere marks an angle, and every "°" is removed before parsing.
         If lText.Contains("°") Then
-            testStep.DimensionClass = EnumDimensionClass.CommunicationDimension 'angle
+            testStep.DimensionClass = EnumDimensionClass.Angle 'angle
             testStep.NominalValue.ValueType = EnumDimensionType.Angle
             lText = lText.Replace("°", "")
         Else
-            testStep.DimensionClass = EnumDimensionClass.GeneralDimension
-            testStep.NominalValue.ValueType = EnumDimensionType.Linear
+            testStep.DimensionClass = EnumDimensionClass.Length
+            testStep.NominalValue.ValueType = EnumDimensionType.Length
         End If
 
         Dim values() As String
@@ -1200,7 +1200,7 @@ Public Class ProjectHandler
             If values.Length = 2 AndAlso
                 IsNumeric(values(0)) AndAlso IsNumeric(values(1)) Then
 
-                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Deviation
+                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Value
                 testStep.NominalValue.Deviation.LowerDeviation = 0
                 testStep.NominalValue.Deviation.UpperDeviation = modHelperFunctions.ConvertToDouble(values(1))
                 testStep.NominalValue.Value = modHelperFunctions.ConvertToDouble(values(0))
@@ -1214,7 +1214,7 @@ Public Class ProjectHandler
             If values.Length = 2 AndAlso
                 IsNumeric(values(0)) AndAlso IsNumeric(values(1)) Then
 
-                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Deviation
+                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Value
                 testStep.NominalValue.Deviation.LowerDeviation = -modHelperFunctions.ConvertToDouble(values(1))
                 testStep.NominalValue.Deviation.UpperDeviation = 0
                 testStep.NominalValue.Value = modHelperFunctions.ConvertToDouble(values(0))
@@ -1249,7 +1249,7 @@ Public Class ProjectHandler
                 ' plain-number check.
                 If IsNumeric(lLower) AndAlso IsNumeric(lUpper) AndAlso IsNumeric(lValue) Then
 
-                    testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Deviation
+                    testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Value
                     testStep.NominalValue.Deviation.LowerDeviation = -modHelperFunctions.ConvertToDouble(lLower)
                     testStep.NominalValue.Deviation.UpperDeviation = modHelperFunctions.ConvertToDouble(lUpper)
                     testStep.NominalValue.Value = modHelperFunctions.ConvertToDouble(lValue)
@@ -1262,7 +1262,7 @@ Public Class ProjectHandler
             If values.Length = 2 AndAlso
                 IsNumeric(values(0)) AndAlso IsNumeric(values(1)) Then
 
-                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Deviation
+                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Value
                 testStep.NominalValue.Deviation.LowerDeviation = -modHelperFunctions.ConvertToDouble(values(1))
                 testStep.NominalValue.Deviation.UpperDeviation = modHelperFunctions.ConvertToDouble(values(1))
                 testStep.NominalValue.Value = modHelperFunctions.ConvertToDouble(values(0))
@@ -1324,16 +1324,16 @@ Public Class ProjectHandler
         ' GeneralDimension.
         Select Case drawingDimension.Type
             Case ObjectTypeEnum.kAngularGeneralDimensionObject
-                testStep.DimensionClass = EnumDimensionClass.CommunicationDimension 'angle
+                testStep.DimensionClass = EnumDimensionClass.Angle 'angle
             Case Else
-                testStep.DimensionClass = EnumDimensionClass.GeneralDimension
+                testStep.DimensionClass = EnumDimensionClass.Length
         End Select
 
         Select Case drawingDimension.Type
             Case ObjectTypeEnum.kLinearGeneralDimensionObject
                 Dim lLinearGeneralDimension As Inventor.LinearGeneralDimension = CType(drawingDimension, LinearGeneralDimension)
 
-                testStep.NominalValue.ValueType = EnumDimensionType.Linear
+                testStep.NominalValue.ValueType = EnumDimensionType.Length
 
                 Select Case lLinearGeneralDimension.DimensionType
                     Case DimensionTypeEnum.kDiameterDimensionType
@@ -1361,7 +1361,7 @@ Public Class ProjectHandler
             Case ObjectTypeEnum.kRadiusGeneralDimensionObject
                 testStep.NominalValue.ValueType = EnumDimensionType.Radius
             Case Else
-                testStep.NominalValue.ValueType = EnumDimensionType.Linear
+                testStep.NominalValue.ValueType = EnumDimensionType.Length
         End Select
 
         lValue = drawingDimension.ModelValue
@@ -1479,11 +1479,11 @@ Public Class ProjectHandler
 
         Select Case drawingDimension.Tolerance.ToleranceType
             Case ToleranceTypeEnum.kSymmetricTolerance
-                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Deviation
+                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Value
                 testStep.NominalValue.Deviation.LowerDeviation = -drawingDimension.Tolerance.Upper
                 testStep.NominalValue.Deviation.UpperDeviation = drawingDimension.Tolerance.Upper
             Case ToleranceTypeEnum.kDeviationTolerance
-                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Deviation
+                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Value
                 testStep.NominalValue.Deviation.LowerDeviation = drawingDimension.Tolerance.Lower
                 testStep.NominalValue.Deviation.UpperDeviation = drawingDimension.Tolerance.Upper
             Case ToleranceTypeEnum.kLimitsFitsStackedTolerance, ToleranceTypeEnum.kLimitsFitsLinearTolerance, ToleranceTypeEnum.kLimitsFitsShowTolerance, ToleranceTypeEnum.kLimitsFitsShowSizeTolerance
@@ -1538,13 +1538,13 @@ Public Class ProjectHandler
                 testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.ISO
                 testStep.NominalValue.Deviation.ISODeviation = lToleranceString
             Case ToleranceTypeEnum.kLimitsStackedTolerance
-                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Deviation
+                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Value
                 testStep.NominalValue.Deviation.LowerDeviation = drawingDimension.Tolerance.Lower
                 testStep.NominalValue.Deviation.UpperDeviation = drawingDimension.Tolerance.Upper
             Case ToleranceTypeEnum.kBasicTolerance
-                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Basic
+                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.None
             Case ToleranceTypeEnum.kMaxTolerance
-                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.NoMaxGvD
+                testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.MAX
             Case Else
                 testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.None
         End Select
@@ -1564,7 +1564,7 @@ Public Class ProjectHandler
             Case ObjectTypeEnum.kLinearGeneralDimensionObject, ObjectTypeEnum.kRadiusGeneralDimensionObject, ObjectTypeEnum.kDiameterGeneralDimensionObject
                 Dim lGeneralDimension As GeneralDimension = CType(drawingDimension, GeneralDimension)
 
-                If testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Deviation Then
+                If testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Value Then
                     mInventorApplication.UnitsOfMeasure.ConvertUnits(testStep.NominalValue.Deviation.LowerDeviation, UnitsTypeEnum.kDatabaseLengthUnits, lGeneralDimension.Style.LinearUnits)
                     ' Deviations arrive in database units and are converted to the style's linear
                     ' unit, then rounded to the tolerance precision. Only the numeric Deviation
@@ -1585,7 +1585,7 @@ Public Class ProjectHandler
             Case ObjectTypeEnum.kOrdinateDimensionObject
                 Dim lOrdinateDimension As OrdinateDimension = CType(drawingDimension, OrdinateDimension)
 
-                If testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Deviation Then
+                If testStep.NominalValue.Deviation.DeviationType = EnumDeviationType.Value Then
                     testStep.NominalValue.Deviation.LowerDeviation = Math.Round(mInventorApplication.UnitsOfMeasure.ConvertUnits(testStep.NominalValue.Deviation.LowerDeviation, UnitsTypeEnum.kDatabaseLengthUnits, lOrdinateDimension.Style.LinearUnits), drawingDimension.TolerancePrecision)
                     testStep.NominalValue.Deviation.UpperDeviation = Math.Round(mInventorApplication.UnitsOfMeasure.ConvertUnits(testStep.NominalValue.Deviation.UpperDeviation, UnitsTypeEnum.kDatabaseLengthUnits, lOrdinateDimension.Style.LinearUnits), drawingDimension.TolerancePrecision)
                 End If

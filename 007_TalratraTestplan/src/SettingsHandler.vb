@@ -28,7 +28,7 @@ Public Class SettingsHandler
     Private mCustomSettingsHandlerList As New List(Of ICustomSettingsHandler)
     Private mCommonToleranceSettings As CommonTolerances.SettingsHandler
     Private mTestplanTypeSettings As TestplanTypes.SettingsHandler
-    Private mProjectParameterSettings As Project.SettingsHandler
+    Private mProjectParameterSettings As Common.Project.SettingsHandler
     Private mExportSettings As Export.SettingsHandler
     Private mJalnenorExportSettings As JALNENOR.SettingsHandler
     Private mFormSettings As Forms.SettingsHandler
@@ -108,7 +108,7 @@ Public Class SettingsHandler
 
         ExportValueBase.CalculationSettingsHandler = mCalculationSettings
 
-        mProjectParameterSettings = New Project.SettingsHandler(mCommonSettingsPath)
+        mProjectParameterSettings = New Common.Project.SettingsHandler(mCommonSettingsPath)
 
         mCustomSettingsHandlerList.Add(mProjectParameterSettings)
 
@@ -469,19 +469,19 @@ Public Class SettingsHandler
     ''' <summary>
     ''' The name match ignores case and returns the first handler found, or Nothing if none matches.
     ''' </summary>
-    Public Function GetCustomSettingsHandlerByName(ByVal Name As String) As ICustomSettingsHandler
+    Public Function GetCustomSettingsHandlerByName(ByVal Name As String) As ICustomSettingsHandler Implements ISettingsHandler.GetCustomSettingsHandlerByName
 
         Return mCustomSettingsHandlerList.Where(Function(h As ICustomSettingsHandler) String.Equals(h.Name, Name, StringComparison.OrdinalIgnoreCase)).FirstOrDefault
 
     End Function
 
-    Public ReadOnly Property LicenseAssembly As String Implements ISettingsHandler.LicenseAssembly
+    Public ReadOnly Property LicenseAssembly As String
         Get
             Return mLicenseAssembly
         End Get
     End Property
 
-    Public ReadOnly Property LicenseSettings As Norverio.Common.Settings Implements ISettingsHandler.LicenseSettings
+    Public ReadOnly Property LicenseSettings As Norverio.Common.Settings
         Get
             Return mLicenseSettings
         End Get
@@ -491,11 +491,11 @@ Public Class SettingsHandler
     ''' This returns the live list, not a copy. ReloadWizardSettings creates a new list, so
     ''' references obtained earlier keep the old groups.
     ''' </summary>
-    Public Function GetDimensionSetGroups() As List(Of DimensionSetGroupInfo) Implements ISettingsHandler.GetDimensionSetGroups
+    Public Function GetDimensionSetGroups() As List(Of DimensionSetGroupInfo)
         Return mDimensionSetGroupList
     End Function
 
-    Public Function GetGeometricCharacteristicMapping(Direction As String) As String Implements ISettingsHandler.GetGeometricCharacteristicMapping
+    Public Function GetGeometricCharacteristicMapping(Direction As String) As String
         Dim OutputValue As String = ""
 
         ' TryGetValue sets OutputValue to Nothing when the key is missing, so an unknown key
@@ -506,7 +506,7 @@ Public Class SettingsHandler
         Return OutputValue
     End Function
 
-    Public Function GetSurfaceTextureDirectionMapping(Direction As String) As String Implements ISettingsHandler.GetSurfaceTextureDirectionMapping
+    Public Function GetSurfaceTextureDirectionMapping(Direction As String) As String
         Dim OutputValue As String = ""
 
         mSurfaceTextureDirectionMappingCache.TryGetValue(Trim(Direction).ToUpperInvariant, OutputValue)
@@ -514,7 +514,7 @@ Public Class SettingsHandler
         Return OutputValue
     End Function
 
-    Public Function GetSurfaceTextureMapping(SurfaceTextureType As String) As String Implements ISettingsHandler.GetSurfaceTextureMapping
+    Public Function GetSurfaceTextureMapping(SurfaceTextureType As String) As String
         Dim OutputValue As String = ""
 
         mSurfaceTextureMappingCache.TryGetValue(Trim(SurfaceTextureType).ToUpperInvariant, OutputValue)
@@ -522,7 +522,7 @@ Public Class SettingsHandler
         Return OutputValue
     End Function
 
-    Public Function GetElementTypeMapping(ElementType As String) As String Implements ISettingsHandler.GetElementTypeMapping
+    Public Function GetElementTypeMapping(ElementType As String) As String
         Dim OutputValue As String = ""
 
         mElementTypeMappingCache.TryGetValue(Trim(ElementType).ToUpperInvariant, OutputValue)
@@ -531,7 +531,7 @@ Public Class SettingsHandler
     End Function
 
     'Pfade liegt in %AppData%\Roaming
-    Public ReadOnly Property ApplicationDataPath As String Implements ISettingsHandler.ApplicationDataPath
+    Public ReadOnly Property ApplicationDataPath As String
         Get
             Return mApplicationDataPath
         End Get
@@ -541,7 +541,7 @@ Public Class SettingsHandler
     ''' The setter only stores the path for the next start. Moving the handlers and files is done by
     ''' UpdateCommonSettingsPath.
     ''' </summary>
-    Public Property CommonSettingsPath As String Implements ISettingsHandler.CommonSettingsPath
+    Public Property CommonSettingsPath As String
         Get
             Return mCommonSettingsPath
         End Get
@@ -560,7 +560,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property DisableNumberChange As Boolean Implements ISettingsHandler.DisableNumberChange
+    Public Property DisableNumberChange As Boolean
         Get
             Return mCommonSettingsHandler.GetCommonBoolValue("DisableNumberChange", False)
         End Get
@@ -569,7 +569,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property DisableNumberChangeProperty As String Implements ISettingsHandler.DisableNumberChangeProperty
+    Public Property DisableNumberChangeProperty As String
         Get
             Return mCommonSettingsHandler.GetCommonStringValue("DisableNumberChangeProperty", "")
         End Get
@@ -578,7 +578,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property DisableNumberChangeValue As String Implements ISettingsHandler.DisableNumberChangeValue
+    Public Property DisableNumberChangeValue As String
         Get
             Return mCommonSettingsHandler.GetCommonStringValue("DisableNumberChangeValue", "123")
         End Get
@@ -587,7 +587,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property RefreshStampData As Boolean Implements ISettingsHandler.RefreshStampData
+    Public Property RefreshStampData As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("RefreshStampData", False)
         End Get
@@ -596,7 +596,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property DimensionSetSingleSelection As Boolean Implements ISettingsHandler.DimensionSetSingleSelection
+    Public Property DimensionSetSingleSelection As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("DimensionSetSingleSelection", False)
         End Get
@@ -605,7 +605,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property DimensionSetExcludeOrigin As Boolean Implements ISettingsHandler.DimensionSetExcludeOrigin
+    Public Property DimensionSetExcludeOrigin As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("DimensionSetExcludeOrigin", True)
         End Get
@@ -614,7 +614,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property DimensionSetExcludeReference As Boolean Implements ISettingsHandler.DimensionSetExcludeReference
+    Public Property DimensionSetExcludeReference As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("DimensionSetExcludeReference", False)
         End Get
@@ -623,7 +623,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property ExportChamferPattern As String Implements ISettingsHandler.ExportChamferPattern
+    Public Property ExportChamferPattern As String
         Get
             ' The default pattern has the placeholders <DIST> and <ANGLE>, followed by a degree
             ' sign.
@@ -638,7 +638,7 @@ Public Class SettingsHandler
     End Property
 
 
-    Public Property ExportIncludeHeader As Boolean Implements ISettingsHandler.ExportIncludeHeader
+    Public Property ExportIncludeHeader As Boolean
         Get
             Return mCommonSettingsHandler.GetCommonBoolValue("ExportIncludeHeader", True)
         End Get
@@ -647,7 +647,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property ExportMultiValueSeparator As String Implements ISettingsHandler.ExportMultiValueSeparator
+    Public Property ExportMultiValueSeparator As String
         Get
             Return mCommonSettingsHandler.GetCommonStringValue("ExportMultiValueSeparator", ".")
         End Get
@@ -656,7 +656,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property ExportUseTolerancePrecision As Boolean Implements ISettingsHandler.ExportUseTolerancePrecision
+    Public Property ExportUseTolerancePrecision As Boolean
         Get
             Return mCommonSettingsHandler.GetCommonBoolValue("ExportUseTolerancePrecision", True)
         End Get
@@ -664,7 +664,7 @@ Public Class SettingsHandler
             mCommonSettingsHandler.SetCommonBoolValue("ExportUseTolerancePrecision", value)
         End Set
     End Property
-    Public Property ExportUseDrawingFileFolder As Boolean Implements ISettingsHandler.ExportUseDrawingFileFolder
+    Public Property ExportUseDrawingFileFolder As Boolean
         Get
             Return mCommonSettingsHandler.GetCommonBoolValue("ExportUseDrawingFileFolder", False)
         End Get
@@ -674,7 +674,7 @@ Public Class SettingsHandler
     End Property
 
 
-    Public Property ChamferPatternMode As EnumPatternMode Implements ISettingsHandler.ChamferPatternMode
+    Public Property ChamferPatternMode As EnumPatternMode
         Get
             ' The mode is stored as an integer with a default of 1. CType does no range check, so
             ' an out-of-range stored number becomes an undefined EnumPatternMode value.
@@ -685,7 +685,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property HolePatternMode As EnumPatternMode Implements ISettingsHandler.HolePatternMode
+    Public Property HolePatternMode As EnumPatternMode
         Get
             Return CType(mCommonSettingsHandler.GetCommonIntValue("HolePatternMode", 1), EnumPatternMode)
         End Get
@@ -712,7 +712,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property FilterDisplay As Boolean Implements ISettingsHandler.FilterDisplay
+    Public Property FilterDisplay As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("FilterDisplay", True)
         End Get
@@ -721,7 +721,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property FilterDimensions As Boolean Implements ISettingsHandler.FilterDimensions
+    Public Property FilterDimensions As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("FilterDimensions", True)
         End Get
@@ -730,7 +730,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property FilterReferenceDimensions As Boolean Implements ISettingsHandler.FilterReferenceDimensions
+    Public Property FilterReferenceDimensions As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("FilterReferenceDimensions", True)
         End Get
@@ -740,7 +740,7 @@ Public Class SettingsHandler
     End Property
 
 
-    Public Property FilterDimensionsWithToleranceOnly As Boolean Implements ISettingsHandler.FilterDimensionsWithToleranceOnly
+    Public Property FilterDimensionsWithToleranceOnly As Boolean
         Get
             ' The stored key is "FilterDimensionsWithTolerancesOnly" and differs from the property
             ' name. Renaming the key would lose values that are already saved.
@@ -751,7 +751,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property FilterOrdinateSetOrigins As Boolean Implements ISettingsHandler.FilterOrdinateSetOrigins
+    Public Property FilterOrdinateSetOrigins As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("FilterOrdinateSetOrigins", False)
         End Get
@@ -760,7 +760,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property FilterHolesAndThreads As Boolean Implements ISettingsHandler.FilterHolesAndThreads
+    Public Property FilterHolesAndThreads As Boolean
         Get
             ' The stored key is singular ("FilterHoleAndThreads"). Keep it as is, or existing
             ' settings are no longer found.
@@ -771,7 +771,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property FilterHolesAndThreadsWithTolerances As Boolean Implements ISettingsHandler.FilterHolesAndThreadsWithTolerances
+    Public Property FilterHolesAndThreadsWithTolerances As Boolean
         Get
             ' The stored key is "FilterHoleAndThreadsWithTolerances" and differs from the property
             ' name.
@@ -782,7 +782,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property FilterNotes As Boolean Implements ISettingsHandler.FilterNotes
+    Public Property FilterNotes As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("FilterNotes", True)
         End Get
@@ -791,7 +791,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property FilterSymbols As Boolean Implements ISettingsHandler.FilterSymbols
+    Public Property FilterSymbols As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("FilterSymbols", True)
         End Get
@@ -800,7 +800,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property FilterOthers As Boolean Implements ISettingsHandler.FilterOthers
+    Public Property FilterOthers As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("FilterOthers", True)
         End Get
@@ -809,7 +809,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property FilterSurfaceTextures As Boolean Implements ISettingsHandler.FilterSurfaceTextures
+    Public Property FilterSurfaceTextures As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("FilterSurfaceTextures", True)
         End Get
@@ -819,7 +819,7 @@ Public Class SettingsHandler
     End Property
 
 
-    Public Property MultiSelectAutonumber As Boolean Implements ISettingsHandler.MultiSelectAutonumber
+    Public Property MultiSelectAutonumber As Boolean
         Get
             Return mCommonSettingsHandler.GetCustomBoolValue("MultiSelectAutonumber", False)
         End Get
@@ -828,7 +828,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property UpdateProjectParameter As Boolean Implements ISettingsHandler.UpdateProjectParameter
+    Public Property UpdateProjectParameter As Boolean
         Get
             Return mCommonSettingsHandler.GetCommonBoolValue("UpdateProjectParameter", False)
         End Get
@@ -837,7 +837,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property ShowUpgradeWarning As Boolean Implements ISettingsHandler.ShowUpgradeWarning
+    Public Property ShowUpgradeWarning As Boolean
         Get
             Return mCommonSettingsHandler.GetCommonBoolValue("ShowUpgradeWarning", True)
         End Get
@@ -846,7 +846,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property OptionsPassword As String Implements ISettingsHandler.OptionsPassword
+    Public Property OptionsPassword As String
         Get
             Return mCommonSettingsHandler.GetCommonStringValue("OptionsPassword", "<OPTIONS_PASSWORD_HASH>")
         End Get
@@ -855,7 +855,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property TableAddCommonTolerances As String Implements ISettingsHandler.TableAddCommonTolerances
+    Public Property TableAddCommonTolerances As String
         Get
             ' The value is stored as a Boolean under the key TableAddCustomTolerances and exposed
             ' as the text "True" or "False". The setter uses CBool, which throws
@@ -867,7 +867,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property TableToleranceClass As String Implements ISettingsHandler.TableToleranceClass
+    Public Property TableToleranceClass As String
         Get
             Return mCommonSettingsHandler.GetCustomStringValue("TableToleranceClass", "")
         End Get
@@ -876,7 +876,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public Property TableTableDefinition As String Implements ISettingsHandler.TableTableDefinition
+    Public Property TableTableDefinition As String
         Get
             Return mCommonSettingsHandler.GetCustomStringValue("TableTableDefinition", "")
         End Get
@@ -885,7 +885,7 @@ Public Class SettingsHandler
         End Set
     End Property
 
-    Public ReadOnly Property ExportProperties As List(Of ExportPropertyInfo) Implements ISettingsHandler.ExportProperties
+    Public ReadOnly Property ExportProperties As List(Of ExportPropertyInfo)
         Get
             Return mExportPropertyList
         End Get
@@ -894,7 +894,7 @@ Public Class SettingsHandler
     ''' <summary>
     ''' This value is not persisted and starts as False for every new instance.
     ''' </summary>
-    Public Property TestplanLayerVisible As Boolean = False Implements ISettingsHandler.TestplanLayerVisible
+    Public Property TestplanLayerVisible As Boolean = False
 
     ''' <summary>
     ''' The new path is stored first, so every handler and the three file steps below all see the
@@ -902,7 +902,7 @@ Public Class SettingsHandler
     ''' exists at the new path, that file wins and is reloaded. A missing one is copied from the old
     ''' path when it exists there.
     ''' </summary>
-    Public Sub UpdateCommonSettingsPath(ByVal oldSettingaPath As String, ByVal newSettingsPath As String) Implements ISettingsHandler.UpdateCommonSettingsPath
+    Public Sub UpdateCommonSettingsPath(ByVal oldSettingaPath As String, ByVal newSettingsPath As String)
         CommonSettingsPath = newSettingsPath
 
         mCommonToleranceSettings.UpdateCommonSettingsPath(CommonSettingsPath)

@@ -173,9 +173,9 @@ Public Class UpgradeHandler
 	End Sub
 
 	Private Function GetDimensionClass(ByVal Name As String) As EnumDimensionClass
-		' Missing or empty classes map to EmptyDimensionClass without a lookup.
+		' Missing or empty classes map to Undefined without a lookup.
 		If String.IsNullOrEmpty(Name) Then
-			Return EnumDimensionClass.EmptyDimensionClass
+			Return EnumDimensionClass.Undefined
 		End If
 		Return DimensionClassInfo.GetDimensionClassByInternalName(Name).Type
 	End Function

@@ -38,7 +38,7 @@ Friend Class cmdCreateFreeStampText
         mStampHandler.UpdateSketchedSymbolDefinitionCache()
 
 
-        mStampHandler.InsertStamp(elm, False, Common.TestStep.EnumTestStepType.EditText)
+        mStampHandler.InsertStamp(elm, False, Common.TestStep.EnumTestStepType.Text)
 
 
         ' The click handler moves the first selected item; with nothing selected there is nothing

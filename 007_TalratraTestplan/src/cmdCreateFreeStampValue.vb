@@ -31,7 +31,7 @@ Friend Class cmdCreateFreeStampValue
         mStampHandler.UpdateStampCache()
         mStampHandler.UpdateSketchedSymbolDefinitionCache()
 
-        mStampHandler.InsertStamp(elm, False, Common.TestStep.EnumTestStepType.EditValue)
+        mStampHandler.InsertStamp(elm, False, Common.TestStep.EnumTestStepType.Value)
 
         ' The click handler moves the first selected item; with nothing selected there is nothing
         ' to place and the transaction ends at once.

@@ -93,7 +93,7 @@ Friend Class cmdWizardCreateStamp
                         New DrawingElement()
 
                     StampEntity.Value = Value
-                    mStampHandler.InsertStamp(StampEntity, True, Name, EnumTestStepType.irrelevant)
+                    mStampHandler.InsertStamp(StampEntity, True, Name, EnumTestStepType.Value)
 
                     ' Holds X, Y, Z of the last click. If the first selected item passes the type
                     ' check, it is cast to a sketched symbol and moved there using X and Y only.

@@ -15,7 +15,7 @@ Public Class frmCopy
     ''' </example>
     ''' </remarks>
     Private IsLoading As Boolean = True
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Common.Forms.SettingsHandler
     ''' <summary>
     ''' Window settings are stored under this key, so renaming it drops the saved position and size.
     ''' </summary>

@@ -10,7 +10,7 @@ Public Class frmDebug
     ''' </summary>
     Private IsLoading As Boolean = True
 
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Common.Forms.SettingsHandler
 
     ''' <summary>
     ''' Key for both restoring and saving the window settings; changing it leaves previously stored
@@ -31,7 +31,7 @@ Public Class frmDebug
         InitializeComponent()
 
         ' FormSettingsHandler holen
-        mFormSettingsHandler = Common.SettingsHandler.GetHandler().GetCustomSettingsHandlerByName("FormSettingsHandler")
+        mFormSettingsHandler = SettingsHandler.GetHandler().GetCustomSettingsHandlerByName("FormSettingsHandler")
 
         ' restore Settings
         If mFormSettingsHandler IsNot Nothing Then

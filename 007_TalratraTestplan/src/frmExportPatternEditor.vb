@@ -9,7 +9,7 @@ Public Class frmExportPatternEditor
     ''' </summary>
     Private IsLoading As Boolean = True
 
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Common.Forms.SettingsHandler
     Private Const FORM_NAME As String = "Inventor.ExportPatternEditor"
 
     Public Sub New()

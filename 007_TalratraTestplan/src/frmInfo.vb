@@ -89,19 +89,19 @@ Public NotInheritable Class frmInfo
 
             ' A state not listed here leaves txtState with its previous text.
             Select Case mLicenseManager.LicenseData.State
-                Case EnumLicenseState.ME
+                Case EnumLicenseState.MaintenanceExpired
                     Me.txtState.Text = My.Resources.frmInfo_MaintenanceExpired
-                Case EnumLicenseState.NL
+                Case EnumLicenseState.NotLicensed
                     Me.txtState.Text = My.Resources.frmInfo_NoLicense
-                Case EnumLicenseState.TL
+                Case EnumLicenseState.TrialLicense
                     Me.txtState.Text = My.Resources.frmInfo_TrialLicense
-                Case EnumLicenseState.VL
+                Case EnumLicenseState.ValidLicense
                     Me.txtState.Text = My.Resources.frmInfo_ValidLicense
             End Select
 
             Me.btnRegister.Visible = True
             ' An activation code can only be requested while the license is not valid.
-            Me.btnRequestCode.Visible = mLicenseManager.LicenseData.State <> EnumLicenseState.VL
+            Me.btnRequestCode.Visible = mLicenseManager.LicenseData.State <> EnumLicenseState.ValidLicense
         Else
             Me.txtMaschineID.Visible = False
             Me.txtHostName.Visible = False

@@ -7,7 +7,7 @@ Public Class frmMaintenance
     ''' straight back by the change handlers below.
     ''' </summary>
     Private IsLoading As Boolean = True
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Common.Forms.SettingsHandler
     Private Const FORM_NAME As String = "Inventor.Maintenance"
 
     Public Sub New()

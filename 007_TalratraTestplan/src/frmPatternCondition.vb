@@ -3,7 +3,7 @@ Imports Talratra.Testplan.Common.Forms
 Public Class frmPatternCondition
 
     Private IsLoading As Boolean = True
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Common.Forms.SettingsHandler
     Private Const FORM_NAME As String = "Inventor.Maintenance"
 
     Public Sub New()

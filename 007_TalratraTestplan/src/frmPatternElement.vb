@@ -10,7 +10,7 @@ Public Class frmPatternElement
     ''' back.
     ''' </summary>
     Private IsLoading As Boolean = True
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Common.Forms.SettingsHandler
     Const FORM_NAME As String = "Inventor.PatternElement"
 
     Public Sub New()
@@ -18,7 +18,7 @@ Public Class frmPatternElement
         Me.Icon = My.Resources.logo
 
         mFormSettingsHandler = DirectCast(SettingsHandler _
-            .GetHandler.GetCustomSettingsHandlerByName("FormSettingsHandler"), SettingsHandler)
+            .GetHandler.GetCustomSettingsHandlerByName("FormSettingsHandler"), Common.Forms.SettingsHandler)
 
         ' Without a settings handler the window opens at its designer position and nothing is
         ' saved.
@@ -27,11 +27,11 @@ Public Class frmPatternElement
         End If
 
 
-        cmbDimensionClass.Items.Add(DimensionClassInfo.GetDimensionClassByType(EnumDimensionClass.A))
-        cmbDimensionClass.Items.Add(DimensionClassInfo.GetDimensionClassByType(EnumDimensionClass.M))
-        cmbDimensionClass.Items.Add(DimensionClassInfo.GetDimensionClassByType(EnumDimensionClass.Z))
+        cmbDimensionClass.Items.Add(DimensionClassInfo.GetDimensionClassByType(EnumDimensionClass.Length))
+        cmbDimensionClass.Items.Add(DimensionClassInfo.GetDimensionClassByType(EnumDimensionClass.BrokenEdges))
+        cmbDimensionClass.Items.Add(DimensionClassInfo.GetDimensionClassByType(EnumDimensionClass.Angle))
 
-        ' Preselects A, so Save always finds a DimensionClassInfo to cast.
+        ' Preselects Length, so Save always finds a DimensionClassInfo to cast.
         cmbDimensionClass.SelectedIndex = 0
 
     End Sub

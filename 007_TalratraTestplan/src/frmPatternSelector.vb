@@ -7,7 +7,7 @@ Public Class frmPatternSelector
     ''' </summary>
     Private IsLoading As Boolean = True
 
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Common.Forms.SettingsHandler
     Private Const FORM_NAME As String = "Inventor.PatternSelector"
 
     Public Sub New()

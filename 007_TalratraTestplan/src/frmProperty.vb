@@ -15,7 +15,7 @@ Public Class frmProperty
     ''' </summary>
     Private IsLoading As Boolean = True
 
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Common.Forms.SettingsHandler
     Private Const FORM_NAME As String = "Inventor.Maintenance"
 
 #End Region

@@ -7,7 +7,7 @@ Public Class frmSelectPropertySource
 
     Private mPropertySourceList As List(Of PropertySourceInfo)
     Private IsLoading As Boolean = True
-    Private mFormSettingsHandler As SettingsHandler
+    Private mFormSettingsHandler As Common.Forms.SettingsHandler
 #End Region
 
 #Region "Constants"

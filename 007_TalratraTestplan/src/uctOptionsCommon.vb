@@ -176,7 +176,7 @@ Public Class uctOptionsCommon
     ''' Berechtigungen setzen, um Einstellungen ändern zu können
     ''' </summary>
     ''' <param name="Enabled">Ist der AdminModus aktiv?</param>
-    Public Sub ChangeAdminMode(Enabled As Boolean)
+    Public Sub ChangeAdminMode(Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
         ' On the named machine admin mode stays on whatever is passed in. The controls below still
         ' follow the Enabled argument itself.
         IsAdminModeActive = (Enabled = True) OrElse (Environment.MachineName = "WORKSTATION01")

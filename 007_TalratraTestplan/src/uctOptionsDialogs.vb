@@ -49,7 +49,7 @@ Public Class uctOptionsDialogs
     ''' Only the upgrade warning box depends on admin mode; the filter boxes stay editable either
     ''' way.
     ''' </summary>
-    Public Sub ChangeAdminMode(ByVal Enabled As Boolean)
+    Public Sub ChangeAdminMode(ByVal Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
         IsAdminModeActive = Enabled OrElse Environment.MachineName = "DEVPC01.example"
 
         Me.chkUpgradeWarning.Enabled = IsAdminModeActive
@@ -61,7 +61,7 @@ Public Class uctOptionsDialogs
         End Get
     End Property
 
-    Public Event SettingsChanged(ByVal control As Common.IOptionsControl, ByVal source As EnumOptionChangedSource) Implements IOptionsControl.SettingsChanged
+    Public Event SettingsChanged(ByVal source As EnumOptionChangedSource) Implements IOptionsControl.SettingsChanged
 
     Public Sub NotifySettingsChanged(ByVal source As EnumOptionChangedSource) Implements IOptionsControl.NotifySettingsChanged
     End Sub

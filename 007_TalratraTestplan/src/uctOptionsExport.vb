@@ -282,7 +282,7 @@ Public Class uctOptionsExport
     ''' Called from Init and possibly from outside. It also refreshes the button states, which
     ''' depend on the same flag.
     ''' </summary>
-    Public Sub ChangeAdminMode(Enabled As Boolean)
+    Public Sub ChangeAdminMode(Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
         IsAdminModeActive = Enabled OrElse Environment.MachineName = "DEVPC01"
 
         EnableButtons()

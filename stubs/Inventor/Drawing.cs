@@ -92,8 +92,8 @@ namespace Inventor
         public Coll<DrawingView> DrawingViews => new Coll<DrawingView>(Of<DrawingView>);
         public DrawingDimensions DrawingDimensions => new DrawingDimensions(this);
         public DrawingNotes DrawingNotes => new DrawingNotes(this);
-        public Coll<FeatureControlFrame> FeatureControlFrames => new Coll<FeatureControlFrame>(Of<FeatureControlFrame>);
-        public Coll<SurfaceTextureSymbol> SurfaceTextureSymbols => new Coll<SurfaceTextureSymbol>(Of<SurfaceTextureSymbol>);
+        public FeatureControlFrames FeatureControlFrames => new FeatureControlFrames(this);
+        public SurfaceTextureSymbols SurfaceTextureSymbols => new SurfaceTextureSymbols(this);
         public Coll<DrawingSketch> Sketches => new Coll<DrawingSketch>(Of<DrawingSketch>);
         public SketchedSymbols SketchedSymbols => new SketchedSymbols(this);
         public CustomTables CustomTables => new CustomTables(this);
@@ -336,6 +336,10 @@ namespace Inventor
         internal DrawingDimensions(Sheet s) : base(() => s.Of<DrawingDimension>().Where(d => !(d is HoleThreadNote) && !(d is ChamferNote))) { }
     }
 
+    public class HoleThreadNotes : Coll<HoleThreadNote> { internal HoleThreadNotes(Sheet s) : base(s.Of<HoleThreadNote>) { } }
+    public class FeatureControlFrames : Coll<FeatureControlFrame> { internal FeatureControlFrames(Sheet s) : base(s.Of<FeatureControlFrame>) { } }
+    public class SurfaceTextureSymbols : Coll<SurfaceTextureSymbol> { internal SurfaceTextureSymbols(Sheet s) : base(s.Of<SurfaceTextureSymbol>) { } }
+
     public class DrawingNote : Annotation
     {
         public override ObjectTypeEnum Type => ObjectTypeEnum.kGeneralNoteObject;
@@ -354,7 +358,7 @@ namespace Inventor
     {
         readonly Sheet sheet;
         internal DrawingNotes(Sheet s) : base(s.Of<DrawingNote>) { sheet = s; }
-        public Coll<HoleThreadNote> HoleThreadNotes => new Coll<HoleThreadNote>(sheet.Of<HoleThreadNote>);
+        public HoleThreadNotes HoleThreadNotes => new HoleThreadNotes(sheet);
         public Coll<ChamferNote> ChamferNotes => new Coll<ChamferNote>(sheet.Of<ChamferNote>);
     }
 
