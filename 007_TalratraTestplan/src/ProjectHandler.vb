@@ -1285,8 +1285,8 @@ Public Class ProjectHandler
                 ' Deviation precision is the larger of the lower and upper decimal places, each
                 ' capped at 3. Example: "10.25+0.1-0.05" gives nominal precision 2 and deviation
                 ' precision max(2, 1) = 2.
-                testStep.NominalValue.Deviation.Precision = Math.Min(modHelperFunctions.GetDecimalPlaces(testStep.NominalValue.Deviation.LowerDeviation), 3)
-                testStep.NominalValue.Deviation.Precision = Math.Max(Math.Min(modHelperFunctions.GetDecimalPlaces(testStep.NominalValue.Deviation.UpperDeviation), 3), testStep.NominalValue.Deviation.Precision)
+                testStep.NominalValue.Deviation.Precision = Math.Min(modHelperFunctions.GetDecimalPlaces(CDbl(testStep.NominalValue.Deviation.LowerDeviation)), 3)
+                testStep.NominalValue.Deviation.Precision = Math.Max(Math.Min(modHelperFunctions.GetDecimalPlaces(CDbl(testStep.NominalValue.Deviation.UpperDeviation)), 3), testStep.NominalValue.Deviation.Precision)
             End If
         End If
     End Sub
