@@ -20,7 +20,7 @@ Friend MustInherit Class Command
     Protected mTransactionManager As TransactionManager
     Protected ce As InteractionEvents
     Protected mSelectEvents As SelectEvents
-    Protected mMouseEvents As MouseEvents
+    Private mMouseEvents As MouseEvents
     Protected mCommandIsRunning As Boolean = False
 
     Private WithEvents mButtonDefinition As ButtonDefinition
