@@ -27,6 +27,13 @@ namespace InventorHost
         /// <summary>The class in the add-in assembly that implements ApplicationAddInServer under the given ProgId.</summary>
         public static ApplicationAddInServer CreateAddIn(string assemblyFile, string progId)
         {
+            // Like the real host, the add-in's own folder serves the assemblies it needs (any version).
+            var folder = Path.GetDirectoryName(Path.GetFullPath(assemblyFile));
+            AppDomain.CurrentDomain.AssemblyResolve += (s, e) =>
+            {
+                var file = Path.Combine(folder, new AssemblyName(e.Name).Name + ".dll");
+                return File.Exists(file) ? Assembly.LoadFrom(file) : null;
+            };
             var type = Assembly.LoadFrom(assemblyFile).GetTypes().FirstOrDefault(t =>
                 typeof(ApplicationAddInServer).IsAssignableFrom(t) &&
                 t.GetCustomAttributes(typeof(ProgIdAttribute), false).Cast<ProgIdAttribute>().Any(p => progId == null || p.Value == progId));
