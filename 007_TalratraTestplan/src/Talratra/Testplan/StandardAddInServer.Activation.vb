@@ -14,6 +14,8 @@ Namespace Global.Talratra.Testplan
         Public Sub Activate(AddInSiteObject As ApplicationAddInSite, FirstTime As Boolean) Implements ApplicationAddInServer.Activate
             mInventorApplication = AddInSiteObject.Application
             mAddInCLSIDString = AddInGuid(Me.GetType())
+            ' The point conversions of CommonExtensions create their points through it.
+            CommonExtensions.Geometry = mInventorApplication.TransientGeometry
 
             mAddInApplication = New AddInApplication(mInventorApplication)
             AddHandler mAddInApplication.OptionsChanged, AddressOf OptionsChanged
