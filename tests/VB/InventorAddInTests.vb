@@ -1,0 +1,85 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Runtime.InteropServices
+Imports Inventor
+
+''' <summary>
+''' The Inventor add-in (007) loaded as the host stand-in loads it: created by its ProgId, activated on a
+''' drawing, the drawing environment activated.
+''' </summary>
+Public Class InventorAddInTests
+
+    Private Const Prefix As String = "TALRATRA:InventorTestplanAutomation:"
+
+    Private mApplication As Inventor.Application
+    Private mAddIn As ApplicationAddInServer
+    Private mMessages As New List(Of String)
+    Private mControls As New Dictionary(Of String, ControlDefinition)
+
+    ''' <summary>
+    ''' Opens the drawing, creates the add-in by its ProgId, activates it (answering the message boxes)
+    ''' and collects the controls of its Drawing ribbon tab by internal name.
+    ''' </summary>
+    Private Sub Start(ByVal DrawingXml As String)
+        Dim lDrawing As String = Path.Combine(Path.GetTempPath(), "InventorAddInTests.idw.xml")
+        System.IO.File.WriteAllText(lDrawing, DrawingXml)
+        mApplication = New Inventor.Application()
+        mApplication.Open(lDrawing)
+
+        Dim lType As Type = GetType(Talratra.Testplan.AddInApplication).Assembly.GetTypes().Single(
+            Function(t) t.GetCustomAttributes(GetType(ProgIdAttribute), False).Cast(Of ProgIdAttribute)().Any(
+                Function(p) p.Value = "Talratra.Testplan.Inventor.StandardAddInServer"))
+        mAddIn = CType(Activator.CreateInstance(lType), ApplicationAddInServer)
+        Answering(Sub() mAddIn.Activate(New ApplicationAddInSite(mApplication), True))
+        mApplication.UserInterfaceManager.UserInterfaceEvents.RaiseEnvironmentChange("DLxDrawingEnvironment",
+                                                                                      EnvironmentStateEnum.kActivateEnvironmentState)
+
+        Dim lTab As RibbonTab = mApplication.UserInterfaceManager.Ribbons("Drawing").RibbonTabs("id_TabTestPlan")
+        For Each lPanel As RibbonPanel In lTab.RibbonPanels
+            For Each lControl As CommandControl In lPanel.CommandControls
+                For Each lDefinition In lControl.Popup.DefaultIfEmpty(lControl.ControlDefinition).Where(Function(d) d IsNot Nothing)
+                    mControls(lDefinition.InternalName.Replace(Prefix, "")) = lDefinition
+                Next
+            Next
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action while a timer notes and closes each message box (a form under Mono).
+    ''' </summary>
+    Private Sub Answering(ByVal Action As Action)
+        Using lTimer As New Timer With {.Interval = 100}
+            AddHandler lTimer.Tick, Sub()
+                                        For Each lForm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(
+                                                Function(f) f.Visible AndAlso f.GetType().DeclaringType Is GetType(MessageBox)).ToList()
+                                            mMessages.Add(String.Join(" ", lForm.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
+                                            lForm.Close()
+                                        Next
+                                    End Sub
+            lTimer.Start()
+            Action()
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ActivateBuildsTheDrawingRibbonAndLeavesTheLicensedCommandsDisabled()
+        Start("<DrawingDocument><Sheet Name=""Sheet:1"" Width=""42"" Height=""29.7"" /></DrawingDocument>")
+
+        ' The rebuilt licence library fails the add-in's hash check: it says so and runs unlicensed.
+        Assert.Single(mMessages)
+        Assert.Equal({"CmdAutomaticCreateStamp", "CmdCreateStamp", "CmdCreateFreeStampText", "CmdCreateFreeStampValue",
+                      "CmdCreateFreeStampOther", "CmdWizardCreateStamp", "CmdRefreshStamps", "CmdRefreshRenumberStamps",
+                      "CmdDeleteStamps", "CopyToTestplan", "CmdEditStamp", "CmdEditTestplanTypes", "CmdSelectTestplanType",
+                      "CmdToogleLayer", "CmdCreateTable", "CmdProjectParameter", "CmdExport", "CmdOptions", "CmdFeedback",
+                      "CmdHelp", "CmdInfo", "CmdDebug"}.OrderBy(Function(n) n), mControls.Keys.OrderBy(Function(n) n))
+        For Each lLicensed In {"CmdAutomaticCreateStamp", "CmdCreateStamp", "CmdExport", "CmdCreateTable", "CmdProjectParameter",
+                               "CmdDeleteStamps", "CmdWizardCreateStamp", "CmdEditTestplanTypes", "CmdSelectTestplanType"}
+            Assert.False(mControls(lLicensed).Enabled, lLicensed)
+        Next
+        For Each lFree In {"CmdOptions", "CmdInfo", "CmdHelp", "CmdFeedback", "CmdDebug"}
+            Assert.True(mControls(lFree).Enabled, lFree)
+        Next
+        mAddIn.Deactivate()
+    End Sub
+
+End Class
