@@ -179,4 +179,43 @@ Public Class CommonTests
         Assert.True(Calculations.CalculationSolver.CheckResultType(Calculations.EnumResultType.Float, 12.6))
         Assert.False(Calculations.CalculationSolver.CheckResultType(Calculations.EnumResultType.Text, 12.6))
     End Sub
+
+    ''' <summary>
+    ''' The stamp editor of the add-in: the step's name and dimension class are changed in the
+    ''' dialog and saved with the Save button.
+    ''' </summary>
+    <Fact>
+    Public Sub EditDialogSavesTheChangedStep()
+        Dim settings As New CommonSettings
+        Dim project = NewProject(settings)
+        Dim dimension = project.TestSteps.OfType(Of TestStepDimension).Single()
+        Dim form As New frmEditTestStep(New EditTestStepSettings, Nothing)
+        form.DisplayData(dimension, dimension.Copy(), False, project)
+        Dim timer As New Windows.Forms.Timer With {.Interval = 200}
+        AddHandler timer.Tick,
+            Sub()
+                timer.Stop()
+                Dim all = Descendants(form).ToList()
+                Dim fields = all.OfType(Of Windows.Forms.TableLayoutPanel).First(Function(t) t.Controls.OfType(Of Windows.Forms.Label).Any(Function(l) l.Text = "Name"))
+                fields.GetControlFromPosition(1, 1).Text = "Bore"
+                all.OfType(Of Windows.Forms.ComboBox).Single().SelectedItem = DimensionClassInfo.GetDimensionClassByType(EnumDimensionClass.BrokenEdges)
+                all.OfType(Of Windows.Forms.Button).First(Function(b) b.Text = "Save").PerformClick()
+            End Sub
+        timer.Start()
+
+        Assert.Equal(Windows.Forms.DialogResult.OK, form.ShowDialog())
+        Assert.Equal("Bore", dimension.Name)
+        Assert.Equal(EnumDimensionClass.BrokenEdges, dimension.DimensionClass)
+        Assert.Equal(12.5, dimension.NominalValue.Value)
+        Assert.False(form.Inserted)
+    End Sub
+
+    Private Shared Iterator Function Descendants(control As Windows.Forms.Control) As IEnumerable(Of Windows.Forms.Control)
+        For Each child As Windows.Forms.Control In control.Controls
+            Yield child
+            For Each grandChild In Descendants(child)
+                Yield grandChild
+            Next
+        Next
+    End Function
 End Class
