@@ -170,6 +170,7 @@ namespace DevExpress.XtraEditors
     public class SplitContainerControl : SplitContainer
     {
         private int position = -1;
+        private bool resizing;
 
         public SplitContainerControl()
         {
@@ -178,7 +179,12 @@ namespace DevExpress.XtraEditors
             Panel2 = new SplitGroupPanel { Dock = DockStyle.Fill };
             base.Panel1.Controls.Add(Panel1);
             base.Panel2.Controls.Add(Panel2);
-            base.SplitterMoved += (s, e) => SplitterMoved?.Invoke(this, EventArgs.Empty);
+            // Only a move by the user or by SplitterPosition is reported, not one made by resizing.
+            base.SplitterMoved += (s, e) =>
+            {
+                if (!resizing)
+                    SplitterMoved?.Invoke(this, EventArgs.Empty);
+            };
         }
 
         public new SplitGroupPanel Panel1 { get; }
@@ -214,8 +220,16 @@ namespace DevExpress.XtraEditors
 
         protected override void OnSizeChanged(EventArgs e)
         {
-            base.OnSizeChanged(e);
-            ApplyPosition();
+            resizing = true;
+            try
+            {
+                base.OnSizeChanged(e);
+                ApplyPosition();
+            }
+            finally
+            {
+                resizing = false;
+            }
         }
 
         public new SplitFixedPanel FixedPanel
