@@ -55,7 +55,7 @@ namespace Inventor
         internal T AddKid<T>(T kid) where T : InvObject { kid.Owner = this; Kids.Add(kid); return kid; }
 
         internal XElement ToXml() =>
-            new XElement(GetType().Name, P.OrderBy(p => p.Key).Select(p => new XAttribute(p.Key, p.Value)), Kids.Select(k => k.ToXml()));
+            new XElement(GetType().Name, P.Select(p => new XAttribute(p.Key, p.Value)), Kids.Select(k => k.ToXml()));
 
         internal static InvObject FromXml(XElement e, InvObject owner)
         {

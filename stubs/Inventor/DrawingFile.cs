@@ -24,7 +24,9 @@ namespace Inventor
         {
             var x = d.ToXml();
             x.Attribute("FullFileName")?.Remove();
-            x.Save(fileName);
+            using (var w = System.Xml.XmlWriter.Create(fileName, new System.Xml.XmlWriterSettings { Indent = true, Encoding = new UTF8Encoding(false) }))
+                x.Save(w);
+            File.AppendAllText(fileName, "\n");
         }
     }
 
