@@ -29,6 +29,7 @@ Friend Class cmdSelectTestplanType
         ' An index with no entry in the map leaves the active type unchanged.
         If mTypeIndexHash.TryGetValue(ComboBoxDefinition.ListIndex, mSelectedType) Then
             TestplanTypeHandler.Instance.ActiveType = mSelectedType
+            TestplanTypeHandler.Instance.StyleTracker = New StyleTracker(mSelectedType)
         End If
     End Sub
 

@@ -1,4 +1,5 @@
 Imports Inventor
+Imports Talratra.Testplan.Common.TestplanTypes
 
 Namespace Global.Talratra.Testplan
     ''' <summary>
@@ -20,6 +21,9 @@ Namespace Global.Talratra.Testplan
             mAddInApplication = New AddInApplication(mInventorApplication)
             AddHandler mAddInApplication.OptionsChanged, AddressOf OptionsChanged
             AddHandler mAddInApplication.FileUpgraded, AddressOf FileUpgraded
+
+            ' The stamp style of the active testplan type is tracked by the add-in's own class.
+            TestplanTypeHandler.Instance.StyleTracker = New StyleTracker(TestplanTypeHandler.Instance.ActiveType)
 
             RegisteredVersion = CheckLicense()
 
