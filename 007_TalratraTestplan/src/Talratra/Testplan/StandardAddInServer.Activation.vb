@@ -22,7 +22,9 @@ Namespace Global.Talratra.Testplan
             AddHandler mAddInApplication.OptionsChanged, AddressOf OptionsChanged
             AddHandler mAddInApplication.FileUpgraded, AddressOf FileUpgraded
 
-            ' The stamp style of the active testplan type is tracked by the add-in's own class.
+            ' Stamp symbols are named VDA_Stamp_ + type key + angle; the style of the active type's
+            ' stamps is tracked by the add-in's own class.
+            TestplanTypeHandler.StampName = "VDA_Stamp_"
             TestplanTypeHandler.Instance.StyleTracker = New StyleTracker(TestplanTypeHandler.Instance.ActiveType)
 
             RegisteredVersion = CheckLicense()
