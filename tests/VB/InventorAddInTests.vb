@@ -45,21 +45,29 @@ Public Class InventorAddInTests
     End Sub
 
     ''' <summary>
-    ''' Runs the action while a timer notes and closes each message box (a form under Mono).
+    ''' Runs the action while a timer notes and closes each message box (a form under Mono) and clicks the
+    ''' Save button of any other dialog.
     ''' </summary>
     Private Sub Answering(ByVal Action As Action)
         Using lTimer As New Timer With {.Interval = 100}
             AddHandler lTimer.Tick, Sub()
-                                        For Each lForm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(
-                                                Function(f) f.Visible AndAlso f.GetType().DeclaringType Is GetType(MessageBox)).ToList()
-                                            mMessages.Add(String.Join(" ", lForm.Controls.Cast(Of Control)().Select(Function(c) c.Text)))
-                                            lForm.Close()
+                                        For Each lForm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToList()
+                                            If lForm.GetType().DeclaringType Is GetType(MessageBox) Then
+                                                mMessages.Add(lForm.Text)
+                                                lForm.Close()
+                                            Else
+                                                Buttons(lForm).FirstOrDefault(Function(b) b.Text = "Save")?.PerformClick()
+                                            End If
                                         Next
                                     End Sub
             lTimer.Start()
             Action()
         End Using
     End Sub
+
+    Private Shared Function Buttons(ByVal Parent As Control) As IEnumerable(Of Button)
+        Return Parent.Controls.OfType(Of Button)().Concat(Parent.Controls.Cast(Of Control)().SelectMany(Function(c) Buttons(c)))
+    End Function
 
     <Fact>
     Public Sub ActivateBuildsTheDrawingRibbonAndLeavesTheLicensedCommandsDisabled()
@@ -79,6 +87,27 @@ Public Class InventorAddInTests
         For Each lFree In {"CmdOptions", "CmdInfo", "CmdHelp", "CmdFeedback", "CmdDebug"}
             Assert.True(mControls(lFree).Enabled, lFree)
         Next
+        mAddIn.Deactivate()
+    End Sub
+
+    <Fact>
+    Public Sub CreateStampPutsANumberedStampOnTheSelectedDimension()
+        Start("<DrawingDocument><Sheet Name=""Sheet:1"" Width=""42"" Height=""29.7"">" &
+              "<DrawingView Name=""Front"" Position=""14 15"" Width=""18"" Height=""10""><DrawingCurve Start=""6 11"" End=""22 11"" /><DrawingCurve Start=""6 19"" End=""22 19"" /></DrawingView>" &
+              "<LinearGeneralDimension Name=""Height"" View=""Front"" CurveOne=""0"" CurveTwo=""1"" Position=""24 15"" Text=""80 ±0,1"" ModelValue=""8"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""2"" />" &
+              "</Sheet></DrawingDocument>")
+        Dim lDocument = CType(mApplication.ActiveDocument, DrawingDocument)
+        Dim lDimension As DrawingDimension = lDocument.ActiveSheet.DrawingDimensions(1)
+        lDocument.SelectSet.Select(lDimension)
+
+        ' Behind the licence check: the disabled button's definition is executed directly.
+        Answering(Sub() CType(mControls("CmdCreateStamp"), ButtonDefinition).Execute())
+
+        Dim lStamp As SketchedSymbol = lDocument.ActiveSheet.SketchedSymbols.Cast(Of SketchedSymbol)().Single()
+        Assert.StartsWith("VDA_Stamp_", lStamp.Name)
+        Assert.Equal(1, lStamp.AttributeSets("TPAUTOMATION")("NUMBER").Value)
+        Assert.Equal("1", lStamp.GetResultText(lStamp.Definition.Sketch.TextBoxes(1)))
+        Assert.Single(mMessages)
         mAddIn.Deactivate()
     End Sub
 
