@@ -46,23 +46,19 @@ namespace DevExpress.XtraEditors
     /// <summary>Shows a Windows Forms message box and returns the user's choice.</summary>
     public static class XtraMessageBox
     {
-        public static DialogResult Show(string text, string caption = "", MessageBoxButtons buttons = MessageBoxButtons.OK, MessageBoxIcon icon = MessageBoxIcon.None, MessageBoxDefaultButton defaultButton = MessageBoxDefaultButton.Button1)
-            => MessageBox.Show(text, caption, buttons, icon, defaultButton);
-
-        public static DialogResult Show(IWin32Window owner, string text, string caption = "", MessageBoxButtons buttons = MessageBoxButtons.OK, MessageBoxIcon icon = MessageBoxIcon.None, MessageBoxDefaultButton defaultButton = MessageBoxDefaultButton.Button1)
-            => MessageBox.Show(owner, text, caption, buttons, icon, defaultButton);
+        public static DialogResult Show(string text, string caption, MessageBoxButtons buttons, MessageBoxIcon icon)
+            => MessageBox.Show(text, caption, buttons, icon);
     }
 
     /// <summary>Picks a folder through the Windows Forms FolderBrowserDialog.</summary>
     public class XtraFolderBrowserDialog : Component
     {
         public string SelectedPath { get; set; } = "";
-        public string Description { get; set; } = "";
         public bool UseParentFormIcon { get; set; }
 
         public DialogResult ShowDialog(IWin32Window owner = null)
         {
-            using (var dialog = new FolderBrowserDialog { SelectedPath = SelectedPath, Description = Description })
+            using (var dialog = new FolderBrowserDialog { SelectedPath = SelectedPath })
             {
                 var result = dialog.ShowDialog(owner);
                 if (result == DialogResult.OK)
@@ -140,7 +136,6 @@ namespace DevExpress.XtraEditors
 
     public class GroupControl : GroupBox, ISupportInitialize
     {
-        public AppearanceObject AppearanceCaption { get; } = new AppearanceObject();
         public void BeginInit() { }
         public void EndInit() { }
     }
@@ -163,8 +158,6 @@ namespace DevExpress.XtraEditors
         public void BeginInit() { }
         public void EndInit() { }
     }
-
-    public enum SplitFixedPanel { None, Panel1, Panel2 }
 
     /// <summary>A Windows Forms SplitContainer whose two sides are SplitGroupPanels; the first side keeps its size.</summary>
     public class SplitContainerControl : SplitContainer
@@ -230,12 +223,6 @@ namespace DevExpress.XtraEditors
             {
                 resizing = false;
             }
-        }
-
-        public new SplitFixedPanel FixedPanel
-        {
-            get => (SplitFixedPanel)base.FixedPanel;
-            set => base.FixedPanel = (FixedPanel)value;
         }
 
         public new event EventHandler SplitterMoved;

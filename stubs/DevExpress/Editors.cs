@@ -512,8 +512,8 @@ namespace DevExpress.XtraEditors.Controls
 
         internal EditorButtonCollection Collection;
 
-        public ButtonPredefines Kind { get; set; }
-        public string Caption { get; set; } = "";
+        internal ButtonPredefines Kind { get; }
+        internal string Caption { get; } = "";
         public EditorButtonImageOptions ImageOptions { get; } = new EditorButtonImageOptions();
 
         public bool Visible

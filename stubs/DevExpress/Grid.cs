@@ -133,13 +133,11 @@ namespace DevExpress.XtraGrid.Views.Base
 
     public class FocusedRowChangedEventArgs : EventArgs
     {
-        public FocusedRowChangedEventArgs(int prevFocusedRowHandle, int focusedRowHandle)
+        public FocusedRowChangedEventArgs(int focusedRowHandle)
         {
-            PrevFocusedRowHandle = prevFocusedRowHandle;
             FocusedRowHandle = focusedRowHandle;
         }
 
-        public int PrevFocusedRowHandle { get; }
         public int FocusedRowHandle { get; }
     }
 
@@ -161,42 +159,36 @@ namespace DevExpress.XtraGrid.Views.Base
 
     public class CustomColumnDisplayTextEventArgs : EventArgs
     {
-        internal CustomColumnDisplayTextEventArgs(GridColumn column, object value, string displayText, int listSourceRowIndex)
+        internal CustomColumnDisplayTextEventArgs(GridColumn column, object value, string displayText)
         {
             Column = column;
             Value = value;
             DisplayText = displayText;
-            ListSourceRowIndex = listSourceRowIndex;
         }
 
         public GridColumn Column { get; }
         public object Value { get; }
         public string DisplayText { get; set; }
-        public int ListSourceRowIndex { get; }
     }
 
     public delegate void CustomColumnDisplayTextEventHandler(object sender, CustomColumnDisplayTextEventArgs e);
 
     public class RowCellCustomDrawEventArgs : EventArgs
     {
-        internal RowCellCustomDrawEventArgs(GraphicsCache cache, Rectangle bounds, int rowHandle, GridColumn column, object cellValue, string displayText)
+        internal RowCellCustomDrawEventArgs(GraphicsCache cache, Rectangle bounds, int rowHandle, GridColumn column, string displayText)
         {
             Cache = cache;
             Bounds = bounds;
             RowHandle = rowHandle;
             Column = column;
-            CellValue = cellValue;
             DisplayText = displayText;
         }
 
         public GraphicsCache Cache { get; }
-        public Graphics Graphics => Cache.Graphics;
         public Rectangle Bounds { get; }
         public int RowHandle { get; }
         public GridColumn Column { get; }
-        public object CellValue { get; }
         public string DisplayText { get; set; }
-        public AppearanceObject Appearance { get; } = new AppearanceObject();
         public bool Handled { get; set; }
     }
 
@@ -286,7 +278,7 @@ namespace DevExpress.XtraGrid.Views.Grid
 
         public GridView()
         {
-            Columns = new GridColumnCollection(this);
+            Columns = new GridColumnCollection();
         }
 
         public GridColumnCollection Columns { get; }
@@ -418,7 +410,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         {
             grid = dataGrid;
             grid.CurrentCellChanged += (s, e) => RaiseFocusChanged();
-            grid.SelectionChanged += (s, e) => SelectionChanged?.Invoke(this, new SelectionChangedEventArgs(CollectionChangeAction.Refresh, FocusedRowHandle));
+            grid.SelectionChanged += (s, e) => SelectionChanged?.Invoke(this, new SelectionChangedEventArgs());
             grid.CellFormatting += Grid_CellFormatting;
             grid.CellPainting += Grid_CellPainting;
             grid.ColumnWidthChanged += (s, e) => Layout?.Invoke(this, EventArgs.Empty);
@@ -525,9 +517,8 @@ namespace DevExpress.XtraGrid.Views.Grid
             var row = GetRow(handle);
             if (handle != lastHandle)
             {
-                var previous = lastHandle;
                 lastHandle = handle;
-                FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(previous, handle));
+                FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(handle));
             }
             if (!ReferenceEquals(row, lastRow))
             {
@@ -543,8 +534,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             var text = column.DisplayFormat.Format(e.Value);
             if (CustomColumnDisplayText != null && IsDataRow(e.RowIndex))
             {
-                var list = ListBindingHelper.GetList(GridControl.DataSource) as IList;
-                var args = new CustomColumnDisplayTextEventArgs(column, e.Value, text, list?.IndexOf(GetRow(e.RowIndex)) ?? e.RowIndex);
+                var args = new CustomColumnDisplayTextEventArgs(column, e.Value, text);
                 CustomColumnDisplayText(this, args);
                 text = args.DisplayText;
             }
@@ -557,7 +547,7 @@ namespace DevExpress.XtraGrid.Views.Grid
             if (CustomDrawCell == null || !IsDataRow(e.RowIndex) || e.ColumnIndex < 0 || !(grid.Columns[e.ColumnIndex].Tag is GridColumn column))
                 return;
             var text = Convert.ToString(e.FormattedValue);
-            var args = new RowCellCustomDrawEventArgs(new GraphicsCache(e.Graphics), e.CellBounds, e.RowIndex, column, e.Value, text);
+            var args = new RowCellCustomDrawEventArgs(new GraphicsCache(e.Graphics), e.CellBounds, e.RowIndex, column, text);
             CustomDrawCell(this, args);
             if (args.Handled)
             {
@@ -607,7 +597,6 @@ namespace DevExpress.XtraGrid.Columns
         private int width = 75;
 
         internal DataGridViewColumn GridColumnOf;
-        internal GridView View;
 
         public string Name { get; set; } = "";
         public string FieldName { get; set; } = "";
@@ -632,13 +621,13 @@ namespace DevExpress.XtraGrid.Columns
             set { visible = value; Apply(null); }
         }
 
-        public int VisibleIndex
+        internal int VisibleIndex
         {
             get => GridColumnOf != null && visible ? GridColumnOf.DisplayIndex : visibleIndex;
             set { visibleIndex = value; Apply(null); }
         }
 
-        public int Width
+        internal int Width
         {
             get => GridColumnOf?.Width ?? width;
             set { width = value; Apply(null); }
@@ -667,25 +656,10 @@ namespace DevExpress.XtraGrid.Columns
 
     public class GridColumnCollection : Collection<GridColumn>
     {
-        private readonly GridView view;
-
-        internal GridColumnCollection(GridView view)
-        {
-            this.view = view;
-        }
-
-        public GridColumn this[string fieldName] => this.FirstOrDefault(c => c.FieldName == fieldName) ?? this.FirstOrDefault(c => c.Name == fieldName);
-
         public void AddRange(GridColumn[] columns)
         {
             foreach (var column in columns)
                 Add(column);
-        }
-
-        protected override void InsertItem(int index, GridColumn item)
-        {
-            base.InsertItem(index, item);
-            item.View = view;
         }
     }
 

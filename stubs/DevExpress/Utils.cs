@@ -35,7 +35,6 @@ namespace DevExpress.Utils
         public bool UseFont { get; set; }
         public bool UseTextOptions { get; set; }
         public bool UseBackColor { get; set; }
-        public bool UseForeColor { get; set; }
     }
 
     public class TextOptions
@@ -47,7 +46,6 @@ namespace DevExpress.Utils
     public class AppearanceObject
     {
         public Font Font { get; set; }
-        public Color ForeColor { get; set; }
         public Color BackColor { get; set; }
         public AppearanceOptions Options { get; } = new AppearanceOptions();
         public TextOptions TextOptions { get; } = new TextOptions();
@@ -86,17 +84,17 @@ namespace DevExpress.Utils.Drawing
     /// <summary>Drawing surface handed to custom-draw events.</summary>
     public class GraphicsCache
     {
+        private readonly Graphics graphics;
+
         internal GraphicsCache(Graphics graphics)
         {
-            Graphics = graphics;
+            this.graphics = graphics;
         }
-
-        public Graphics Graphics { get; }
 
         public void FillRectangle(Color color, Rectangle rect)
         {
             using (var brush = new SolidBrush(color))
-                Graphics.FillRectangle(brush, rect);
+                graphics.FillRectangle(brush, rect);
         }
     }
 }
@@ -122,13 +120,5 @@ namespace DevExpress.Data
 
     public class SelectionChangedEventArgs : EventArgs
     {
-        public SelectionChangedEventArgs(System.ComponentModel.CollectionChangeAction action, int controllerRow)
-        {
-            Action = action;
-            ControllerRow = controllerRow;
-        }
-
-        public System.ComponentModel.CollectionChangeAction Action { get; }
-        public int ControllerRow { get; }
     }
 }
