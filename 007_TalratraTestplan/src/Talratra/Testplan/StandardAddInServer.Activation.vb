@@ -1,4 +1,5 @@
 Imports Inventor
+Imports Talratra.Testplan.Common.TestplanTypes
 
 Namespace Global.Talratra.Testplan
     ''' <summary>
@@ -20,6 +21,11 @@ Namespace Global.Talratra.Testplan
             mAddInApplication = New AddInApplication(mInventorApplication)
             AddHandler mAddInApplication.OptionsChanged, AddressOf OptionsChanged
             AddHandler mAddInApplication.FileUpgraded, AddressOf FileUpgraded
+
+            ' Stamp symbols are named VDA_Stamp_ + type key + angle; the style of the active type's
+            ' stamps is tracked by the add-in's own class.
+            TestplanTypeHandler.StampName = "VDA_Stamp_"
+            TestplanTypeHandler.Instance.StyleTracker = New StyleTracker(TestplanTypeHandler.Instance.ActiveType)
 
             RegisteredVersion = CheckLicense()
 
