@@ -134,6 +134,7 @@ namespace Inventor
     /// <summary>A straight edge of a view, in sheet coordinates.</summary>
     public class DrawingCurve : InvObject
     {
+        public new DrawingView Parent => Owner as DrawingView;
         public override ObjectTypeEnum Type => ObjectTypeEnum.kDrawingCurveObject;
         public CurveTypeEnum CurveType => CurveTypeEnum.kLineSegmentCurve;
         public Point2d StartPoint => Pt("Start");
@@ -167,10 +168,17 @@ namespace Inventor
     /// <summary>Base of annotations placed on a sheet: position, layer, leader, attached view curve.</summary>
     public class Annotation : InvObject, IPlaced
     {
+        public new Sheet Parent => Owner as Sheet;
+        /// <summary>Moving the object moves the root of its leader with it.</summary>
         public Point2d Position
         {
             get => Pt("Position");
-            set { SetPt("Position", value); Doc?.RaiseChange(CommandTypesEnum.kShapeEditCmdType); }
+            set
+            {
+                SetPt("Position", value);
+                Kids.OfType<LeaderNode>().FirstOrDefault()?.SetPt("Position", value);
+                Doc?.RaiseChange(CommandTypesEnum.kShapeEditCmdType);
+            }
         }
         Point2d IPlaced.Place => Position;
         public Layer Layer
@@ -192,8 +200,10 @@ namespace Inventor
     {
         readonly Annotation owner;
         internal Leader(Annotation o) { owner = o; }
-        public Coll<LeaderNode> AllNodes => new Coll<LeaderNode>(owner.Of<LeaderNode>);
-        public Coll<LeaderNode> AllLeafNodes => new Coll<LeaderNode>(() => owner.Of<LeaderNode>().Skip(1));
+        bool Any => owner.Kids.OfType<LeaderNode>().Any();
+        /// <summary>Nothing when the object has no leader.</summary>
+        public Coll<LeaderNode> AllNodes => Any ? new Coll<LeaderNode>(owner.Of<LeaderNode>) : null;
+        public Coll<LeaderNode> AllLeafNodes => Any ? new Coll<LeaderNode>(() => owner.Of<LeaderNode>().Skip(1)) : null;
         public LeaderNode RootNode => owner.Of<LeaderNode>().FirstOrDefault();
     }
 
@@ -371,6 +381,7 @@ namespace Inventor
 
     public class FeatureControlFrameRow : InvObject
     {
+        public new FeatureControlFrame Parent => Owner as FeatureControlFrame;
         public override ObjectTypeEnum Type => ObjectTypeEnum.kFeatureControlFrameRowObject;
         public GeometricCharacteristicEnum GeometricCharacteristic => (GeometricCharacteristicEnum)I("GeometricCharacteristic", 1);
         public string Tolerance => S("Tolerance");

@@ -45,7 +45,7 @@ namespace Inventor
             return string.Join("  ", parts);
         }
 
-        static string Esc(string s) => new string(s.Select(c => c < 128 ? c : '?').ToArray()).Replace("\\", "\\\\").Replace("(", "\\(").Replace(")", "\\)");
+        static string Esc(string s) => new string(s.Select(c => c < 256 ? c : '?').ToArray()).Replace("\\", "\\\\").Replace("(", "\\(").Replace(")", "\\)");
 
         public static void Write(DrawingDocument doc, string fileName)
         {
@@ -56,7 +56,7 @@ namespace Inventor
                 lines.AddRange(sheet.Kids.Where(k => !(k is AttributeSet) && !layers.Contains(k.S("Layer"))).Select(Describe));
                 return lines;
             }).ToList();
-            var objs = new List<string> { "<< /Type /Catalog /Pages 2 0 R >>", null, "<< /Type /Font /Subtype /Type1 /BaseFont /Helvetica >>" };
+            var objs = new List<string> { "<< /Type /Catalog /Pages 2 0 R >>", null, "<< /Type /Font /Subtype /Type1 /BaseFont /Helvetica /Encoding /WinAnsiEncoding >>" };
             var kids = new List<string>();
             foreach (var lines in pages)
             {
@@ -64,7 +64,7 @@ namespace Inventor
                 foreach (var l in lines.Take(64)) sb.Append("(" + Esc(l) + ") Tj T*\n");
                 sb.Append("ET");
                 objs.Add("<< /Length " + sb.Length + " >>\nstream\n" + sb + "\nendstream");
-                objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 842 595] /Resources << /Font << /F1 3 0 R >> >> /Contents " + objs.Count + " 0 R >>");
+                objs.Add("<< /Type /Page /Parent 2 0 R /MediaBox [0 0 595 842] /Resources << /Font << /F1 3 0 R >> >> /Contents " + objs.Count + " 0 R >>");
                 kids.Add(objs.Count + " 0 R");
             }
             objs[1] = "<< /Type /Pages /Kids [" + string.Join(" ", kids) + "] /Count " + kids.Count + " >>";
@@ -79,7 +79,7 @@ namespace Inventor
             pdf.Append("xref\n0 ").Append(objs.Count + 1).Append("\n0000000000 65535 f \n");
             foreach (var o in offsets) pdf.Append(o.ToString("D10")).Append(" 00000 n \n");
             pdf.Append("trailer\n<< /Size ").Append(objs.Count + 1).Append(" /Root 1 0 R >>\nstartxref\n").Append(xref).Append("\n%%EOF\n");
-            File.WriteAllBytes(fileName, Encoding.ASCII.GetBytes(pdf.ToString()));
+            File.WriteAllBytes(fileName, Encoding.GetEncoding(28591).GetBytes(pdf.ToString()));
         }
     }
 }

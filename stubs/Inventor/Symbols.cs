@@ -227,12 +227,14 @@ namespace Inventor
             sheet.Doc.RaiseChange(CommandTypesEnum.kShapeEditCmdType);
             return s;
         }
-        /// <summary>The first point is the symbol's place; the last item the leader's attachment (a geometry intent).</summary>
+        /// <summary>The first point is the symbol's place; the last item the leader's attachment: a geometry intent on a
+        /// view curve or on an object placed on the sheet (not on a part of one, such as a frame row or a table cell).</summary>
         public SketchedSymbol AddWithLeader(object definition, ObjectCollection leaderPoints, double rotation = 0, double scale = 1,
                                             object promptStrings = null, bool symbolAtLeaderEnd = true, bool staticSymbol = true)
         {
-            if (leaderPoints.Count < 2 || !(leaderPoints[leaderPoints.Count] is GeometryIntent intent))
-                throw new ArgumentException("A leader needs a position and a geometry intent.");
+            if (leaderPoints.Count < 2 || !(leaderPoints[leaderPoints.Count] is GeometryIntent intent) ||
+                !(intent.Geometry is Annotation || intent.Geometry is DrawingCurve))
+                throw new ArgumentException("A leader needs a position and a geometry intent on sheet geometry.");
             var s = Add(definition, (Point2d)leaderPoints[1], rotation, scale, promptStrings);
             s.Static = staticSymbol;
             foreach (var p in leaderPoints.L)
@@ -310,7 +312,7 @@ namespace Inventor
 
     public class Cell : InvObject
     {
-        public override object Parent => Owner?.Owner;
+        public new CustomTable Parent => Owner?.Owner as CustomTable;
         public string Value { get => S("Value"); set => Set("Value", value); }
     }
 

@@ -53,7 +53,7 @@ namespace InventorHost
                 var at = ToScreen(a.Position);
                 if (a is SketchedSymbol s && s.Definition != null)
                 {
-                    if (s.LeaderVisible)
+                    if (s.LeaderVisible && s.Leader.AllNodes != null)
                         foreach (var pair in s.Leader.AllNodes.Cast<LeaderNode>().Zip(s.Leader.AllNodes.Cast<LeaderNode>().Skip(1), (x, y) => (x, y)))
                             g.DrawLine(pen, ToScreen(pair.x.Position), ToScreen(pair.y.Position));
                     foreach (var k in s.Definition.Sketch.Kids)
@@ -79,7 +79,7 @@ namespace InventorHost
                     string text = a is ChamferNote cn ? cn.Text : a is DrawingDimension d ? d.Text.Text : a is DrawingNote n ? n.Text
                         : a is FeatureControlFrame f ? "[" + string.Join("|", f.FeatureControlFrameRows.Cast<FeatureControlFrameRow>().Select(r => r.GeometricCharacteristic.ToString().Substring(1) + " " + r.Tolerance + " " + r.DatumOne)) + "]"
                         : a is SurfaceTextureSymbol t ? "\u221A " + t.SamplingLength : a is CustomTable ct ? "Table " + ct.Title : a.GetType().Name;
-                    foreach (LeaderNode node in a.Leader.AllNodes) g.FillEllipse(brush, ToScreen(node.Position).X - 2, ToScreen(node.Position).Y - 2, 4, 4);
+                    if (a.Leader.AllNodes != null) foreach (LeaderNode node in a.Leader.AllNodes) g.FillEllipse(brush, ToScreen(node.Position).X - 2, ToScreen(node.Position).Y - 2, 4, 4);
                     g.DrawString(text, Font, brush, at.X - g.MeasureString(text, Font).Width / 2, at.Y - Font.Height / 2);
                 }
             }
