@@ -22,7 +22,7 @@ Public Class InventorAddInTests
     ''' </summary>
     Private Sub Start(ByVal DrawingXml As String)
         Dim lDrawing As String = Path.Combine(Path.GetTempPath(), "InventorAddInTests.idw.xml")
-        System.IO.File.WriteAllText(lDrawing, DrawingXml)
+        System.IO.File.WriteAllText(lDrawing, If(DrawingXml, System.IO.File.ReadAllText(ExampleDrawing())))
         mApplication = New Inventor.Application()
         mApplication.Open(lDrawing)
 
@@ -46,7 +46,7 @@ Public Class InventorAddInTests
 
     ''' <summary>
     ''' Runs the action while a timer notes and closes each message box (a form under Mono) and clicks the
-    ''' Save button of any other dialog.
+    ''' Save or Continue filter button of any other dialog.
     ''' </summary>
     Private Sub Answering(ByVal Action As Action)
         Using lTimer As New Timer With {.Interval = 100}
@@ -56,7 +56,7 @@ Public Class InventorAddInTests
                                                 mMessages.Add(lForm.Text)
                                                 lForm.Close()
                                             Else
-                                                Buttons(lForm).FirstOrDefault(Function(b) b.Text = "Save")?.PerformClick()
+                                                Buttons(lForm).FirstOrDefault(Function(b) b.Text = "Save" OrElse b.Text = "Continue filter")?.PerformClick()
                                             End If
                                         Next
                                     End Sub
@@ -64,6 +64,17 @@ Public Class InventorAddInTests
             Action()
         End Using
     End Sub
+
+    ''' <summary>
+    ''' The host stand-in's example drawing: a shaft in two views with toleranced dimensions and notes.
+    ''' </summary>
+    Private Shared Function ExampleDrawing() As String
+        Dim lFolder As String = AppDomain.CurrentDomain.BaseDirectory
+        Do Until System.IO.File.Exists(Path.Combine(lFolder, "stubs", "InventorHost", "Example.idw.xml"))
+            lFolder = Path.GetDirectoryName(lFolder.TrimEnd(Path.DirectorySeparatorChar))
+        Loop
+        Return Path.Combine(lFolder, "stubs", "InventorHost", "Example.idw.xml")
+    End Function
 
     Private Shared Function Buttons(ByVal Parent As Control) As IEnumerable(Of Button)
         Return Parent.Controls.OfType(Of Button)().Concat(Parent.Controls.Cast(Of Control)().SelectMany(Function(c) Buttons(c)))
@@ -108,6 +119,36 @@ Public Class InventorAddInTests
         Assert.Equal(1, lStamp.AttributeSets("TPAUTOMATION")("NUMBER").Value)
         Assert.Equal("1", lStamp.GetResultText(lStamp.Definition.Sketch.TextBoxes(1)))
         Assert.Single(mMessages)
+        mAddIn.Deactivate()
+    End Sub
+
+    <Fact>
+    Public Sub AutomaticStampingStampsEveryAnnotationOfTheSheetOnce()
+        Start(Nothing)
+        Dim lSheet As Sheet = CType(mApplication.ActiveDocument, DrawingDocument).ActiveSheet
+
+        Answering(Sub() CType(mControls("CmdAutomaticCreateStamp"), ButtonDefinition).Execute())
+
+        ' Four dimensions, the hole and chamfer notes, the note, the surface symbol and the frame's two rows.
+        Dim lNumbers = lSheet.SketchedSymbols.Cast(Of SketchedSymbol)().Select(Function(s) CInt(s.AttributeSets("TPAUTOMATION")("NUMBER").Value))
+        Assert.Equal(Enumerable.Range(1, 10), lNumbers.OrderBy(Function(n) n))
+        mAddIn.Deactivate()
+    End Sub
+
+    <Fact>
+    Public Sub ExportWritesTheStampedDimensionsWithTheirDeviations()
+        Start(Nothing)
+        Answering(Sub() CType(mControls("CmdAutomaticCreateStamp"), ButtonDefinition).Execute())
+        Dim lFile As String = Path.Combine(Path.GetTempPath(), "InventorAddInTests.csv")
+        Dim lHasBubbles As Boolean
+
+        Assert.True(CBool(CType(mAddIn.Automation, Object).Export(lFile, "", True, False, False, False, "", lHasBubbles)))
+
+        Dim lLines As String() = System.IO.File.ReadAllLines(lFile)
+        Assert.Contains(lLines, Function(l) l.EndsWith(";160.0;-0.1;0.1;mm"))
+        Assert.Contains(lLines, Function(l) l.EndsWith(";20.000;0.000;0.021;mm"))
+        Assert.Contains(lLines, Function(l) l.EndsWith(";45.0;-0.5;0.5;°"))
+        Assert.StartsWith("%PDF", System.IO.File.ReadAllText(Path.ChangeExtension(lFile, ".pdf")))
         mAddIn.Deactivate()
     End Sub
 
