@@ -107,8 +107,8 @@ namespace Talratra.Testplan.Common.Settings
         }
 
         /// <summary>
-        /// The common settings file is copied to the new folder when it is not there yet, then
-        /// read from there.
+        /// The common settings read so far are written to the new folder when it has no common
+        /// settings file yet (callers may set CommonSettingsPath before), then read from there.
         /// </summary>
         public void UpdateCommonSettingsPath(string newSettingsPath)
         {
@@ -117,9 +117,8 @@ namespace Talratra.Testplan.Common.Settings
                 if (string.IsNullOrEmpty(newSettingsPath)) return;
                 Directory.CreateDirectory(newSettingsPath);
 
-                string oldFile = Path.Combine(CommonSettingsPath, COMMONSETTINGS_FILENAME);
                 string newFile = Path.Combine(newSettingsPath, COMMONSETTINGS_FILENAME);
-                if (File.Exists(oldFile) && !File.Exists(newFile)) File.Copy(oldFile, newFile);
+                if (!File.Exists(newFile)) _commonSettings.WriteXml(newFile);
 
                 CommonSettingsPath = newSettingsPath;
                 _commonSettings = new SettingsStore();

@@ -191,6 +191,17 @@ namespace Talratra.Testplan.SolidWorks.Settings
             }
         }
 
+        /// <summary>
+        /// The licence web service of the cloud mode.
+        /// </summary>
+        private string WebServiceUrl
+        {
+            get
+            {
+                return CommonSettings.GetCustomStringValue("WebServiceUrl", "https://license.vendor.example/");
+            }
+        }
+
         private string LicenseFile
         {
             get
@@ -357,6 +368,9 @@ namespace Talratra.Testplan.SolidWorks.Settings
             CommonSettings.UpdateCommonSettingsPath(newPath);
             TableSettingsHandler.UpdateCommonSettingsPath(newPath);
             CalculationSettingsHandler.UpdateCommonSettingsPath(newPath);
+            TestplanTypeSettings.UpdateCommonSettingsPath(newPath);
+            _licenseSettings.UpdateCommonSettingsPath(newPath);
+            FilePropertySettings.UpdateCommonSettingsPath(newPath);
         }
         #endregion
         #region INIT_SETTINGS
@@ -425,7 +439,7 @@ namespace Talratra.Testplan.SolidWorks.Settings
                 EnumLicenseMode.Network,
                 EnumLicenseMode.Cloud
             });
-            _nativeLicenseSettings.WebServiceUrl = "https://license.vendor.example/";
+            _nativeLicenseSettings.WebServiceUrl = WebServiceUrl;
             _nativeLicenseSettings.CustomerNumber = _licenseSettings.CustomerNumber;
             _nativeLicenseSettings.Version = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString();
         }

@@ -12,11 +12,31 @@ namespace Talratra.Testplan.SolidWorks.FileProperties.Settings
     /// </summary>
     public class SettingsHandler
     {
-        private readonly string _settingsFile;
+        private string _settingsFile;
 
         public SettingsHandler(string commonSettingsPath)
         {
+            Load(commonSettingsPath);
+        }
+
+        /// <summary>
+        /// The file is copied to the new folder when that folder has none, then the list is read
+        /// from there.
+        /// </summary>
+        public void UpdateCommonSettingsPath(string newSettingsPath)
+        {
+            string newFile = Path.Combine(newSettingsPath, "FileProperties.settings");
+            if (File.Exists(_settingsFile) && !File.Exists(newFile))
+            {
+                File.Copy(_settingsFile, newFile);
+            }
+            Load(newSettingsPath);
+        }
+
+        private void Load(string commonSettingsPath)
+        {
             _settingsFile = Path.Combine(commonSettingsPath, "FileProperties.settings");
+            Properties.Clear();
             if (!File.Exists(_settingsFile))
             {
                 return;
