@@ -83,16 +83,34 @@ namespace Inventor
         }
     }
 
+    /// <summary>The loaded add-ins by client id: the PDF translator and those the host loaded.</summary>
     public class ApplicationAddIns
     {
-        public object ItemById(string clientId) =>
-            clientId.ToUpperInvariant() == TranslatorAddIn.PdfId ? new TranslatorAddIn() : throw new ArgumentException("No add-in " + clientId);
+        readonly List<ApplicationAddIn> addIns = new List<ApplicationAddIn> { new TranslatorAddIn() };
+        /// <summary>The host's part: enters a loaded add-in under its class id ("{GUID}").</summary>
+        public ApplicationAddIn Add(ApplicationAddInServer server)
+        {
+            var addIn = new ApplicationAddIn { ClientId = "{" + server.GetType().GUID.ToString().ToUpperInvariant() + "}", Server = server };
+            addIns.Add(addIn);
+            return addIn;
+        }
+        public ApplicationAddIn ItemById(string clientId) =>
+            addIns.FirstOrDefault(a => string.Equals(a.ClientId, clientId, StringComparison.OrdinalIgnoreCase)) ?? throw new ArgumentException("No add-in " + clientId);
+    }
+
+    public class ApplicationAddIn
+    {
+        internal ApplicationAddInServer Server;
+        public string ClientId { get; internal set; }
+        /// <summary>What the add-in hands to programs that drive the application.</summary>
+        public object Automation => Server?.Automation;
     }
 
     /// <summary>The PDF translator: writes a plain PDF that lists each sheet and its annotations (no rendering).</summary>
-    public class TranslatorAddIn
+    public class TranslatorAddIn : ApplicationAddIn
     {
         internal const string PdfId = "{0AC6FD96-2F4D-42CE-8BE0-8AEA580399E4}";
+        public TranslatorAddIn() { ClientId = PdfId; }
         public bool HasSaveCopyAsOptions(object source, TranslationContext context, NameValueMap options) => true;
         public void SaveCopyAs(object source, TranslationContext context, NameValueMap options, DataMedium targetData) =>
             PdfWriter.Write((DrawingDocument)source, targetData.FileName);

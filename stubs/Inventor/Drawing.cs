@@ -372,6 +372,7 @@ namespace Inventor
     public class FeatureControlFrameRow : InvObject
     {
         public override ObjectTypeEnum Type => ObjectTypeEnum.kFeatureControlFrameRowObject;
+        public new FeatureControlFrame Parent => (FeatureControlFrame)Owner;
         public GeometricCharacteristicEnum GeometricCharacteristic => (GeometricCharacteristicEnum)I("GeometricCharacteristic", 1);
         public string Tolerance => S("Tolerance");
         public string LowerTolerance => S("LowerTolerance");

@@ -1,5 +1,6 @@
 // Stand-in for the Autodesk Inventor host program: does the host's part and no more. It opens the drawing
-// file named on the command line, creates the add-in class whose ProgId fits (no COM), activates it, raises
+// file named on the command line, creates the add-in class whose ProgId fits (no COM), enters it among the
+// application's add-ins (ApplicationAddIns.ItemById(clientId).Automation hands out its Automation), activates it, raises
 // the drawing environment's activation, shows the ribbon the add-in built, lists the sheet's annotations for
 // selecting, passes clicks on the sheet to the running interaction, and saves the drawing on close.
 using System;
@@ -47,6 +48,7 @@ namespace InventorHost
             Size = new Size(1280, 860);
             var doc = (DrawingDocument)app.Open(drawingFile);
             addIn = CreateAddIn(addInFile, progId);
+            app.ApplicationAddIns.Add(addIn);
             addIn.Activate(new ApplicationAddInSite(app), true);
             app.UserInterfaceManager.UserInterfaceEvents.RaiseEnvironmentChange(DrawingEnvironment, EnvironmentStateEnum.kActivateEnvironmentState);
 

@@ -1,0 +1,172 @@
+Imports System.IO
+Imports System.Runtime.InteropServices
+Imports DocumentFormat.OpenXml.Packaging
+Imports DocumentFormat.OpenXml.Spreadsheet
+Imports Inventor
+Imports Talratra.Testplan.Common.Export
+Imports Talratra.Testplan.Common.TestplanTypes
+
+''' <summary>
+''' The export of the Inventor add-in (007) in the Inventor stand-in: interactive through the export
+''' command with its dialogs answered, and by automation through the add-in's Automation object as
+''' the host hands it out. The drawing is stamped by the add-in's automatic stamp command.
+''' </summary>
+Public Class InventorExportTests
+
+    Private Const Prefix As String = "TALRATRA:InventorTestplanAutomation:"
+    Private Const Header As String = "Number;Name;Nominal value;Lower deviation;Upper deviation;Unit"
+    Private Const LengthRow As String = ";;160.0;-0.1;0.1;mm"
+    Private Const BoreRow As String = ";;20.000;0.000;0.021;mm"
+    Private Const Drawing As String = "<DrawingDocument><Layer Name=""Testplan"" /><Sheet Name=""Sheet:1"" Width=""42"" Height=""29.7"">" &
+        "<DrawingView Name=""Front"" Position=""14 15"" Width=""18"" Height=""10""><DrawingCurve Start=""6 11"" End=""22 11"" />" &
+        "<DrawingCurve Start=""22 11"" End=""22 19"" /><DrawingCurve Start=""22 19"" End=""6 19"" /><DrawingCurve Start=""6 19"" End=""6 11"" /></DrawingView>" &
+        "<LinearGeneralDimension Name=""Length"" View=""Front"" CurveOne=""3"" CurveTwo=""1"" Position=""14 21"" Text=""160 ±0,1"" ModelValue=""16"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""1"" />" &
+        "<DiameterGeneralDimension Name=""Bore"" View=""Front"" CurveOne=""1"" Position=""3 16"" Text=""Ø20 H7"" ModelValue=""2"" Precision=""0"" TolerancePrecision=""3"" ToleranceType=""10"" HoleTolerance=""H7"" Upper=""0.0021"" Lower=""0"" />" &
+        "</Sheet></DrawingDocument>"
+
+    Private ReadOnly mFolder As String = Path.Combine(Path.GetTempPath(), "InventorExportTests")
+    Private ReadOnly mTarget As String = Path.Combine(mFolder, "out", "plan")
+    Private ReadOnly mTemplates As String = Path.GetDirectoryName(GetType(ExportHandler).Assembly.Location)
+    Private mApplication As Inventor.Application
+    Private mAddIn As ApplicationAddInServer
+    Private mForms As New List(Of String)
+    Private mControls As New Dictionary(Of String, ControlDefinition)
+
+    Public Sub New()
+        Threading.Thread.CurrentThread.CurrentCulture = Globalization.CultureInfo.GetCultureInfo("en-US")
+        If Directory.Exists(mFolder) Then Directory.Delete(mFolder, True)
+        Directory.CreateDirectory(Path.GetDirectoryName(mTarget))
+    End Sub
+
+    ''' <summary>
+    ''' Opens the drawing, creates the add-in by its ProgId, enters it among the application's add-ins
+    ''' as the host does, activates it and collects its ribbon controls.
+    ''' </summary>
+    Private Function Start(ByVal DrawingXml As String) As DrawingDocument
+        Dim lDrawing As String = Path.Combine(mFolder, "shaft.idw.xml")
+        System.IO.File.WriteAllText(lDrawing, DrawingXml)
+        mApplication = New Inventor.Application()
+        mApplication.Open(lDrawing)
+        Dim lType As Type = GetType(Talratra.Testplan.AddInApplication).Assembly.GetTypes().Single(
+            Function(t) t.GetCustomAttributes(GetType(ProgIdAttribute), False).Cast(Of ProgIdAttribute)().Any(
+                Function(p) p.Value = "Talratra.Testplan.Inventor.StandardAddInServer"))
+        mAddIn = CType(Activator.CreateInstance(lType), ApplicationAddInServer)
+        mApplication.ApplicationAddIns.Add(mAddIn)
+        Answering(Sub() mAddIn.Activate(New ApplicationAddInSite(mApplication), True), Nothing)
+        mApplication.UserInterfaceManager.UserInterfaceEvents.RaiseEnvironmentChange("DLxDrawingEnvironment",
+                                                                                      EnvironmentStateEnum.kActivateEnvironmentState)
+        For Each lPanel As RibbonPanel In mApplication.UserInterfaceManager.Ribbons("Drawing").RibbonTabs("id_TabTestPlan").RibbonPanels
+            For Each lControl As CommandControl In lPanel.CommandControls
+                For Each lDefinition In lControl.Popup.DefaultIfEmpty(lControl.ControlDefinition).Where(Function(d) d IsNot Nothing)
+                    mControls(lDefinition.InternalName.Replace(Prefix, "")) = lDefinition
+                Next
+            Next
+        Next
+        Return CType(mApplication.ActiveDocument, DrawingDocument)
+    End Function
+
+    ''' <summary>
+    ''' Stamps every drawing element by the automatic stamp command, without a filter.
+    ''' </summary>
+    Private Sub StampAll()
+        Answering(Sub() Execute("CmdAutomaticCreateStamp"), Sub(f) Click(f, "btnContinueNoFilter"))
+    End Sub
+
+    ''' <summary>
+    ''' Behind the licence check: the disabled button's definition is executed directly.
+    ''' </summary>
+    Private Sub Execute(ByVal Name As String)
+        CType(mControls(Name), ButtonDefinition).Execute()
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action while a timer notes each open form by type, closes message boxes and hands
+    ''' the other forms to Answer.
+    ''' </summary>
+    Private Sub Answering(ByVal Action As Action, ByVal Answer As Action(Of Form))
+        Using lTimer As New Timer With {.Interval = 100}
+            AddHandler lTimer.Tick, Sub()
+                                        For Each lForm As Form In System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Visible).ToList()
+                                            mForms.Add(lForm.GetType().Name)
+                                            If lForm.GetType().DeclaringType Is GetType(MessageBox) OrElse Answer Is Nothing Then lForm.Close() Else Answer(lForm)
+                                        Next
+                                    End Sub
+            lTimer.Start()
+            Action()
+        End Using
+    End Sub
+
+    Private Shared Function Find(ByVal Parent As Form, ByVal Name As String) As System.Windows.Forms.Control
+        Return Parent.Controls.Find(Name, True).Single()
+    End Function
+
+    Private Shared Sub Click(ByVal Parent As Form, ByVal Name As String)
+        CType(Find(Parent, Name), Button).PerformClick()
+    End Sub
+
+    ''' <summary>
+    ''' Runs the export command: the options dialog gets the file type of the target's extension, the
+    ''' target and the named check boxes ticked (the others cleared); the validation dialog is
+    ''' answered with ValidationButton; every other dialog is closed.
+    ''' </summary>
+    Private Sub ExportInteractive(ByVal Target As String, ByVal ValidationButton As String, ByVal ParamArray Checked As String())
+        mForms.Clear()
+        Answering(Sub() Execute("CmdExport"),
+                  Sub(f)
+                      Select Case f.GetType().Name
+                          Case "frmExportOptions"
+                              Dim lFileType = CType(Find(f, "cmbFileType"), ComboBox)
+                              lFileType.SelectedItem = lFileType.Items.Cast(Of ExportFileType)().Single(Function(t) t.Extension = Path.GetExtension(Target))
+                              Find(f, "txtTargetFileName").Text = Target
+                              For Each lCheck In {"chkHideWorksheet", "chkCreatePDFTarget", "chkCreatePDFSource", "chkExportAuthorData", "chkAddTolerances"}
+                                  CType(Find(f, lCheck), CheckBox).Checked = Checked.Contains(lCheck)
+                              Next
+                              Click(f, "btnExport")
+                          Case "frmExportValidation"
+                              Click(f, ValidationButton)
+                          Case Else
+                              f.Close()
+                      End Select
+                  End Sub)
+    End Sub
+
+    Private Function ExportSettings() As Talratra.Testplan.Common.Export.SettingsHandler
+        Return Talratra.Testplan.SettingsHandler.GetHandler().GetCustomSettingsHandlerByName("ExportSettingsHandler")
+    End Function
+
+    Private Shared Function PdfText(ByVal FileName As String) As String
+        Return System.IO.File.ReadAllText(FileName)
+    End Function
+
+    <Fact>
+    Public Sub CsvWithPdfsAndAuthorDataHidesTheStampLayerOnlyInTheAuthorPdf()
+        Dim lDocument = Start(Drawing)
+        Dim lType = TestplanTypeHandler.Instance.ActiveType
+        Dim lLayer = lType.Layer
+        lType.Layer = "Testplan"
+        Try
+            StampAll()
+            Assert.Equal(2, lDocument.ActiveSheet.SketchedSymbols.Count)
+
+            ExportInteractive(mTarget & ".csv", Nothing, "chkCreatePDFTarget", "chkCreatePDFSource", "chkExportAuthorData")
+
+            Dim lLines = System.IO.File.ReadAllLines(mTarget & ".csv", System.Text.Encoding.Default)
+            Assert.Equal(Header, lLines(0))
+            Assert.Equal({"1" & BoreRow, "2" & LengthRow}, lLines.Skip(1).OrderBy(Function(l) l).ToArray())
+            Assert.Contains("VDA_Stamp_", PdfText(mTarget & ".pdf"))
+            Assert.Contains("VDA_Stamp_", PdfText(Path.Combine(mFolder, "plan.pdf")))
+            Assert.DoesNotContain("VDA_Stamp_", PdfText(mTarget & "_Author.pdf"))
+            Assert.Contains("Length", PdfText(mTarget & "_Author.pdf"))
+            Assert.True(lDocument.StylesManager.Layers("Testplan").Visible)
+            Assert.Contains("plan_Author.pdf", System.IO.File.ReadAllText(mTarget & ".tpp"))
+            Assert.Equal({"frmExportOptions", "frmExportSuccess"}, mForms.Distinct())
+            ' The choices are kept for the next export.
+            Assert.Equal(".csv", ExportSettings().ExportOptions.DefaultFileType.Extension)
+            Assert.True(ExportSettings().ExportOptions.DefaultExportAuthorData)
+        Finally
+            lType.Layer = lLayer
+            mAddIn?.Deactivate()
+        End Try
+    End Sub
+
+End Class
