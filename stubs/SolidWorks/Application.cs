@@ -103,7 +103,7 @@ namespace SolidWorks.Interop.sldworks
             (document as DrawingDoc)?.RaiseDestroy();
             Documents.Remove(document);
             ActiveDoc = Documents.FirstOrDefault();
-            ActiveDocChangeNotify?.Invoke();
+            if (ActiveDoc != null) ActiveDocChangeNotify?.Invoke();
         }
 
         public void RaiseIdle() => OnIdleNotify?.Invoke();
