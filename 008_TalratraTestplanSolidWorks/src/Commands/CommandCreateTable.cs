@@ -71,7 +71,8 @@ namespace Talratra.Testplan.SolidWorks.Commands
             var settings = _addinApplication.SettingsHandler;
             var tableOptions = new Common.Tables.UI.frmTableOptions(settings.FormSettings);
             tableOptions.Init(settings, settings.TableAddCommonTolerances, settings.TableToleranceClass, settings.TableTableDefinition, settings.TableSettingsHandler.TableDefinitionList);
-            if (tableOptions.ShowDialog() == System.Windows.Forms.DialogResult.Cancel)
+            // Without a table definition (none configured yet) there is no table to place.
+            if (tableOptions.ShowDialog() == System.Windows.Forms.DialogResult.Cancel || tableOptions.SelectedTableDefinition == null)
             {
                 return;
             }
@@ -160,7 +161,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
                         {
                             if (i < line[step].Length)
                             {
-                                table[currentRow, i] = line[step][i].Trim();
+                                table[currentRow, i] = line[step][i]?.Trim();
                             }
                             table.set_CellTextHorizontalJustification(currentRow, i, GetTextAlignment(column.Alignment));
                         }
