@@ -383,7 +383,6 @@ namespace Inventor
     {
         public new FeatureControlFrame Parent => Owner as FeatureControlFrame;
         public override ObjectTypeEnum Type => ObjectTypeEnum.kFeatureControlFrameRowObject;
-        public new FeatureControlFrame Parent => (FeatureControlFrame)Owner;
         public GeometricCharacteristicEnum GeometricCharacteristic => (GeometricCharacteristicEnum)I("GeometricCharacteristic", 1);
         public string Tolerance => S("Tolerance");
         public string LowerTolerance => S("LowerTolerance");
