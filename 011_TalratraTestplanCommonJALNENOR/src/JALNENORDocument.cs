@@ -73,8 +73,8 @@ namespace Talratra.Testplan.Common.JALNENOR
         }
 
         /// <summary>
-        /// Errors: a characteristic without number or description, or whose lower limit lies above its upper
-        /// limit. Warnings: no part number; a characteristic with neither nominal value nor limits.
+        /// Errors: a characteristic without number, or whose lower limit lies above its upper limit.
+        /// Warnings: no part number; a characteristic without description or with neither nominal value nor limits.
         /// </summary>
         private void Validate(List<ValidationResult> results)
         {
@@ -92,7 +92,7 @@ namespace Talratra.Testplan.Common.JALNENOR
                 }
                 if (string.IsNullOrWhiteSpace(c.K2002))
                 {
-                    results.Add(Missing(EnumValidationErrorType.Error, name, "K2002"));
+                    results.Add(Missing(EnumValidationErrorType.Warning, name, "K2002"));
                 }
                 if (c.K2110 > c.K2111)
                 {

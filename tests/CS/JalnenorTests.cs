@@ -29,10 +29,10 @@ namespace Talratra.Tests
         }
 
         [Fact]
-        public void RefusesToWriteACharacteristicWithoutDescription()
+        public void RefusesToWriteACharacteristicWithoutNumber()
         {
             JALNENORDocument document = new JALNENORDocument();
-            document.Characteristics.Add(new JALNENORCharacteristic { K2001 = "1", K2101 = 3 });
+            document.Characteristics.Add(new JALNENORCharacteristic { K2101 = 3 });
             string file = Path.Combine(Path.GetTempPath(), Path.GetRandomFileName());
 
             SaveResult result = document.Save(file);
@@ -40,7 +40,8 @@ namespace Talratra.Tests
             Assert.Equal(EnumSaveResultType.ValidationFailed, result.ResultType);
             Assert.False(File.Exists(file));
             ValidationResult error = Assert.Single(result.ValidationResults, r => r.ErrorType == EnumValidationErrorType.Error);
-            Assert.Contains("K2002", error.Message);
+            Assert.Contains("K2001", error.Message);
+            Assert.Contains(result.ValidationResults, r => r.ErrorType == EnumValidationErrorType.Warning && r.Message.Contains("K2002"));
             Assert.Contains(result.ValidationResults, r => r.ErrorType == EnumValidationErrorType.Warning && r.Message.Contains("K1001"));
         }
     }
