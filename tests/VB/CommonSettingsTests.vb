@@ -66,6 +66,8 @@ Public Class CommonSettingsTests
         tables.ReloadSettings()
         tables.TableDefinitionList.Single().Columns.First().Width = 123
         tables.Save()
+        ' A new types handler registers itself for the whole process: the add-in's own is put back at the end.
+        Dim registered = TestplanTypeHandler.SettingsHandler
         Dim type As New TestplanType With {.Key = "A", .DisplayName = "Main", .Layer = "Stamps"}
         type.StampDefinition.Radius = 0.8
         Dim types As New TestplanTypes.SettingsHandler(settings.Folder, type)
@@ -86,6 +88,7 @@ Public Class CommonSettingsTests
         Assert.Equal({"A", "B"}, typesAgain.TestplanTypes.Select(Function(t) t.Key).ToArray())
         Assert.Equal(0.8, typesAgain.TestplanTypes(0).StampDefinition.Radius)
         Assert.Same(typesAgain.TestplanTypes(1), TestplanTypeHandler.Instance.GetTypeByKey("b"))
+        TestplanTypeHandler.SettingsHandler = registered
     End Sub
 
     <Fact>

@@ -68,10 +68,10 @@ Public Class InventorTypesTests
     ''' <summary>
     ''' Runs the action while a timer answers the topmost open form: message boxes are noted and answered Yes
     ''' (or closed), any other form goes to Answer, which also gets Nothing while no form is open. The answer is
-    ''' posted, so that a dialog it opens is answered from the timer again.
+    ''' posted, so that a dialog it opens is answered from the timer again, and dropped once the action is over.
     ''' </summary>
     Private Sub Answering(ByVal Action As Action, ByVal Answer As Action(Of Form))
-        Dim lPending As Boolean
+        Dim lPending, lDone As Boolean
         Using lTimer As New Timer With {.Interval = 100}
             AddHandler lTimer.Tick,
                 Sub()
@@ -80,6 +80,7 @@ Public Class InventorTypesTests
                     Threading.SynchronizationContext.Current.Post(
                         Sub(state)
                             lPending = False
+                            If lDone Then Return
                             Dim lForm As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
                             Try
                                 If lForm IsNot Nothing AndAlso lForm.GetType().DeclaringType Is GetType(MessageBox) Then
@@ -96,7 +97,11 @@ Public Class InventorTypesTests
                         End Sub, Nothing)
                 End Sub
             lTimer.Start()
-            Action()
+            Try
+                Action()
+            Finally
+                lDone = True
+            End Try
         End Using
     End Sub
 
