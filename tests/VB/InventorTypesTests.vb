@@ -122,7 +122,7 @@ Public Class InventorTypesTests
         mDocument.SelectSet.Clear()
         mDocument.SelectSet.Select(mDocument.ActiveSheet.DrawingDimensions(Dimension))
         Dim lBefore = Stamps().ToList()
-        Execute("CmdCreateStamp", Sub(f) All(Of Button)(If(f, New Form)).FirstOrDefault(Function(b) b.Text = "Save")?.PerformClick())
+        Execute("CmdCreateStamp", Sub(f) If f IsNot Nothing Then All(Of Button)(f).FirstOrDefault(Function(b) b.Text = "Save")?.PerformClick())
         Return Stamps().Except(lBefore).Single()
     End Function
 
