@@ -61,6 +61,8 @@ Public Class PasswordHash
         Dim PBKDF2_ITERATIONS As Integer
         Dim HASH_BYTE_SIZE As Integer
         Dim params() As String = CorrectHash.Split(":")
+        ' A stored value that is no hash (such as an unset placeholder) matches no password.
+        If params.Length <> 3 Then Return False
 
         PBKDF2_ITERATIONS = Integer.Parse(params(ITERATION_INDEX))
         Dim Salt As Byte() = Convert.FromBase64String(params(SALT_INDEX))
