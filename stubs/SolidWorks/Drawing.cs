@@ -200,6 +200,7 @@ namespace SolidWorks.Interop.sldworks
 
         /// <summary>The value; the configuration arguments are not used (drawings have none).</summary>
         public double[] GetValue3(int whichConfigurations, object configNames) => new[] { Value };
+        public int SetValue3(double value, int whichConfigurations, object configNames) { Value = value; return 0; }
         /// <summary>swDimensionParamType_e.</summary>
         public new int GetType() => ParameterType;
         public MathVector DimensionLineDirection => new MathVector(Direction);
@@ -487,7 +488,11 @@ namespace SolidWorks.Interop.sldworks
         public int Visible { get; set; } = (int)swBlockInstanceVisibility_e.swBlockInstanceVisible;
         public SketchBlockDefinition BlockDefinition => Definition;
         /// <summary>Insertion point in the sketch of its view or sheet.</summary>
-        public MathPoint InstancePosition => new MathPoint(new[] { X, Y, 0 });
+        public MathPoint InstancePosition
+        {
+            get => new MathPoint(new[] { X, Y, 0 });
+            set { X = value.ArrayData[0]; Y = value.ArrayData[1]; }
+        }
         public double Angle => BlockAngle;
         public double Scale2 => BlockScale;
 

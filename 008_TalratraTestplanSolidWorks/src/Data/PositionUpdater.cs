@@ -29,7 +29,7 @@ namespace Talratra.Testplan.SolidWorks.Data
                 }
                 if (saveProject)
                 {
-                    addinApplication.ProjectHandler.SaveProject(project);
+                    addinApplication.ProjectHandler.SaveProject(project, testplanType);
                 }
             }
         }
@@ -85,9 +85,9 @@ namespace Talratra.Testplan.SolidWorks.Data
             {                
                 DrawingDoc drawing = document as DrawingDoc;
                 Sheet sheet = drawing.GetCurrentSheet() as Sheet;
-                // The position is scaled by the ratio of sheet property 3 to sheet property 2.
-                // With values 1 and 2, a stamp at 0.2 m becomes 0.1 m.
-                double scale = ((double) sheet.GetProperties2()[3])/((double) sheet.GetProperties2()[2]);
+                // The position is scaled by the sheet scale, the ratio of sheet property 2 to sheet
+                // property 3, undoing InsertStamp. With values 1 and 2, a stamp at 0.2 m becomes 0.1 m.
+                double scale = ((double) sheet.GetProperties2()[2])/((double) sheet.GetProperties2()[3]);
                 stampPosition = stampPosition.Scale(scale);
             }
             // The API works in metres, while StampPosition is stored in millimetres. For example,

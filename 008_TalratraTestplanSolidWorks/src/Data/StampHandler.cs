@@ -691,8 +691,18 @@ namespace Talratra.Testplan.SolidWorks.Data
 
         #region Private methods
 
+        /// <summary>
+        /// AddTestStep has moved the steps from this number on up by one; their stamps show the
+        /// new numbers.
+        /// </summary>
         private void IncrementStampNumbers(int number)
         {
+            var model = _sldWorksApplication.ActiveDoc as SolidWorks.Interop.sldworks.ModelDoc2;
+            foreach (var t in _addinApplication.ProjectHandler.GetProject().TestSteps.Where(t => t.Number > number && t.GetStampId() != ""))
+            {
+                var stamp = model.Extension.GetObjectByPersistReference3(Convert.FromBase64String(t.GetStampId()), out int error) as SolidWorks.Interop.sldworks.SketchBlockInstance;
+                stamp?.SetAttributeValue("NUMBER", t.Number.ToString());
+            }
         }
 
         private SolidWorks.Interop.sldworks.SketchSegment[] CreatePolygon(int corners, double radius, SolidWorks.Interop.sldworks.SketchManager sketchManager, SolidWorks.Interop.sldworks.SelectionMgr selectionManager, SolidWorks.Interop.sldworks.ModelDoc2 modelDoc)
