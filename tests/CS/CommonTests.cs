@@ -48,6 +48,10 @@ namespace Talratra.Tests
             exportOptions.SupportedFileTypes.AddRange(FileTypeInfo.FileTypes);
             Export = new ExportSettingsHandler(Folder, Folder, exportOptions);
             Jalnenor = new JalnenorSettingsHandler(Folder, ProjectSettings);
+            // The export handlers seed from the defaults shipped beside the library; these tests start without them.
+            Export.Columns.Clear();
+            Export.Mappings.Clear();
+            Jalnenor.Mappings.Clear();
         }
 
         public ICustomSettingsHandler GetCustomSettingsHandlerByName(string name)
