@@ -9,6 +9,7 @@ using System.Xml.Linq;
 using DevExpress.XtraEditors;
 using DocumentFormat.OpenXml.Packaging;
 using DocumentFormat.OpenXml.Spreadsheet;
+using Talratra.Testplan.Common.CommonTolerances.Settings;
 using Talratra.Testplan.Common.Export;
 using Talratra.Testplan.Common.Export.Settings.JALNENOR;
 using Talratra.Testplan.Common.JALNENOR;
@@ -93,7 +94,7 @@ namespace Talratra.Tests
         private static T Find<T>(Form form, string name) where T : System.Windows.Forms.Control => (T)form.Controls.Find(name, true).Single();
 
         /// <summary>Exports through the command, filling the options dialog; validation results are cancelled.</summary>
-        private string Export(string extension, string template = null, bool pdf = false, bool hideWorksheet = false)
+        private string Export(string extension, string template = null, bool pdf = false, bool hideWorksheet = false, string toleranceClass = null, bool cancel = false)
         {
             string target = Path.Combine(_folder, "Out" + extension);
             // The template chosen the last time: the dialog offers it for the file type of its extension.
@@ -112,7 +113,10 @@ namespace Talratra.Tests
                 Find<CheckEdit>(form, "chkHideWorksheet").Checked = hideWorksheet;
                 foreach (var name in new[] { "chkCreatePDFTarget", "chkCreatePDFSource", "chkExportAuthorData" })
                     Find<CheckEdit>(form, name).Checked = pdf;
-                Find<Button>(form, "btnExport").PerformClick();
+                Find<CheckEdit>(form, "chkAddTolerances").Checked = toleranceClass != null;
+                var classes = Find<ComboBoxEdit>(form, "cmbCommonTolerances");
+                if (toleranceClass != null) classes.SelectedItem = classes.Properties.Items.OfType<ClassDefinition>().Single(c => c.Name == toleranceClass);
+                Find<Button>(form, cancel ? "btnCancel" : "btnExport").PerformClick();
                 return true;
             });
             return target;
@@ -158,7 +162,7 @@ namespace Talratra.Tests
         {
             foreach (string extension in new[] { ".xlsx", ".xlsm" })
             {
-                string file = Export(extension, "Testplan" + extension, hideWorksheet: extension == ".xlsx");
+                string file = Export(extension, "Testplan" + extension, hideWorksheet: extension == ".xlsx", toleranceClass: "ISO 2768-m");
                 using (SpreadsheetDocument book = SpreadsheetDocument.Open(file, false))
                 {
                     Assert.Equal(extension == ".xlsm", book.DocumentType == DocumentFormat.OpenXml.SpreadsheetDocumentType.MacroEnabledWorkbook);
@@ -173,7 +177,7 @@ namespace Talratra.Tests
                     // Metadata below the steps at row 5001 + index: the drawing's file and folder, the tolerance class, then the parameters.
                     Assert.Equal(new[] { "SOURCEFILE", "'Plate.swdrw", "-1", "TEXT" }, Row(5000));
                     Assert.Equal(new[] { "SOURCEPATH", "'" + _folder }, Row(4999).Take(2));
-                    Assert.Equal("COMMONTOLERANCE", Row(4998)[0]);
+                    Assert.Equal(new[] { "COMMONTOLERANCE", "'ISO 2768-m" }, Row(4998).Take(2));
                     Assert.Equal(new[] { "Drawing number", "'TP-2002" }, Row(5002).Take(2));
                 }
             }
@@ -221,8 +225,11 @@ namespace Talratra.Tests
         }
 
         [Fact]
-        public void AChangedDimensionShowsTheValidationAndCancelStopsTheExport()
+        public void CancelInTheOptionsOrAtAChangedDimensionStopsTheExport()
         {
+            // Cancelled at the first export, before any file type was chosen.
+            Assert.False(File.Exists(Export(".csv", cancel: true)));
+
             // The stamped drawing saved, then a copy of it with the first dimension changed opened.
             _application.SaveDoc(_application.ActiveDoc);
             string changed = Path.Combine(_folder, "Changed.swdrw");
@@ -231,7 +238,7 @@ namespace Talratra.Tests
 
             string csv = Export(".csv");
 
-            Assert.Equal(new[] { "frmExportOptions", "frmValidationResults" }, _dialogs.Skip(1));
+            Assert.Equal(new[] { "frmExportOptions", "frmExportOptions", "frmValidationResults" }, _dialogs.Skip(1));
             Assert.False(File.Exists(csv));
         }
     }

@@ -62,8 +62,11 @@ namespace Talratra.Testplan.Common.Export.Settings
             row.ExportPDF = this.ExportOptions.DefaultExportPDF;
             row.ExportPDFSource = this.ExportOptions.DefaultExportPDFSource;
             // Only the extension is stored; loading maps it back by a case-insensitive extension
-            // match.
-            row.FileType = this.ExportOptions.DefaultFileType.Extension;
+            // match. No file type is chosen yet when the first export is cancelled.
+            if (this.ExportOptions.DefaultFileType != null)
+            {
+                row.FileType = this.ExportOptions.DefaultFileType.Extension;
+            }
             row.ExcelHideWorksheet = this.ExportOptions.DefaultHideWorksheet;
             row.ExportAuthorData = this.ExportOptions.DefaultExportAuthorData;
             row.Prefix = this.ExportOptions.DefaultPrefix;
