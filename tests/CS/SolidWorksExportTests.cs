@@ -197,31 +197,20 @@ namespace Talratra.Tests
         }
 
         [Fact]
-        public void JalnenorExportNeedsANameForEachCharacteristic()
+        public void JalnenorExportWritesTheCharacteristicsAndTheMappedParameter()
         {
-            // The shipped mapping gives a step's name as the characteristic's description (K2002), which the file requires.
-            string file = Export(".jalnenor");
-            Assert.Equal(new[] { "frmExportOptions", "frmJalnenorValidationResult" }, _dialogs.Skip(1));
-            Assert.False(File.Exists(file));
-
-            var project = AddIn.ProjectHandler.GetProject();
-            project.TestSteps.ForEach(t => t.Name = "Width " + t.Number);
-            AddIn.ProjectHandler.SaveProject(project);
-            var partNumber = new ParameterMappingDefinition(project.Parameters.Single().Definition);
+            var partNumber = new ParameterMappingDefinition(AddIn.ProjectHandler.GetProject().Parameters.Single().Definition);
             partNumber.JALNENORValues.Add(ValueInfo.DocumentValues.Single(v => v.Key == "K1001"));
             AddIn.SettingsHandler.JALNENORSettingsHandler.ParameterMappings.Add(partNumber);
-            _dialogs.Clear();
-            Export(".jalnenor");
 
-            Assert.Equal(new[] { "frmExportOptions", "frmExportSuccess" }, _dialogs);
-            string[] lines = File.ReadAllLines(file);
+            string[] lines = File.ReadAllLines(Export(".jalnenor"));
+
+            // The stamped steps have no name, the description (K2002) of the shipped mapping: the warnings are shown, the file is written.
+            Assert.Equal(new[] { "frmExportOptions", "frmJalnenorValidationResult", "frmExportSuccess" }, _dialogs.Skip(1));
             Assert.Equal("K0100 2", lines[0]);
             Assert.Contains("K1001 TP-2002", lines);
-            Assert.Contains("K2001/1 1", lines);
-            Assert.Contains("K2002/2 Width 2", lines);
-            Assert.Contains("K2101/1 80", lines);
-            Assert.Contains("K2112/1 -0.1", lines);
-            Assert.Contains("K2113/2 0.05", lines);
+            Assert.Equal(new[] { "K2001/1 1", "K2101/1 80", "K2112/1 -0.1", "K2113/1 0.2", "K2001/2 2", "K2101/2 25" }, lines.Where(l => l.StartsWith("K2")).Take(6));
+            Assert.DoesNotContain(lines, l => l.StartsWith("K2002"));
         }
 
         [Fact]
