@@ -264,10 +264,15 @@ namespace Inventor
         public double OverrideModelValue => D("OverrideModelValue");
         public DimensionStyle Style => new DimensionStyle();
         public bool Attached => View != null;
-        /// <summary>Where the dimension is attached: the first view curve it names, at its text position.</summary>
-        public GeometryIntent Intent => new GeometryIntent(Curve("CurveOne"), Position);
+        /// <summary>Where the dimension is attached: the first view curve it names, at the curve's middle (else its text position).</summary>
+        public GeometryIntent Intent => OnCurve("CurveOne");
         public GeometryIntent IntentOne => Intent;
-        public GeometryIntent IntentTwo => P.ContainsKey("CurveTwo") ? new GeometryIntent(Curve("CurveTwo"), Position) : null;
+        public GeometryIntent IntentTwo => P.ContainsKey("CurveTwo") ? OnCurve("CurveTwo") : null;
+        GeometryIntent OnCurve(string key)
+        {
+            var c = Curve(key);
+            return new GeometryIntent(c, c == null ? Position : new Point2d((c.StartPoint.X + c.EndPoint.X) / 2, (c.StartPoint.Y + c.EndPoint.Y) / 2));
+        }
     }
 
     public class GeneralDimension : DrawingDimension { }

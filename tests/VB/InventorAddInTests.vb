@@ -46,7 +46,7 @@ Public Class InventorAddInTests
 
     ''' <summary>
     ''' Runs the action while a timer notes and closes each message box (a form under Mono) and clicks the
-    ''' Save or Continue filter button of any other dialog.
+    ''' Save or Continue no filter button (every kind of annotation) of any other dialog.
     ''' </summary>
     Private Sub Answering(ByVal Action As Action)
         Using lTimer As New Timer With {.Interval = 100}
@@ -56,7 +56,7 @@ Public Class InventorAddInTests
                                                 mMessages.Add(lForm.Text)
                                                 lForm.Close()
                                             Else
-                                                Buttons(lForm).FirstOrDefault(Function(b) b.Text = "Save" OrElse b.Text = "Continue filter")?.PerformClick()
+                                                Buttons(lForm).FirstOrDefault(Function(b) b.Text = "Save" OrElse b.Text = "Continue no filter")?.PerformClick()
                                             End If
                                         Next
                                     End Sub

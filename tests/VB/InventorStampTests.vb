@@ -1,0 +1,190 @@
+Imports System.IO
+Imports System.Runtime.InteropServices
+Imports Inventor
+Imports Talratra.Testplan
+Imports Talratra.Testplan.Common.TestStep
+
+''' <summary>
+''' The stamping jobs of the Inventor add-in (007), started as the host stand-in starts them: the add-in
+''' activated on a drawing of the stand-in, each command run through its button definition behind the
+''' licence check, its dialogs answered by a timer, its result read from the drawing and its project.
+''' </summary>
+Public Class InventorStampTests
+
+    Private Const Prefix As String = "TALRATRA:InventorTestplanAutomation:"
+
+    ''' <summary>
+    ''' A drawing of two views: the side view (upper right) holds an angle and a thread note, the front
+    ''' view (left) a toleranced length, a bore with an ISO fit, a reference dimension, a surface symbol,
+    ''' a chamfer note and a two-row feature control frame; a note and a weld symbol lie outside the views.
+    ''' </summary>
+    Private Const Drawing As String =
+        "<DrawingDocument><Layer Name=""Testplan"" /><TextStyle Name=""Note Text (ISO)"" FontSize=""0.35"" />" &
+        "<SketchedSymbolDefinition Name=""Weld""><DrawingSketch><TextBox Position=""0 0"" FormattedText=""&lt;Prompt&gt;a&lt;/Prompt&gt;"" /></DrawingSketch></SketchedSymbolDefinition>" &
+        "<Sheet Name=""Sheet:1"" Width=""42"" Height=""29.7"">" &
+        "<DrawingView Name=""Front"" Position=""12 18"" Width=""12"" Height=""8""><DrawingCurve Start=""6 14"" End=""18 14"" /><DrawingCurve Start=""18 14"" End=""18 22"" />" &
+        "<DrawingCurve Start=""18 22"" End=""6 22"" /><DrawingCurve Start=""6 22"" End=""6 14"" /><DrawingCurve Start=""6 21"" End=""7 22"" /></DrawingView>" &
+        "<DrawingView Name=""Side"" Position=""32 22"" Width=""8"" Height=""6""><DrawingCurve Start=""28 19"" End=""36 19"" /><DrawingCurve Start=""28 19"" End=""32 23"" /><DrawingCurve Start=""36 19"" End=""36 25"" /></DrawingView>" &
+        "<LinearGeneralDimension Name=""Length"" View=""Front"" CurveOne=""3"" CurveTwo=""1"" Position=""12 23.5"" Text=""120 ±0,1"" ModelValue=""12"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""1"" />" &
+        "<DiameterGeneralDimension Name=""Bore"" View=""Front"" CurveOne=""1"" Position=""20 18"" Text=""Ø20 H7"" ModelValue=""2"" Precision=""0"" TolerancePrecision=""3"" ToleranceType=""10"" HoleTolerance=""H7"" Upper=""0.0021"" Lower=""0"" />" &
+        "<LinearGeneralDimension Name=""Reference"" View=""Front"" CurveOne=""0"" CurveTwo=""2"" Position=""16 15"" Text=""(80)"" ModelValue=""8"" Precision=""0"" ToleranceType=""13"" DimensionType=""2"" />" &
+        "<SurfaceTextureSymbol Name=""Surface"" View=""Front"" Position=""12 13"" SurfaceTextureType=""2"" SamplingLength=""Ra 1,6""><LeaderNode Position=""12 13"" /><LeaderNode Position=""12 14"" Curve=""0"" /></SurfaceTextureSymbol>" &
+        "<ChamferNote Name=""Chamfer"" View=""Front"" CurveOne=""4"" Position=""4 21"" Text=""1 x 45°"" FormattedChamferNote=""&lt;DistanceValue Precision='0'&gt;1&lt;/DistanceValue&gt; x &lt;AngleValue Precision='0'&gt;45°&lt;/AngleValue&gt;"" ModelValue=""0.1"" Precision=""0"">" &
+        "<LeaderNode Position=""4 21"" /><LeaderNode Position=""6.5 21.5"" Curve=""4"" /></ChamferNote>" &
+        "<FeatureControlFrame Name=""Frame"" View=""Front"" Position=""10 17"" Notes=""""><LeaderNode Position=""9 17"" /><LeaderNode Position=""6 17"" Curve=""3"" />" &
+        "<FeatureControlFrameRow GeometricCharacteristic=""8"" Tolerance=""0.05"" DatumOne=""A"" /><FeatureControlFrameRow GeometricCharacteristic=""10"" Tolerance=""0.1"" DatumOne=""A"" /></FeatureControlFrame>" &
+        "<AngularGeneralDimension Name=""Angle"" View=""Side"" CurveOne=""0"" CurveTwo=""1"" Position=""31 26"" Text=""45° ±0,5°"" ModelValue=""0.785398163397448"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.00872664625997165"" Lower=""-0.00872664625997165"" />" &
+        "<HoleThreadNote Name=""Thread"" View=""Side"" CurveOne=""2"" Position=""38 21"" Text=""M8 - 6H"" FormattedHoleThreadNote=""&lt;ThreadDesignation&gt;M8&lt;/ThreadDesignation&gt; - &lt;ThreadClass&gt;6H&lt;/ThreadClass&gt;"" ModelValue=""0.8"" Precision=""0"" />" &
+        "<GeneralNote Name=""Note"" Position=""6 4"" Text=""All edges deburred"" />" &
+        "<SketchedSymbol Name=""Weld1"" Definition=""Weld"" Position=""30 5"" Prompts=""a5"" />" &
+        "</Sheet></DrawingDocument>"
+
+    Private mApplication As Inventor.Application
+    Private mAddIn As ApplicationAddInServer
+    Private mDocument As DrawingDocument
+    Private mMessages As New List(Of String)
+    Private mClicks As New Queue(Of Point2d)
+    Private mControls As New Dictionary(Of String, ControlDefinition)
+
+    ''' <summary>
+    ''' Opens the drawing, creates the add-in by its ProgId, activates it on the drawing environment and
+    ''' collects the definitions of its ribbon by internal name.
+    ''' </summary>
+    Private Sub Start(Optional ByVal DrawingXml As String = Drawing)
+        Dim lFile As String = Path.Combine(Path.GetTempPath(), "InventorStampTests.idw.xml")
+        System.IO.File.WriteAllText(lFile, DrawingXml)
+        mApplication = New Inventor.Application()
+        mDocument = CType(mApplication.Open(lFile), DrawingDocument)
+        Dim lType As Type = GetType(AddInApplication).Assembly.GetTypes().Single(
+            Function(t) t.GetCustomAttributes(GetType(ProgIdAttribute), False).Cast(Of ProgIdAttribute)().Any(
+                Function(p) p.Value = "Talratra.Testplan.Inventor.StandardAddInServer"))
+        mAddIn = CType(Activator.CreateInstance(lType), ApplicationAddInServer)
+        Answering(Sub() mAddIn.Activate(New ApplicationAddInSite(mApplication), True))
+        mApplication.UserInterfaceManager.UserInterfaceEvents.RaiseEnvironmentChange("DLxDrawingEnvironment",
+                                                                                      EnvironmentStateEnum.kActivateEnvironmentState)
+        For Each lDefinition As ControlDefinition In mApplication.CommandManager.ControlDefinitions
+            mControls(lDefinition.InternalName.Replace(Prefix, "")) = lDefinition
+        Next
+        mMessages.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Runs the command behind the licence check: the button definition is executed as the host does it.
+    ''' </summary>
+    Private Sub Execute(ByVal Command As String, ParamArray Answers As Action(Of Form)())
+        Answering(Sub() CType(mControls(Command), ButtonDefinition).Execute(), Answers)
+    End Sub
+
+    ''' <summary>
+    ''' Runs the action while a timer answers each modal dialog that opens: a message box is noted and
+    ''' confirmed (Yes or OK), any other dialog gets the next answer. While a command waits for a click on
+    ''' the sheet, the next queued point is clicked.
+    ''' </summary>
+    Private Sub Answering(ByVal Action As Action, ParamArray Answers As Action(Of Form)())
+        Dim lAnswers As New Queue(Of Action(Of Form))(Answers)
+        Dim lAnswered As New HashSet(Of Form)
+        Using lTimer As New Timer With {.Interval = 50}
+            AddHandler lTimer.Tick,
+                Sub()
+                    Dim lForm As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(
+                        Function(f) f.Visible AndAlso f.Modal AndAlso Not lAnswered.Contains(f))
+                    If lForm IsNot Nothing Then
+                        lAnswered.Add(lForm)
+                        If lForm.GetType().DeclaringType Is GetType(MessageBox) Then
+                            mMessages.Add(lForm.Text)
+                            Click(lForm, "Yes", "OK")
+                        Else
+                            lAnswers.Dequeue()(lForm)
+                        End If
+                    ElseIf mClicks.Count > 0 AndAlso mApplication?.CommandManager.ActiveInteraction IsNot Nothing Then
+                        mApplication.CommandManager.ActiveInteraction.Click(MouseButtonEnum.kLeftMouseButton, mClicks.Dequeue(), Nothing)
+                    End If
+                End Sub
+            lTimer.Start()
+            Action()
+        End Using
+        Assert.Empty(lAnswers)
+    End Sub
+
+    Private Shared Function Controls(ByVal Parent As Control) As IEnumerable(Of Control)
+        Return Parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Controls(c)))
+    End Function
+
+    ''' <summary>
+    ''' Clicks the first button of the form whose text (without its mnemonic) is one of the given.
+    ''' </summary>
+    Private Shared Sub Click(ByVal Form As Form, ParamArray Texts As String())
+        Controls(Form).OfType(Of Button)().First(Function(b) Texts.Contains(b.Text.Replace("&", ""))).PerformClick()
+    End Sub
+
+    Private Shared Function Find(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
+        Return Controls(Form).OfType(Of T)().First(Function(c) c.Name = Name)
+    End Function
+
+    ''' <summary>
+    ''' The stamps of the sheet by number.
+    ''' </summary>
+    Private Function Stamps() As Dictionary(Of Integer, SketchedSymbol)
+        Return mDocument.ActiveSheet.SketchedSymbols.Cast(Of SketchedSymbol)().Where(Function(s) s.Name.StartsWith("VDA_Stamp_")).ToDictionary(
+            Function(s) CInt(s.AttributeSets("TPAUTOMATION")("NUMBER").Value))
+    End Function
+
+    ''' <summary>
+    ''' The numbers a drawing object carries in its NUMBER attributes (type key~number; a frame one per row).
+    ''' </summary>
+    Private Shared Function Numbers(ByVal InventorObject As Object) As List(Of Integer)
+        Dim lResult As New List(Of Integer)
+        Dim lSets As AttributeSets = InventorObject.AttributeSets
+        If lSets.NameIsUsed("TPAUTOMATION") Then
+            For Each lAttribute As Inventor.Attribute In lSets("TPAUTOMATION")
+                If lAttribute.Name.StartsWith("NUMBER") Then
+                    lResult.AddRange(CStr(lAttribute.Value).Split({";"c}, StringSplitOptions.RemoveEmptyEntries).Select(Function(n) CInt(n.Split("~"c).Last())))
+                End If
+            Next
+        End If
+        Return lResult
+    End Function
+
+    ''' <summary>
+    ''' The test steps of the active type, read from the drawing's PROJECT attribute by the add-in's
+    ''' project handler, by number.
+    ''' </summary>
+    Private Function Steps() As Dictionary(Of Integer, TestStepBase)
+        Return New ProjectHandler(mApplication).GetProject().TestSteps.ToDictionary(Function(s) s.Number)
+    End Function
+
+    <Fact>
+    Public Sub AutomaticStampingFiltersAndNumbersTheAnnotationsViewByViewClockwise()
+        Start()
+        SettingsHandler.GetHandler().FilterDisplay = True
+        ' The filter dialog: reference dimensions off, hole and thread notes on, shown again next time.
+        Execute("CmdAutomaticCreateStamp",
+                Sub(f)
+                    For Each lBox In Controls(f).OfType(Of CheckBox)()
+                        lBox.Checked = Not {"chkReferenceDimensions", "chkDimensionWithTolerancesOnly", "chkHolesThreadsWithTolerances", "chkDisplayAgain"}.Contains(lBox.Name)
+                    Next
+                    Click(f, "Continue filter")
+                End Sub)
+
+        ' The side view (upper right) first, then the front view, each clockwise from the top, then what lies in no view.
+        Dim lStamps = Stamps()
+        Dim lSteps = Steps()
+        Assert.Equal(Enumerable.Range(1, 10), lStamps.Keys.OrderBy(Function(n) n))
+        Assert.Equal(Enumerable.Range(1, 10), lSteps.Keys.OrderBy(Function(n) n))
+        Dim lSheet As Sheet = mDocument.ActiveSheet
+        Dim lDimensions = lSheet.DrawingDimensions
+        Dim lOrder As Object() = {lDimensions(4), lSheet.DrawingNotes.HoleThreadNotes(1), lDimensions(1), lDimensions(2), lSheet.SurfaceTextureSymbols(1),
+                                  lSheet.DrawingNotes.ChamferNotes(1), lSheet.FeatureControlFrames(1), lSheet.FeatureControlFrames(1), lSheet.DrawingNotes(1), lSheet.SketchedSymbols("Weld1")}
+        For lNumber = 1 To 10
+            Assert.Contains(lNumber, Numbers(lOrder(lNumber - 1)))
+            Assert.Equal(CStr(lNumber), lStamps(lNumber).GetResultText(lStamps(lNumber).Definition.Sketch.TextBoxes(1)))
+        Next
+        Assert.Empty(Numbers(lDimensions(3)))
+        Assert.Equal(120, CDbl(CType(lSteps(3), Object).NominalValue.Value))
+        Assert.Equal(0.1, CDbl(CType(lSteps(3), Object).NominalValue.Deviation.UpperDeviation), 6)
+        Assert.Equal("H7", CType(lSteps(4), Object).NominalValue.Deviation.ISODeviation)
+        Assert.Equal("°", CType(lSteps(1), Object).NominalValue.Unit.Unit)
+        mAddIn.Deactivate()
+    End Sub
+
+End Class
