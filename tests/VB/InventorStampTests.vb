@@ -83,18 +83,23 @@ Public Class InventorStampTests
     Private Sub Answering(ByVal Action As Action, ParamArray Answers As Action(Of Form)())
         Dim lAnswers As New Queue(Of Action(Of Form))(Answers)
         Dim lAnswered As New HashSet(Of Form)
+        Dim lUnexpected As New List(Of String)
         Using lTimer As New Timer With {.Interval = 50}
             AddHandler lTimer.Tick,
                 Sub()
+                    System.IO.File.AppendAllText("/tmp/diag.txt", String.Join(";", System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & "/" & f.Text & "/" & f.Visible & "/" & f.Modal)) & vbLf)
                     Dim lForm As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(
                         Function(f) f.Visible AndAlso f.Modal AndAlso Not lAnswered.Contains(f))
                     If lForm IsNot Nothing Then
                         lAnswered.Add(lForm)
                         If lForm.GetType().DeclaringType Is GetType(MessageBox) Then
                             mMessages.Add(lForm.Text)
-                            Click(lForm, "Yes", "OK")
+                            System.IO.File.AppendAllText("/tmp/diag.txt", CStr(lForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(lForm)) & String.Join(",", Controls(lForm).Select(Function(c) c.Text)) & vbLf)
+                            lForm.BeginInvoke(Sub() Click(lForm, "Yes", "OK"))
                         Else
-                            lAnswers.Dequeue()(lForm)
+                            If lAnswers.Count = 0 Then lUnexpected.Add(lForm.Text)
+                            Dim lAnswer As Action(Of Form) = If(lAnswers.Count > 0, lAnswers.Dequeue(), Sub(f) f.Close())
+                            lForm.BeginInvoke(Sub() lAnswer(lForm))
                         End If
                     ElseIf mClicks.Count > 0 AndAlso mApplication?.CommandManager.ActiveInteraction IsNot Nothing Then
                         mApplication.CommandManager.ActiveInteraction.Click(MouseButtonEnum.kLeftMouseButton, mClicks.Dequeue(), Nothing)
@@ -104,6 +109,7 @@ Public Class InventorStampTests
             Action()
         End Using
         Assert.Empty(lAnswers)
+        Assert.Empty(lUnexpected)
     End Sub
 
     Private Shared Function Controls(ByVal Parent As Control) As IEnumerable(Of Control)
@@ -119,6 +125,26 @@ Public Class InventorStampTests
 
     Private Shared Function Find(Of T As Control)(ByVal Form As Form, ByVal Name As String) As T
         Return Controls(Form).OfType(Of T)().First(Function(c) c.Name = Name)
+    End Function
+
+    ''' <summary>
+    ''' The editor of the test step editor in the row with the given caption.
+    ''' </summary>
+    Private Shared Function Field(ByVal Form As Form, ByVal Caption As String) As Control
+        Dim lLabel As Label = Controls(Form).OfType(Of Label)().First(Function(l) l.Text = Caption)
+        Dim lTable = CType(lLabel.Parent, TableLayoutPanel)
+        Return lTable.GetControlFromPosition(1, lTable.GetRow(lLabel))
+    End Function
+
+    ''' <summary>
+    ''' Answers the test step editor: sets the number (when given), ticks auto-numbering for the rest of a batch, saves.
+    ''' </summary>
+    Private Shared Function SaveStep(Optional ByVal Number As Integer = 0) As Action(Of Form)
+        Return Sub(f)
+                   If Number > 0 Then Field(f, "Number").Text = CStr(Number)
+                   Find(Of CheckBox)(f, "chkAutoNumber").Checked = True
+                   Click(f, "Save")
+               End Sub
     End Function
 
     ''' <summary>
@@ -184,6 +210,44 @@ Public Class InventorStampTests
         Assert.Equal(0.1, CDbl(CType(lSteps(3), Object).NominalValue.Deviation.UpperDeviation), 6)
         Assert.Equal("H7", CType(lSteps(4), Object).NominalValue.Deviation.ISODeviation)
         Assert.Equal("°", CType(lSteps(1), Object).NominalValue.Unit.Unit)
+        mAddIn.Deactivate()
+    End Sub
+
+    <Fact>
+    Public Sub ManualStampingEditsTheFirstStepAndNumbersTheRestUntilCancel()
+        ' Length and the reference dimension form a baseline set.
+        Start(Drawing.Replace("Name=""Length""", "Name=""Length"" BaselineSet=""B""").Replace("Name=""Reference""", "Name=""Reference"" BaselineSet=""B"""))
+        Dim lDimensions = mDocument.ActiveSheet.DrawingDimensions
+        SettingsHandler.GetHandler().MultiSelectAutonumber = False
+        SettingsHandler.GetHandler().DimensionSetExcludeReference = False
+
+        ' With single selection the set member stays alone; the editor opens for the first, the rest are numbered on.
+        SettingsHandler.GetHandler().DimensionSetSingleSelection = True
+        mDocument.SelectSet.Select(lDimensions(1))
+        mDocument.SelectSet.Select(lDimensions(2))
+        Execute("CmdCreateStamp", SaveStep())
+        Assert.Equal({1}, Numbers(lDimensions(1)))
+        Assert.Equal({2}, Numbers(lDimensions(2)))
+        Assert.Empty(Numbers(lDimensions(3)))
+
+        ' Otherwise a member brings its whole set; the stamped one is left as it is.
+        SettingsHandler.GetHandler().DimensionSetSingleSelection = False
+        mDocument.SelectSet.Clear()
+        mDocument.SelectSet.Select(lDimensions(4))
+        mDocument.SelectSet.Select(lDimensions(3))
+        Execute("CmdCreateStamp", SaveStep())
+        Assert.Equal({3}, Numbers(lDimensions(4)))
+        Assert.Equal({4}, Numbers(lDimensions(3)))
+        Assert.Equal({1}, Numbers(lDimensions(1)))
+
+        ' Cancel in the editor ends the batch.
+        mDocument.SelectSet.Clear()
+        mDocument.SelectSet.Select(mDocument.ActiveSheet.DrawingNotes.HoleThreadNotes(1))
+        mDocument.SelectSet.Select(mDocument.ActiveSheet.SurfaceTextureSymbols(1))
+        Execute("CmdCreateStamp", Sub(f) Click(f, "Cancel"))
+        Assert.Equal(Enumerable.Range(1, 4), Stamps().Keys.OrderBy(Function(n) n))
+        Assert.Equal(Enumerable.Range(1, 4), Steps().Keys.OrderBy(Function(n) n))
+        Assert.Equal("°", CType(Steps()(3), Object).NominalValue.Unit.Unit)
         mAddIn.Deactivate()
     End Sub
 
