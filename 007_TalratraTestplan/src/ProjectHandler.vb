@@ -468,7 +468,8 @@ Public Class ProjectHandler
 
     Private Function CreateValueTestStep(ByVal drawingElement As DrawingElement) As TestStepValue
         Dim result As New TestStepValue
-
+        ' A free element carries the value typed for it (wizard).
+        Double.TryParse(drawingElement.Value, result.NominalValue)
         Return result
     End Function
 

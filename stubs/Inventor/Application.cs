@@ -201,16 +201,23 @@ namespace Inventor
             OnTerminate?.Invoke();
         }
 
-        /// <summary>A click on the sheet (sheet coordinates in centimetres), as the host passes it on.</summary>
+        object selected;
+
+        /// <summary>A click on the sheet (sheet coordinates in centimetres), as the host passes it on: what was
+        /// selected before is unselected unless it is picked again.</summary>
         public void Click(MouseButtonEnum button, Point2d sheetPoint, object entity)
         {
             var model = new Point(sheetPoint.X, sheetPoint.Y, 0);
+            object picked = null;
             if (entity != null && SelectEvents.Enabled)
             {
                 object e = entity; bool highlight = true; var more = new ObjectCollection();
                 SelectEvents.RaisePreSelect(ref e, out highlight, ref more, model, sheetPoint);
-                if (highlight) SelectEvents.RaiseSelect(new ObjectsEnumerator(new[] { e }), model, sheetPoint);
+                if (highlight) picked = e;
             }
+            if (selected != null && selected != picked) SelectEvents.RaiseUnSelect(new ObjectsEnumerator(new[] { selected }));
+            if (picked != null && picked != selected) SelectEvents.RaiseSelect(new ObjectsEnumerator(new[] { picked }), model, sheetPoint);
+            selected = picked;
             MouseEvents.RaiseClick(button, model, sheetPoint);
         }
     }

@@ -251,4 +251,51 @@ Public Class InventorStampTests
         mAddIn.Deactivate()
     End Sub
 
+    <Fact>
+    Public Sub WizardStampsTheNamedDimensionsInTurnBackRollsBackAndCancelAbortsAll()
+        Start()
+        Dim lWizard As Form = Nothing
+        ' Clicks on the sheet (on an annotation, else on an empty place), then on a button of the wizard.
+        Dim lStep = Sub(Entity As Object, Place As Point2d, Button As String)
+                        If Entity IsNot Nothing OrElse Place IsNot Nothing Then
+                            mApplication.CommandManager.ActiveInteraction.Click(MouseButtonEnum.kLeftMouseButton, If(Place, Entity?.Position), Entity)
+                        End If
+                        Answering(Sub() Find(Of Button)(lWizard, Button).PerformClick())
+                    End Sub
+        Execute("CmdWizardCreateStamp")
+        lWizard = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Name = "frmWizard")
+        lStep(Nothing, Nothing, "btnNext")
+        lStep(mDocument.ActiveSheet.DrawingDimensions(1), Nothing, "btnNext")
+        lStep(mDocument.ActiveSheet.DrawingDimensions(2), Nothing, "btnNext")
+        ' Back takes the diameter off again; it goes on the angle instead.
+        lStep(Nothing, Nothing, "btnBack")
+        lStep(mDocument.ActiveSheet.DrawingDimensions(4), Nothing, "btnNext")
+        lStep(mDocument.ActiveSheet.DrawingNotes.ChamferNotes(1), Nothing, "btnNext")
+        ' The hardness is free: a typed value, stamped where the sheet was clicked; Next finishes.
+        Find(Of System.Windows.Forms.TextBox)(lWizard, "txtValue").Text = "58"
+        lStep(Nothing, New Point2d(25, 8), "btnNext")
+
+        Dim lSheet As Sheet = mDocument.ActiveSheet
+        Assert.Equal({1}, Numbers(lSheet.DrawingDimensions(1)))
+        Assert.Empty(Numbers(lSheet.DrawingDimensions(2)))
+        Assert.Equal({2}, Numbers(lSheet.DrawingDimensions(4)))
+        Assert.Equal({3}, Numbers(lSheet.DrawingNotes.ChamferNotes(1)))
+        Assert.Equal(25, Stamps()(4).Position.X)
+        Dim lSteps = Steps()
+        Assert.Equal({"Overall length", "Diameter", "Chamfer", "Hardness"}, lSteps.Values.OrderBy(Function(s) s.Number).Select(Function(s) s.Name))
+        Assert.Equal(58, CDbl(CType(lSteps(4), Object).NominalValue))
+
+        ' Cancel takes back all the wizard stamped.
+        Execute("CmdWizardCreateStamp")
+        lWizard = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Name = "frmWizard")
+        lStep(Nothing, Nothing, "btnNext")
+        lStep(mDocument.ActiveSheet.DrawingDimensions(2), Nothing, "btnNext")
+        Assert.Equal(5, Stamps().Count)
+        lStep(Nothing, Nothing, "btnCancel")
+        Assert.Equal(Enumerable.Range(1, 4), Stamps().Keys.OrderBy(Function(n) n))
+        Assert.Equal(Enumerable.Range(1, 4), Steps().Keys.OrderBy(Function(n) n))
+        Assert.Empty(Numbers(mDocument.ActiveSheet.DrawingDimensions(2)))
+        mAddIn.Deactivate()
+    End Sub
+
 End Class
