@@ -137,11 +137,12 @@ Public Class InventorStampTests
     End Function
 
     ''' <summary>
-    ''' Answers the test step editor: sets the number (when given), ticks auto-numbering for the rest of a batch, saves.
+    ''' Answers the test step editor: sets the number and name (when given), ticks auto-numbering for the rest of a batch, saves.
     ''' </summary>
-    Private Shared Function SaveStep(Optional ByVal Number As Integer = 0) As Action(Of Form)
+    Private Shared Function SaveStep(Optional ByVal Number As Integer = 0, Optional ByVal Name As String = Nothing) As Action(Of Form)
         Return Sub(f)
                    If Number > 0 Then Field(f, "Number").Text = CStr(Number)
+                   If Name IsNot Nothing Then Field(f, "Name").Text = Name
                    Find(Of CheckBox)(f, "chkAutoNumber").Checked = True
                    Click(f, "Save")
                End Sub
@@ -295,6 +296,30 @@ Public Class InventorStampTests
         Assert.Equal(Enumerable.Range(1, 4), Stamps().Keys.OrderBy(Function(n) n))
         Assert.Equal(Enumerable.Range(1, 4), Steps().Keys.OrderBy(Function(n) n))
         Assert.Empty(Numbers(mDocument.ActiveSheet.DrawingDimensions(2)))
+        mAddIn.Deactivate()
+    End Sub
+
+    <Fact>
+    Public Sub FreeStampsTakeTheirStepFromTheEditorAndGoWhereTheSheetIsClicked()
+        Start()
+        mClicks.Enqueue(New Point2d(30, 10))
+        Execute("CmdCreateFreeStampValue", SaveStep(Name:="Hardness"))
+        mClicks.Enqueue(New Point2d(32, 10))
+        Execute("CmdCreateFreeStampText", SaveStep(Name:="Marking"))
+        ' Other: the type is chosen first.
+        mClicks.Enqueue(New Point2d(34, 10))
+        Execute("CmdCreateFreeStampOther",
+                Sub(f)
+                    Dim lTypes = Find(Of ComboBox)(f, "cmbTestStepType")
+                    lTypes.SelectedItem = lTypes.Items.Cast(Of TestStepInfo)().First(Function(t) t.TestStepType = EnumTestStepType.Surface)
+                    Click(f, "OK")
+                End Sub, SaveStep())
+
+        Dim lStamps = Stamps()
+        Assert.Equal({30.0, 32.0, 34.0}, {1, 2, 3}.Select(Function(n) lStamps(n).Position.X))
+        Dim lSteps = Steps()
+        Assert.Equal({EnumTestStepType.Value, EnumTestStepType.Text, EnumTestStepType.Surface}, {1, 2, 3}.Select(Function(n) lSteps(n).TestStepType).ToArray())
+        Assert.Equal({"Hardness", "Marking"}, {1, 2}.Select(Function(n) lSteps(n).Name))
         mAddIn.Deactivate()
     End Sub
 
