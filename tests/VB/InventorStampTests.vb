@@ -16,10 +16,11 @@ Public Class InventorStampTests
     ''' <summary>
     ''' A drawing of two views: the side view (upper right) holds an angle and a thread note, the front
     ''' view (left) a toleranced length, a bore with an ISO fit, a reference dimension, a surface symbol,
-    ''' a chamfer note and a two-row feature control frame; a note and a weld symbol lie outside the views.
+    ''' a chamfer note and a two-row feature control frame; a note and a weld symbol lie outside the views. It is released.
     ''' </summary>
     Private Const Drawing As String =
-        "<DrawingDocument><Layer Name=""Testplan"" /><TextStyle Name=""Note Text (ISO)"" FontSize=""0.35"" />" &
+        "<DrawingDocument><PropertySet Name=""Inventor User Defined Properties"" InternalName=""{D5CDD505-2E9C-101B-9397-08002B2CF9AE}""><Property Name=""Status"" Value=""Released"" /></PropertySet>" &
+        "<Layer Name=""Testplan"" /><TextStyle Name=""Note Text (ISO)"" FontSize=""0.35"" />" &
         "<SketchedSymbolDefinition Name=""Weld""><DrawingSketch><TextBox Position=""0 0"" FormattedText=""&lt;Prompt&gt;a&lt;/Prompt&gt;"" /></DrawingSketch></SketchedSymbolDefinition>" &
         "<Sheet Name=""Sheet:1"" Width=""42"" Height=""29.7"">" &
         "<DrawingView Name=""Front"" Position=""12 18"" Width=""12"" Height=""8""><DrawingCurve Start=""6 14"" End=""18 14"" /><DrawingCurve Start=""18 14"" End=""18 22"" />" &
@@ -87,14 +88,12 @@ Public Class InventorStampTests
         Using lTimer As New Timer With {.Interval = 50}
             AddHandler lTimer.Tick,
                 Sub()
-                    System.IO.File.AppendAllText("/tmp/diag.txt", String.Join(";", System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Select(Function(f) f.GetType().Name & "/" & f.Text & "/" & f.Visible & "/" & f.Modal)) & vbLf)
                     Dim lForm As Form = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().LastOrDefault(
                         Function(f) f.Visible AndAlso f.Modal AndAlso Not lAnswered.Contains(f))
                     If lForm IsNot Nothing Then
                         lAnswered.Add(lForm)
                         If lForm.GetType().DeclaringType Is GetType(MessageBox) Then
                             mMessages.Add(lForm.Text)
-                            System.IO.File.AppendAllText("/tmp/diag.txt", CStr(lForm.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)?.GetValue(lForm)) & String.Join(",", Controls(lForm).Select(Function(c) c.Text)) & vbLf)
                             lForm.BeginInvoke(Sub() Click(lForm, "Yes", "OK"))
                         Else
                             If lAnswers.Count = 0 Then lUnexpected.Add(lForm.Text)
@@ -147,6 +146,14 @@ Public Class InventorStampTests
                    Click(f, "Save")
                End Sub
     End Function
+
+    ''' <summary>
+    ''' Stamps every annotation of the sheet automatically: the filter dialog is answered without a filter.
+    ''' </summary>
+    Private Sub StampAll()
+        SettingsHandler.GetHandler().FilterDisplay = True
+        Execute("CmdAutomaticCreateStamp", Sub(f) Click(f, "Continue no filter"))
+    End Sub
 
     ''' <summary>
     ''' The stamps of the sheet by number.
@@ -320,6 +327,126 @@ Public Class InventorStampTests
         Dim lSteps = Steps()
         Assert.Equal({EnumTestStepType.Value, EnumTestStepType.Text, EnumTestStepType.Surface}, {1, 2, 3}.Select(Function(n) lSteps(n).TestStepType).ToArray())
         Assert.Equal({"Hardness", "Marking"}, {1, 2}.Select(Function(n) lSteps(n).Name))
+        mAddIn.Deactivate()
+    End Sub
+
+    <Fact>
+    Public Sub EditingTheStepBehindAStampToATakenNumberShiftsTheFollowingStepsAndStamps()
+        Start()
+        StampAll()
+        Dim lThread As Object = mDocument.ActiveSheet.DrawingNotes.HoleThreadNotes(1)
+        Dim lSurface As Object = mDocument.ActiveSheet.SurfaceTextureSymbols(1)
+        Assert.Equal({2}, Numbers(lThread))
+        Assert.Equal({5}, Numbers(lSurface))
+
+        ' The thread's step becomes number 5 (inserted, as confirmed): 5 to 11 move up by one.
+        mDocument.SelectSet.Select(Stamps()(2))
+        Execute("CmdEditStamp", SaveStep(Number:=5))
+        Assert.Single(mMessages)
+        Assert.Equal({5}, Numbers(lThread))
+        Assert.Equal({6}, Numbers(lSurface))
+        Dim lNumbers = {1}.Concat(Enumerable.Range(3, 10))
+        Assert.Equal(lNumbers, Stamps().Keys.OrderBy(Function(n) n))
+        Assert.Equal(lNumbers, Steps().Keys.OrderBy(Function(n) n))
+        Assert.Equal("12", Stamps()(12).GetResultText(Stamps()(12).Definition.Sketch.TextBoxes(1)))
+        Assert.Equal(EnumTestStepType.Surface, Steps()(6).TestStepType)
+
+        ' While the released drawing locks number changes, the number cannot be edited.
+        Dim lLocked As Boolean
+        Try
+            SettingsHandler.GetHandler().DisableNumberChange = True
+            SettingsHandler.GetHandler().DisableNumberChangeProperty = "D_UD_STATUS"
+            SettingsHandler.GetHandler().DisableNumberChangeValue = "Released"
+            mDocument.SelectSet.Clear()
+            mDocument.SelectSet.Select(Stamps()(5))
+            Execute("CmdEditStamp", Sub(f)
+                                        lLocked = CType(Field(f, "Number"), System.Windows.Forms.TextBox).ReadOnly
+                                        Click(f, "Cancel")
+                                    End Sub)
+        Finally
+            SettingsHandler.GetHandler().DisableNumberChange = False
+        End Try
+        Assert.True(lLocked)
+        mAddIn.Deactivate()
+    End Sub
+
+    <Fact>
+    Public Sub RefreshTurnsAMovedStampTowardsItsObjectAndKeepsTheNumbers()
+        Start()
+        StampAll()
+        Dim lLength As Object = mDocument.ActiveSheet.DrawingDimensions(1)
+        Dim lName As String = Stamps()(3).Name
+        ' The length's stamp is dragged to the other side of the dimension.
+        Stamps()(3).Position = New Point2d(20, 24)
+
+        Execute("CmdRefreshStamps")
+        Assert.Equal(Enumerable.Range(1, 11), Stamps().Keys.OrderBy(Function(n) n))
+        Assert.Equal(Enumerable.Range(1, 11), Steps().Keys.OrderBy(Function(n) n))
+        Assert.NotEqual(lName, Stamps()(3).Name)
+        Assert.Equal("VDA_Stamp_" & Steps()(3).StampAngle, Stamps()(3).Name)
+        Assert.Equal(20, Stamps()(3).Position.X)
+        Assert.Equal({3}, Numbers(lLength))
+        mAddIn.Deactivate()
+    End Sub
+
+    <Fact>
+    Public Sub RefreshAndRenumberCloseTheGapsInStampOrder()
+        Start()
+        StampAll()
+        Dim lLength As Object = mDocument.ActiveSheet.DrawingDimensions(1)
+        Dim lWeld As Object = mDocument.ActiveSheet.SketchedSymbols("Weld1")
+        Stamps()(1).Delete()
+        Stamps()(2).Delete()
+
+        Execute("CmdRefreshRenumberStamps")
+        Assert.Equal(Enumerable.Range(1, 9), Stamps().Keys.OrderBy(Function(n) n))
+        Assert.Equal(Enumerable.Range(1, 9), Steps().Keys.OrderBy(Function(n) n))
+        Assert.Equal({1}, Numbers(lLength))
+        Assert.Equal({9}, Numbers(lWeld))
+        Assert.Equal("1", Stamps()(1).GetResultText(Stamps()(1).Definition.Sketch.TextBoxes(1)))
+        Assert.Equal(EnumTestStepType.Dimension, Steps()(1).TestStepType)
+        mAddIn.Deactivate()
+    End Sub
+
+    <Fact>
+    Public Sub DeleteAllRemovesTheStampsTheirNumbersAndTheTestPlanOfTheActiveType()
+        Start()
+        StampAll()
+        Execute("CmdDeleteStamps")
+        Assert.Single(mMessages)
+        Assert.Empty(Stamps())
+        Assert.Empty(Steps())
+        Dim lSheet As Sheet = mDocument.ActiveSheet
+        For Each lObject In lSheet.DrawingDimensions.Cast(Of Object)().Concat(lSheet.DrawingNotes.HoleThreadNotes.Cast(Of Object)()).Concat(
+                lSheet.FeatureControlFrames.Cast(Of Object)()).Concat(lSheet.SketchedSymbols.Cast(Of Object)())
+            Assert.Empty(Numbers(lObject))
+        Next
+        mAddIn.Deactivate()
+    End Sub
+
+    <Fact>
+    Public Sub DocumentEventsKeepStampsObjectsAndStepsTogether()
+        Start()
+        StampAll()
+        Dim lSheet As Sheet = mDocument.ActiveSheet
+        Dim lBore As Object = lSheet.DrawingDimensions(2)
+
+        ' Edit follows a selection of exactly one stamp.
+        mDocument.SelectSet.Select(Stamps()(1))
+        Assert.True(mControls("CmdEditStamp").Enabled)
+        mDocument.SelectSet.Select(lBore)
+        Assert.False(mControls("CmdEditStamp").Enabled)
+        mDocument.SelectSet.Clear()
+
+        ' Deleting a stamped object deletes its stamps (a frame's, one a row) and their steps.
+        lSheet.DrawingDimensions(1).Delete()
+        lSheet.FeatureControlFrames(1).Delete()
+        ' Deleting a stamp takes its number from the object and deletes its step.
+        Stamps()(4).Delete()
+        Dim lLeft = {1, 2, 5, 6, 9, 10, 11}
+        Assert.Equal(lLeft, Stamps().Keys.OrderBy(Function(n) n))
+        Assert.Equal(lLeft, Steps().Keys.OrderBy(Function(n) n))
+        Assert.Empty(Numbers(lBore))
         mAddIn.Deactivate()
     End Sub
 
