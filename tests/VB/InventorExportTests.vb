@@ -153,7 +153,7 @@ Public Class InventorExportTests
 
             Dim lLines = System.IO.File.ReadAllLines(mTarget & ".csv", System.Text.Encoding.Default)
             Assert.Equal(Header, lLines(0))
-            Assert.Equal({"1" & BoreRow, "2" & LengthRow}, lLines.Skip(1).OrderBy(Function(l) l).ToArray())
+            Assert.Equal({"1" & LengthRow, "2" & BoreRow}, lLines.Skip(1).OrderBy(Function(l) l).ToArray())
             Assert.Contains("VDA_Stamp_", System.IO.File.ReadAllText(mTarget & ".pdf"))
             Assert.Contains("VDA_Stamp_", System.IO.File.ReadAllText(Path.Combine(mFolder, "plan.pdf")))
             Assert.DoesNotContain("VDA_Stamp_", System.IO.File.ReadAllText(mTarget & "_Author.pdf"))
