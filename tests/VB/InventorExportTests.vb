@@ -241,6 +241,11 @@ Public Class InventorExportTests
         System.IO.File.WriteAllText(lFile, System.IO.File.ReadAllText(lFile).Replace("ModelValue=""16""", "ModelValue=""16.5"""))
         Start(System.IO.File.ReadAllText(lFile))
         Try
+            ' An export cancelled in its options dialog before any file type was ever chosen writes nothing.
+            ExportSettings().ExportOptions.DefaultFileType = Nothing
+            Answering(Sub() Execute("CmdExport"), Sub(f) f.Close())
+            Assert.False(System.IO.File.Exists(mTarget & ".csv"))
+
             ExportInteractive(mTarget & ".csv", "btnCancel")
             Assert.Equal({"frmExportOptions", "frmExportValidation"}, mForms.Distinct())
             Assert.False(System.IO.File.Exists(mTarget & ".csv"))

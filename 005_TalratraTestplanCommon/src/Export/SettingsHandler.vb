@@ -273,7 +273,8 @@ Public Class SettingsHandler
             Row.ExportPath = mExportOptionsSettings.DefaultExportPath
             Row.ExportPDF = mExportOptionsSettings.DefaultExportPDF
             Row.ExportPDFSource = mExportOptionsSettings.DefaultExportPDFSource
-            Row.FileType = mExportOptionsSettings.DefaultFileType.Extension
+            ' No file type is chosen yet when the first export is cancelled.
+            If mExportOptionsSettings.DefaultFileType IsNot Nothing Then Row.FileType = mExportOptionsSettings.DefaultFileType.Extension
             Row.ExcelHideWorksheet = mExportOptionsSettings.DefaultHideWorksheet
             Row.ExportAuthorData = mExportOptionsSettings.DefaultExportAuthorData
             Row.Prefix = mExportOptionsSettings.DefaultPrefix
