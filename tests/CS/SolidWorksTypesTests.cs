@@ -1,0 +1,203 @@
+using System;
+using System.Collections.Generic;
+using System.IO;
+using System.Linq;
+using System.Reflection;
+using System.Windows.Forms;
+using SolidWorks.Interop.sldworks;
+using Talratra.Testplan.Common.TestplanTypes;
+using Talratra.Testplan.SolidWorks;
+using Xunit;
+
+namespace Talratra.Tests
+{
+    /// <summary>
+    /// The SolidWorks add-in started in the SolidWorks stand-in as the host starts it, with settings in a folder of
+    /// its own (XDG_CONFIG_HOME) and a drawing of the test's open. Dialogs are answered in order by a timer.
+    /// </summary>
+    internal sealed class SolidWorksSession : IDisposable
+    {
+        public const string Plate = @"<Drawing nextId=""10"" lengthUnit=""swMM"" angularUnit=""swDEGREES"">
+  <Summary Title=""Plate"" Author=""A. Tester"" />
+  <Property name=""DrawingNumber"" value=""TP-7"" />
+  <Model name=""Plate.SLDPRT""><Summary Title=""Plate part"" /><Property name=""Material"" value=""S355"" /></Model>
+  <Sheet name=""Sheet1"">
+    <View name=""V1"" model=""Plate.SLDPRT"" x=""0.1"" y=""0.1"" outline=""0.05 0.05 0.15 0.15"">
+      <Dimension id=""e1"" x=""0.1"" y=""0.16"" all=""50""><Value value=""50"" tol=""swTolBILAT"" min=""-0.0001"" max=""0.0002"" /></Dimension>
+      <Dimension id=""e2"" x=""0.16"" y=""0.1"" all=""30""><Value value=""30"" direction=""0 1 0"" tol=""swTolBILAT"" min=""-0.0003"" max=""0.0001"" /></Dimension>
+    </View>
+  </Sheet>
+</Drawing>";
+
+        public readonly string Folder = Path.Combine(Path.GetTempPath(), "sw-" + Guid.NewGuid().ToString("N"));
+        public readonly SldWorks Application = new SldWorks();
+        public readonly SwAddin AddIn = new SwAddin();
+        public readonly ICommandManager Manager;
+        public readonly DrawingDoc Drawing;
+        public readonly AddInApplication Host;
+
+        public SolidWorksSession(string drawing = Plate)
+        {
+            Directory.CreateDirectory(Folder);
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Folder);
+            // The add-in reads files of its installation folder; the test runs a shadow copy of it, so they are put beside it.
+            var installation = Path.GetDirectoryName(typeof(SwAddin).Assembly.Location);
+            foreach (var name in new[] { "Norverio.Common.dll", "DefaultCommonApplication.settings" })
+                if (!File.Exists(Path.Combine(installation, name)))
+                    File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name), Path.Combine(installation, name));
+            // Unlicensed: the add-in says so once; licensed commands are called below through their callbacks.
+            Answer(() => AddIn.ConnectToSW(Application, 1), f => f.Close());
+            Manager = Application.GetCommandManager(1);
+            Host = (AddInApplication)typeof(SwAddin).GetProperty("AddInApplication", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(AddIn);
+            var file = Path.Combine(Folder, "drawing.swdrw");
+            File.WriteAllText(file, drawing);
+            Drawing = (DrawingDoc)Application.OpenDoc(file);
+        }
+
+        public IEnumerable<Entity> Entities => Drawing.AllSheets.SelectMany(s => s.Contents.Concat(s.AllViews.SelectMany(v => v.Contents)));
+
+        public List<SketchBlockInstance> Stamps => Entities.OfType<SketchBlockInstance>().ToList();
+
+        /// <summary>Calls an add-in callback as the host does.</summary>
+        public int Call(string function, params Action<Form>[] answers)
+        {
+            var result = 0;
+            Answer(() => result = Manager.Call(function), answers);
+            return result;
+        }
+
+        /// <summary>A test plan type of its own symbol, saved in the type settings as the options page saves one.</summary>
+        public TestplanType AddType(string name, string layer)
+        {
+            var settings = Host.SettingsHandler.TestplanTypeSettings;
+            var symbol = settings.Symbols[0].Clone();
+            symbol.Id = "SYM" + name;
+            var type = new TestplanType { DisplayName = name, Layer = layer, Key = settings.GetNextTestplanTypeKey(), SymbolDefinition = symbol };
+            settings.Symbols.Add(symbol);
+            settings.TestplanTypes.Add(type);
+            settings.Save();
+            return type;
+        }
+
+        /// <summary>
+        /// Runs an action that opens modal dialogs; each answer in turn is given the topmost open form. Fails when an
+        /// answer fails or is left over.
+        /// </summary>
+        public static void Answer(Action action, params Action<Form>[] answers)
+        {
+            var next = 0;
+            var pending = false;
+            Exception failure = null;
+            using (var timer = new Timer { Interval = 150 })
+            {
+                // Mono does not tick a timer again while its tick runs, so each answer runs after the tick: a dialog that
+                // the answer opens is then answered too.
+                timer.Tick += (s, e) =>
+                {
+                    var form = System.Windows.Forms.Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible);
+                    if (form == null || pending || next >= answers.Length || failure != null) return;
+                    Console.Error.WriteLine("ANSWER " + next + " " + form.GetType().Name + " " + form.Text + " " + Message(form));
+                    var answer = answers[next++];
+                    pending = true;
+                    form.BeginInvoke((Action)(() =>
+                    {
+                        pending = false;
+                        try { answer(form); }
+                        catch (Exception ex) { failure = ex; form.Close(); }
+                    }));
+                };
+                timer.Start();
+                action();
+            }
+            if (failure != null) throw new InvalidOperationException("Answering a dialog failed", failure);
+            Assert.Equal(answers.Length, next);
+        }
+
+        /// <summary>The text of a message box (Mono's message box form draws it).</summary>
+        public static string Message(Form form) => (string)form.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(form);
+
+        public static T Find<T>(Form form, string name) where T : Control => (T)form.Controls.Find(name, true).Single();
+
+        public static void Click(Form form, string name) => Find<Control>(form, name).GetType().GetMethod("PerformClick").Invoke(Find<Control>(form, name), null);
+
+        public void Dispose()
+        {
+            try { AddIn.DisconnectFromSW(); } catch (ArgumentException) { }
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", null);
+            try { Directory.Delete(Folder, true); } catch (IOException) { }
+        }
+    }
+
+    /// <summary>
+    /// Jobs of the SolidWorks add-in around test plan types, project parameters, the test-step grid and the table,
+    /// each from the add-in's start in the SolidWorks stand-in.
+    /// </summary>
+    public class SolidWorksTypesTests
+    {
+        [Fact]
+        public void SelectingATypeInTheFlyoutMakesLaterStampsUseItsLayerAndSymbol()
+        {
+            using (var session = new SolidWorksSession())
+            {
+                var inspection = session.AddType("Inspection", "INSPECTION");
+                // The host asks for the items when the flyout opens.
+                session.Call("SelectTestplanCallback");
+                var flyout = session.Manager.Flyouts.Single();
+                Assert.Equal(new[] { "Default", "Inspection" }, flyout.Items.Select(i => i.Name));
+                Assert.Equal(0, session.Call(flyout.Items[1].EnableCallback));
+
+                var message = "";
+                session.Call(flyout.Items[1].Callback, f => { message = SolidWorksSession.Message(f); f.Close(); });
+                Assert.Contains("Inspection", message);
+                Assert.Same(inspection, TestplanTypeHandler.Instance.ActiveType);
+
+                session.Call("CommandCreateAutomaticExecute");
+                Assert.Equal(2, session.Stamps.Count);
+                Assert.All(session.Stamps, s => Assert.Equal("INSPECTION", s.Layer));
+                Assert.All(session.Stamps, s => Assert.StartsWith("VDA_Stamp_" + inspection.FullKey + "SYMInspection_", s.BlockDefinition.GetName()));
+                Assert.Equal(2, session.Host.ProjectHandler.GetProject(inspection).TestSteps.Count);
+                Assert.Empty(session.Host.ProjectHandler.GetProject(session.Host.SettingsHandler.TestplanTypeSettings.TestplanTypes[0]).TestSteps);
+            }
+        }
+
+        [Fact]
+        public void ShowLayerTurnsTheActiveTypesStampLayerOffAndOn()
+        {
+            using (var session = new SolidWorksSession())
+            {
+                session.Call("CommandCreateAutomaticExecute");
+                var layer = session.Drawing.GetLayerManager().GetLayer("TALRATRA.Testplan.SolidWorks");
+                Assert.True(layer.Visible);
+                Assert.Equal(0, session.Call("CommandShowLayerEnabled"));
+                session.Call("CommandShowLayerExecute");
+                Assert.False(layer.Visible);
+                session.Call("CommandShowLayerExecute");
+                Assert.True(layer.Visible);
+            }
+        }
+
+        [Fact]
+        public void ATypeAddedOnTheOptionsTypesPageAppearsInTheFlyout()
+        {
+            using (var session = new SolidWorksSession())
+            {
+                session.Host.SettingsHandler.OptionsPassword = (string)Talratra.Security.PasswordHash.CreateHash("admin");
+                string page = null;
+                session.Call("CommandEditTestplanTypesExecute",
+                    f => { page = SolidWorksSession.Find<Control>(f, "tvNavigation").Text; SolidWorksSession.Click(f, "btnUnlock"); },
+                    f => { SolidWorksSession.Find<Control>(f, "txtPassword").Text = "admin"; SolidWorksSession.Click(f, "btnOK"); },
+                    f => SolidWorksSession.Click(f, "btnAddTestplanType"),
+                    f => { SolidWorksSession.Find<Control>(f, "txtDisplayName").Text = "Incoming goods"; SolidWorksSession.Find<Control>(f, "cmbLayer").Text = "INCOMING"; SolidWorksSession.Click(f, "btnOK"); },
+                    f => SolidWorksSession.Click(f, "btnClose"),
+                    // Saving the licence page in admin mode asks for a restart (its time-out shows 10 where none is stored).
+                    f => f.Close());
+                Assert.Equal("Testplan types", page);
+
+                session.Call("SelectTestplanCallback");
+                Assert.Equal(new[] { "Default", "Incoming goods" }, session.Manager.Flyouts.Single().Items.Select(i => i.Name));
+                session.Call("TestplanTypeItemCallback2", f => f.Close());
+                Assert.Equal("INCOMING", TestplanTypeHandler.Instance.ActiveType.Layer);
+            }
+        }
+    }
+}
