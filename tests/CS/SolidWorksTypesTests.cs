@@ -5,8 +5,11 @@ using System.Linq;
 using System.Reflection;
 using System.Windows.Forms;
 using SolidWorks.Interop.sldworks;
+using DevExpress.XtraEditors;
+using Talratra.Testplan.Common.Project;
 using Talratra.Testplan.Common.TestplanTypes;
 using Talratra.Testplan.SolidWorks;
+using Talratra.Testplan.SolidWorks.Data;
 using Xunit;
 
 namespace Talratra.Tests
@@ -79,6 +82,18 @@ namespace Talratra.Tests
             return type;
         }
 
+        /// <summary>A project parameter definition filled in the editor, saved as the options page saves one.</summary>
+        public ParameterDefinition AddParameter(string key, string sourceKey = "")
+        {
+            var settings = Host.SettingsHandler.ProjectParameterSettingsHandler;
+            var definition = new ParameterDefinition(key) { DisplayName = key, ParameterType = EnumParameterType.Text, DefaultValue = "", SourceType = SourceTypeInfo.GetByKey(-1), SourceKey = sourceKey, Rank = settings.ParameterDefinitions.Count };
+            settings.ParameterDefinitions.Add(definition);
+            settings.Save();
+            return definition;
+        }
+
+        public string PersistId(object entity) => Convert.ToBase64String(Drawing.Extension.GetPersistReference3(entity));
+
         /// <summary>
         /// Runs an action that opens modal dialogs; each answer in turn is given the topmost open form. Fails when an
         /// answer fails or is left over.
@@ -95,6 +110,7 @@ namespace Talratra.Tests
                 timer.Tick += (s, e) =>
                 {
                     var form = System.Windows.Forms.Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible);
+                    if (form != null && failure != null) form.Close();
                     if (form == null || pending || next >= answers.Length || failure != null) return;
                     Console.Error.WriteLine("ANSWER " + next + " " + form.GetType().Name + " " + form.Text + " " + Message(form));
                     var answer = answers[next++];
@@ -103,7 +119,7 @@ namespace Talratra.Tests
                     {
                         pending = false;
                         try { answer(form); }
-                        catch (Exception ex) { failure = ex; form.Close(); }
+                        catch (Exception ex) { failure = ex; }
                     }));
                 };
                 timer.Start();
@@ -115,6 +131,9 @@ namespace Talratra.Tests
 
         /// <summary>The text of a message box (Mono's message box form draws it).</summary>
         public static string Message(Form form) => (string)form.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance)?.GetValue(form);
+
+        /// <summary>Answers a message box as its button would.</summary>
+        public static void Reply(Form form, DialogResult result) => form.DialogResult = result;
 
         public static T Find<T>(Form form, string name) where T : Control => (T)form.Controls.Find(name, true).Single();
 
@@ -199,5 +218,79 @@ namespace Talratra.Tests
                 Assert.Equal("INCOMING", TestplanTypeHandler.Instance.ActiveType.Layer);
             }
         }
+    
+        [Fact]
+        public void CopyToLayerGivesTheTargetTypeCopiesOfTheStepsWithStampsOfItsOwnAndTheParameters()
+        {
+            using (var session = new SolidWorksSession())
+            {
+                var inspection = session.AddType("Inspection", "INSPECTION");
+                session.AddParameter("Order");
+                var standard = TestplanTypeHandler.Instance.ActiveType;
+                session.Call("CommandCreateAutomaticExecute");
+                var source = session.Host.ProjectHandler.GetProject();
+                source.Parameters[0].Value = "4711";
+                session.Host.ProjectHandler.SaveProject(source);
+                var sourceStamps = session.Stamps;
+
+                Assert.Equal(1, session.Call("CommandCopyToLayerEnabled"));
+                session.Call("CommandCopyToLayerExecute", f =>
+                {
+                    SolidWorksSession.Find<ComboBoxEdit>(f, "cmbTarget").SelectedIndex = 1;
+                    SolidWorksSession.Find<CheckEdit>(f, "chkCopyParameter").Checked = true;
+                    SolidWorksSession.Click(f, "btnOK");
+                });
+
+                Assert.Same(standard, TestplanTypeHandler.Instance.ActiveType);
+                var copies = session.Stamps.Except(sourceStamps).ToList();
+                Assert.Equal(2, copies.Count);
+                Assert.All(copies, s => Assert.Equal("INSPECTION", s.Layer));
+                var target = session.Host.ProjectHandler.GetProject(inspection);
+                source = session.Host.ProjectHandler.GetProject(standard);
+                Assert.Equal(source.TestSteps.Select(t => t.GetElementId()), target.TestSteps.Select(t => t.GetElementId()));
+                Assert.Equal(source.TestSteps.Select(t => t.Number), target.TestSteps.Select(t => t.Number));
+                Assert.Equal(copies.Select(session.PersistId).OrderBy(i => i), target.TestSteps.Select(t => t.GetStampId()).OrderBy(i => i));
+                Assert.Equal(sourceStamps.Select(session.PersistId).OrderBy(i => i), source.TestSteps.Select(t => t.GetStampId()).OrderBy(i => i));
+                Assert.Equal("4711", target.Parameters.Single().Value);
+            }
+        }
+
+        [Fact]
+        public void ProjectParametersAreSavedAndRefreshedFromTheDrawingsAndItsModelsProperties()
+        {
+            using (var session = new SolidWorksSession())
+            {
+                session.AddParameter("Order");
+                session.AddParameter("Drawing", "DRAWINGNO");
+                session.AddParameter("Author", "AUTHOR");
+                session.AddParameter("Material", "MATERIAL");
+                var files = session.Host.SettingsHandler.FilePropertySettings;
+                var drawing = Talratra.Testplan.PropertySource.GetByType(Talratra.Testplan.SolidWorks.FileProperties.Settings.EnumPropertySourceType.Drawing);
+                var model = Talratra.Testplan.PropertySource.GetByType(Talratra.Testplan.SolidWorks.FileProperties.Settings.EnumPropertySourceType.PartAssembly);
+                files.Properties.Add(new Talratra.Testplan.SolidWorks.FileProperties.Settings.FilePropertyInfo { Key = "DRAWINGNO", Name = "DrawingNumber", PropertySet = Talratra.Testplan.PropertySetDefinition.GetByShortcut("UD"), Source = drawing });
+                files.Properties.Add(new Talratra.Testplan.SolidWorks.FileProperties.Settings.FilePropertyInfo { Key = "AUTHOR", Name = "Author", PropertySet = Talratra.Testplan.PropertySetDefinition.GetByShortcut("SI"), Source = drawing });
+                files.Properties.Add(new Talratra.Testplan.SolidWorks.FileProperties.Settings.FilePropertyInfo { Key = "MATERIAL", Name = "Material", PropertySet = Talratra.Testplan.PropertySetDefinition.GetByShortcut("UD"), Source = model });
+
+                Assert.Equal(0, session.Call("CommandProjectParameterEnabled"));
+                session.Call("CommandProjectParameterExecute",
+                    f => SolidWorksSession.Click(f, "btnRefresh"),
+                    f => SolidWorksSession.Reply(f, DialogResult.No),
+                    f => SolidWorksSession.Click(f, "btnOK"));
+                Assert.All(session.Host.ProjectHandler.GetProject().Parameters, p => Assert.True(string.IsNullOrEmpty((string)p.Value)));
+
+                var question = "";
+                session.Call("CommandProjectParameterExecute",
+                    f => SolidWorksSession.Click(f, "btnRefresh"),
+                    f => { question = SolidWorksSession.Message(f); SolidWorksSession.Reply(f, DialogResult.Yes); },
+                    f => { Editor(f, 0).EditValue = "4711"; SolidWorksSession.Click(f, "btnOK"); });
+                Assert.NotEmpty(question);
+                // Saving the drawing stores the project in it; it is read back from there.
+                session.Application.SaveDoc(session.Drawing);
+                session.Host.ProjectHandler.LoadData();
+                Assert.Equal(new object[] { "4711", "TP-7", "A. Tester", "S355" }, session.Host.ProjectHandler.GetProject().Parameters.Select(p => p.Value));
+            }
+        }
+
+        private static BaseEdit Editor(Form form, int row) => SolidWorksSession.Find<Control>(form, "gridParameter").Controls[0].Controls.OfType<BaseEdit>().ElementAt(row);
     }
 }

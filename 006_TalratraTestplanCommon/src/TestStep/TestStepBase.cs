@@ -118,6 +118,7 @@ namespace Talratra.Testplan.Common.TestStep
             targetTestStep.StampAngle = StampAngle;
             targetTestStep.OverwriteStampAngle = OverwriteStampAngle;
             targetTestStep.Page = Page;
+            targetTestStep.CustomData = CustomData;
             PropertyValues.ForEach(v => targetTestStep.PropertyValues.Add(v.Copy()));
             Relations.ForEach(r => targetTestStep.Relations.Add(r.Clone()));
         }
