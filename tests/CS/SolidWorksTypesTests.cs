@@ -6,6 +6,8 @@ using System.Reflection;
 using System.Windows.Forms;
 using SolidWorks.Interop.sldworks;
 using DevExpress.XtraEditors;
+using DevExpress.XtraGrid;
+using DevExpress.XtraGrid.Views.Grid;
 using Talratra.Testplan.Common.Project;
 using Talratra.Testplan.Common.TestplanTypes;
 using Talratra.Testplan.SolidWorks;
@@ -134,6 +136,8 @@ namespace Talratra.Tests
 
         /// <summary>Answers a message box as its button would.</summary>
         public static void Reply(Form form, DialogResult result) => form.DialogResult = result;
+
+        public static IEnumerable<Control> All(Control control) => control.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(All(c)));
 
         public static T Find<T>(Form form, string name) where T : Control => (T)form.Controls.Find(name, true).Single();
 
@@ -288,6 +292,44 @@ namespace Talratra.Tests
                 session.Application.SaveDoc(session.Drawing);
                 session.Host.ProjectHandler.LoadData();
                 Assert.Equal(new object[] { "4711", "TP-7", "A. Tester", "S355" }, session.Host.ProjectHandler.GetProject().Parameters.Select(p => p.Value));
+            }
+        }
+
+        [Fact]
+        public void TheGridShowsTheStepsAndANumberEditedThereIsSavedAndShownOnTheStamp()
+        {
+            using (var session = new SolidWorksSession())
+            {
+                session.Call("CommandCreateAutomaticExecute");
+                var second = session.Host.ProjectHandler.GetProject().TestSteps.Single(t => t.Number == 2);
+                var rows = new List<string[]>();
+                Action<Form> read = f => rows.Add(((System.Data.DataTable)SolidWorksSession.Find<GridControl>(f, "gridTestSteps").DataSource).Rows.Cast<System.Data.DataRow>().Select(r => (string)r["NUMBER"]).ToArray());
+
+                Assert.Equal(0, session.Call("CommandCommandShowTestStepsEnabled"));
+                session.Call("CommandCommandShowTestStepseExecute",
+                    f =>
+                    {
+                        read(f);
+                        ((GridView)SolidWorksSession.Find<GridControl>(f, "gridTestSteps").MainView).FocusedRowHandle = 1;
+                        var u = SolidWorksSession.All(f).First(c => c.GetType().Name == "uctTableView"); var v = (GridView)SolidWorksSession.Find<GridControl>(f, "gridTestSteps").MainView;
+                        Console.Error.WriteLine("DBG " + v.FocusedRowHandle + " " + v.SelectedRowsCount + " " + v.RowCount + " " + string.Join("|", new[] { "_currentNumber", "_onRefresh", "_onInit" }.Select(n => u.GetType().GetField(n, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(u))));
+                        var dg = (DataGridView)typeof(GridControl).GetProperty("Grid", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(SolidWorksSession.Find<GridControl>(f, "gridTestSteps"));
+                        Console.Error.WriteLine("DG " + dg.Rows.Count + " " + dg.Columns.Count + " " + dg.DataSource + " " + ((System.Data.DataTable)SolidWorksSession.Find<GridControl>(f, "gridTestSteps").DataSource).Rows.Count + " " + dg.IsHandleCreated + " " + dg.Visible + " " + dg.BindingContext);
+                        Console.Error.WriteLine("SEL " + f.GetType().GetField("_selectedNumber", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(f) + " " + string.Join(",", SolidWorksSession.All(f).OfType<Button>().Select(b => b.Text + b.Enabled)));
+                        SolidWorksSession.All(f).OfType<Button>().First(b => b.Text == "Edit").PerformClick();
+                    },
+                    f => { SolidWorksSession.Find<Control>(f, "txtNumber").Text = "5"; SolidWorksSession.Click(f, "btnSave"); },
+                    f => { read(f); f.Close(); });
+
+                Assert.Equal(new[] { new[] { "1", "2" }, new[] { "1", "5" } }, rows);
+                var steps = session.Host.ProjectHandler.GetProject().TestSteps;
+                Assert.Equal(new[] { 1, 5 }, steps.Select(t => t.Number).OrderBy(n => n));
+                var edited = steps.Single(t => t.Number == 5);
+                Assert.Equal(second.GetElementId(), edited.GetElementId());
+                Assert.NotEqual(second.GetStampId(), edited.GetStampId());
+                var stamp = session.Stamps.Single(s => session.PersistId(s) == edited.GetStampId());
+                Assert.Equal("5", ((Note)stamp.GetAttributes()[0]).GetText());
+                Assert.Equal(2, session.Stamps.Count);
             }
         }
 
