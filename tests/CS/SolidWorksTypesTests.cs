@@ -13,6 +13,8 @@ using Talratra.Testplan.Common.TestplanTypes;
 using Talratra.Testplan.SolidWorks;
 using Talratra.Testplan.SolidWorks.Data;
 using Xunit;
+using FilePropertyInfo = Talratra.Testplan.SolidWorks.FileProperties.Settings.FilePropertyInfo;
+using PropertySourceType = Talratra.Testplan.SolidWorks.FileProperties.Settings.EnumPropertySourceType;
 
 namespace Talratra.Tests
 {
@@ -22,7 +24,7 @@ namespace Talratra.Tests
     /// </summary>
     internal sealed class SolidWorksSession : IDisposable
     {
-        public const string Plate = @"<Drawing nextId=""10"" lengthUnit=""swMM"" angularUnit=""swDEGREES"">
+        private const string Plate = @"<Drawing nextId=""10"" lengthUnit=""swMM"" angularUnit=""swDEGREES"">
   <Summary Title=""Plate"" Author=""A. Tester"" />
   <Property name=""DrawingNumber"" value=""TP-7"" />
   <Model name=""Plate.SLDPRT""><Summary Title=""Plate part"" /><Property name=""Material"" value=""S355"" /></Model>
@@ -40,22 +42,19 @@ namespace Talratra.Tests
         public readonly ICommandManager Manager;
         public readonly DrawingDoc Drawing;
         public readonly AddInApplication Host;
+        private readonly string _configHome = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME");
 
-        public SolidWorksSession(string drawing = Plate)
+        public SolidWorksSession()
         {
             Directory.CreateDirectory(Folder);
+            // The add-in keeps its settings under the application data folder: a fresh one, seeded from the shipped defaults.
             Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", Folder);
-            // The add-in reads files of its installation folder; the test runs a shadow copy of it, so they are put beside it.
-            var installation = Path.GetDirectoryName(typeof(SwAddin).Assembly.Location);
-            foreach (var name in new[] { "Norverio.Common.dll", "DefaultCommonApplication.settings" })
-                if (!File.Exists(Path.Combine(installation, name)))
-                    File.Copy(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, name), Path.Combine(installation, name));
             // Unlicensed: the add-in says so once; licensed commands are called below through their callbacks.
             Answer(() => AddIn.ConnectToSW(Application, 1), f => f.Close());
             Manager = Application.GetCommandManager(1);
             Host = (AddInApplication)typeof(SwAddin).GetProperty("AddInApplication", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(AddIn);
             var file = Path.Combine(Folder, "drawing.swdrw");
-            File.WriteAllText(file, drawing);
+            File.WriteAllText(file, Plate);
             Drawing = (DrawingDoc)Application.OpenDoc(file);
         }
 
@@ -114,7 +113,6 @@ namespace Talratra.Tests
                     var form = System.Windows.Forms.Application.OpenForms.Cast<Form>().LastOrDefault(f => f.Visible);
                     if (form != null && failure != null) form.Close();
                     if (form == null || pending || next >= answers.Length || failure != null) return;
-                    Console.Error.WriteLine("ANSWER " + next + " " + form.GetType().Name + " " + form.Text + " " + Message(form));
                     var answer = answers[next++];
                     pending = true;
                     form.BeginInvoke((Action)(() =>
@@ -141,12 +139,12 @@ namespace Talratra.Tests
 
         public static T Find<T>(Form form, string name) where T : Control => (T)form.Controls.Find(name, true).Single();
 
-        public static void Click(Form form, string name) => Find<Control>(form, name).GetType().GetMethod("PerformClick").Invoke(Find<Control>(form, name), null);
+        public static void Click(Form form, string name) => Find<Button>(form, name).PerformClick();
 
         public void Dispose()
         {
             try { AddIn.DisconnectFromSW(); } catch (ArgumentException) { }
-            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", null);
+            Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", _configHome);
             try { Directory.Delete(Folder, true); } catch (IOException) { }
         }
     }
@@ -212,7 +210,7 @@ namespace Talratra.Tests
                     f => SolidWorksSession.Click(f, "btnAddTestplanType"),
                     f => { SolidWorksSession.Find<Control>(f, "txtDisplayName").Text = "Incoming goods"; SolidWorksSession.Find<Control>(f, "cmbLayer").Text = "INCOMING"; SolidWorksSession.Click(f, "btnOK"); },
                     f => SolidWorksSession.Click(f, "btnClose"),
-                    // Saving the licence page in admin mode asks for a restart (its time-out shows 10 where none is stored).
+                    // The licence page, saved in admin mode, finds its local-mode fields differ from the stored defaults and asks for a restart.
                     f => f.Close());
                 Assert.Equal("Testplan types", page);
 
@@ -222,7 +220,7 @@ namespace Talratra.Tests
                 Assert.Equal("INCOMING", TestplanTypeHandler.Instance.ActiveType.Layer);
             }
         }
-    
+
         [Fact]
         public void CopyToLayerGivesTheTargetTypeCopiesOfTheStepsWithStampsOfItsOwnAndTheParameters()
         {
@@ -269,11 +267,11 @@ namespace Talratra.Tests
                 session.AddParameter("Author", "AUTHOR");
                 session.AddParameter("Material", "MATERIAL");
                 var files = session.Host.SettingsHandler.FilePropertySettings;
-                var drawing = Talratra.Testplan.PropertySource.GetByType(Talratra.Testplan.SolidWorks.FileProperties.Settings.EnumPropertySourceType.Drawing);
-                var model = Talratra.Testplan.PropertySource.GetByType(Talratra.Testplan.SolidWorks.FileProperties.Settings.EnumPropertySourceType.PartAssembly);
-                files.Properties.Add(new Talratra.Testplan.SolidWorks.FileProperties.Settings.FilePropertyInfo { Key = "DRAWINGNO", Name = "DrawingNumber", PropertySet = Talratra.Testplan.PropertySetDefinition.GetByShortcut("UD"), Source = drawing });
-                files.Properties.Add(new Talratra.Testplan.SolidWorks.FileProperties.Settings.FilePropertyInfo { Key = "AUTHOR", Name = "Author", PropertySet = Talratra.Testplan.PropertySetDefinition.GetByShortcut("SI"), Source = drawing });
-                files.Properties.Add(new Talratra.Testplan.SolidWorks.FileProperties.Settings.FilePropertyInfo { Key = "MATERIAL", Name = "Material", PropertySet = Talratra.Testplan.PropertySetDefinition.GetByShortcut("UD"), Source = model });
+                var drawing = Talratra.Testplan.PropertySource.GetByType(PropertySourceType.Drawing);
+                var model = Talratra.Testplan.PropertySource.GetByType(PropertySourceType.PartAssembly);
+                files.Properties.Add(new FilePropertyInfo { Key = "DRAWINGNO", Name = "DrawingNumber", PropertySet = Talratra.Testplan.PropertySetDefinition.GetByShortcut("UD"), Source = drawing });
+                files.Properties.Add(new FilePropertyInfo { Key = "AUTHOR", Name = "Author", PropertySet = Talratra.Testplan.PropertySetDefinition.GetByShortcut("SI"), Source = drawing });
+                files.Properties.Add(new FilePropertyInfo { Key = "MATERIAL", Name = "Material", PropertySet = Talratra.Testplan.PropertySetDefinition.GetByShortcut("UD"), Source = model });
 
                 Assert.Equal(0, session.Call("CommandProjectParameterEnabled"));
                 session.Call("CommandProjectParameterExecute",
@@ -311,11 +309,6 @@ namespace Talratra.Tests
                     {
                         read(f);
                         ((GridView)SolidWorksSession.Find<GridControl>(f, "gridTestSteps").MainView).FocusedRowHandle = 1;
-                        var u = SolidWorksSession.All(f).First(c => c.GetType().Name == "uctTableView"); var v = (GridView)SolidWorksSession.Find<GridControl>(f, "gridTestSteps").MainView;
-                        Console.Error.WriteLine("DBG " + v.FocusedRowHandle + " " + v.SelectedRowsCount + " " + v.RowCount + " " + string.Join("|", new[] { "_currentNumber", "_onRefresh", "_onInit" }.Select(n => u.GetType().GetField(n, BindingFlags.NonPublic | BindingFlags.Instance).GetValue(u))));
-                        var dg = (DataGridView)typeof(GridControl).GetProperty("Grid", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(SolidWorksSession.Find<GridControl>(f, "gridTestSteps"));
-                        Console.Error.WriteLine("DG " + dg.Rows.Count + " " + dg.Columns.Count + " " + dg.DataSource + " " + ((System.Data.DataTable)SolidWorksSession.Find<GridControl>(f, "gridTestSteps").DataSource).Rows.Count + " " + dg.IsHandleCreated + " " + dg.Visible + " " + dg.BindingContext);
-                        Console.Error.WriteLine("SEL " + f.GetType().GetField("_selectedNumber", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(f) + " " + string.Join(",", SolidWorksSession.All(f).OfType<Button>().Select(b => b.Text + b.Enabled)));
                         SolidWorksSession.All(f).OfType<Button>().First(b => b.Text == "Edit").PerformClick();
                     },
                     f => { SolidWorksSession.Find<Control>(f, "txtNumber").Text = "5"; SolidWorksSession.Click(f, "btnSave"); },
@@ -330,6 +323,48 @@ namespace Talratra.Tests
                 var stamp = session.Stamps.Single(s => session.PersistId(s) == edited.GetStampId());
                 Assert.Equal("5", ((Note)stamp.GetAttributes()[0]).GetText());
                 Assert.Equal(2, session.Stamps.Count);
+            }
+        }
+
+        [Fact]
+        public void TheTableOfTheChosenDefinitionIsPlacedAtThePickedPointWithItsExtraRowsAndMergedCells()
+        {
+            using (var session = new SolidWorksSession())
+            {
+                session.Call("CommandCreateAutomaticExecute");
+                // The shipped definition, with a header and a footer row as the options page adds them.
+                var tables = session.Host.SettingsHandler.TableSettingsHandler;
+                var definition = tables.TableDefinitionList.Single();
+                definition.Rows.Add(new Talratra.Testplan.Common.Tables.Settings.RowDefinitionInfo { Id = "R1", Rank = 0, Header = true, Values = "Plate;{MERGE};Rev. B;{MERGE}" });
+                definition.Rows.Add(new Talratra.Testplan.Common.Tables.Settings.RowDefinitionInfo { Id = "R2", Rank = 1, Values = "Checked:;{MERGE};{MERGE};" });
+                tables.Save();
+
+                Assert.Equal(0, session.Call("CommandCreateTableEnabled"));
+                var mouse = session.Drawing.ActiveView.GetMouse();
+                using (var pick = new Timer { Interval = 100 })
+                {
+                    // The user picks the point once the command waits for it.
+                    pick.Tick += (s, e) => { if (mouse.HasHandlers) mouse.Click(300, 200, 0.25, 0.2); };
+                    pick.Start();
+                    session.Call("CommandCreateTableExecute", f => SolidWorksSession.Click(f, "btnOK"));
+                }
+
+                var table = session.Entities.OfType<TableAnnotation>().Single();
+                Assert.Equal(new[] { 0.25, 0.2 }, table.GetAnnotation().GetPosition().Take(2));
+                Assert.Equal("Test plan", table.Title);
+                Assert.Equal(new[] { 0.01, 0.02, 0.02, 0.02 }, Enumerable.Range(0, table.ColumnCount).Select(table.GetColumnWidth));
+                var cells = Enumerable.Range(0, table.RowCount).Select(r => Enumerable.Range(0, table.ColumnCount).Select(c => table[r, c]).ToArray()).ToArray();
+                Assert.Equal(new[]
+                {
+                    new[] { "Plate", "", "Rev. B", "" },
+                    new[] { "No.", "Nominal", "Lower", "Upper" },
+                    new[] { "1", "50.00", "-0.10", "0.20" },
+                    new[] { "2", "30.00", "-0.30", "0.10" },
+                    new[] { "Checked:", "", "", "" },
+                }, cells);
+                session.Application.SaveDoc(session.Drawing);
+                var merges = System.Xml.Linq.XDocument.Load(session.Drawing.GetPathName()).Descendants("Merge").Select(m => (string)m.Attribute("cells"));
+                Assert.Equal(new[] { "0 0 0 1", "0 2 0 3", "4 0 4 2" }, merges);
             }
         }
 

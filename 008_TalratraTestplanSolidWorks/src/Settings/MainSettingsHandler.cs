@@ -83,6 +83,8 @@ namespace Talratra.Testplan.SolidWorks.Settings
             _customSettingsHandler.Add(ProjectParameterSettingsHandler);
 
             TableSettingsHandler = new Common.Tables.Settings.SettingsHandler(CommonSettings.CommonSettingsPath, InstallationPath, true);
+            // As in the Inventor add-in: the reload seeds the table definitions from the shipped default on first start.
+            TableSettingsHandler.ReloadSettings();
             _customSettingsHandler.Add(TableSettingsHandler);
 
             var customExportOptions = new CustomExportOptions
