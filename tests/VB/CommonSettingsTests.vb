@@ -68,6 +68,10 @@ Public Class CommonSettingsTests
         tables.Save()
         Dim type As New TestplanType With {.Key = "A", .DisplayName = "Main", .Layer = "Stamps"}
         type.StampDefinition.Radius = 0.8
+        ' A types handler registers itself with the process-wide TestplanTypeHandler: the add-in's
+        ' own registration and active type come back at the end.
+        Dim registered = TestplanTypeHandler.SettingsHandler
+        Dim active = TestplanTypeHandler.Instance.ActiveType
         Dim types As New TestplanTypes.SettingsHandler(settings.Folder, type)
         types.TestplanTypes.Add(New TestplanType With {.Key = types.GetNextTestplanTypeKey(), .DisplayName = "Second", .Layer = ""})
         types.Save()
@@ -86,6 +90,8 @@ Public Class CommonSettingsTests
         Assert.Equal({"A", "B"}, typesAgain.TestplanTypes.Select(Function(t) t.Key).ToArray())
         Assert.Equal(0.8, typesAgain.TestplanTypes(0).StampDefinition.Radius)
         Assert.Same(typesAgain.TestplanTypes(1), TestplanTypeHandler.Instance.GetTypeByKey("b"))
+        TestplanTypeHandler.SettingsHandler = registered
+        TestplanTypeHandler.Instance.ActiveType = active
     End Sub
 
     <Fact>
