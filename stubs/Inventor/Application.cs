@@ -83,16 +83,34 @@ namespace Inventor
         }
     }
 
+    /// <summary>The loaded add-ins by client id: the PDF translator and those the host loaded.</summary>
     public class ApplicationAddIns
     {
-        public object ItemById(string clientId) =>
-            clientId.ToUpperInvariant() == TranslatorAddIn.PdfId ? new TranslatorAddIn() : throw new ArgumentException("No add-in " + clientId);
+        readonly List<ApplicationAddIn> addIns = new List<ApplicationAddIn> { new TranslatorAddIn() };
+        /// <summary>The host's part: enters a loaded add-in under its class id ("{GUID}").</summary>
+        public ApplicationAddIn Add(ApplicationAddInServer server)
+        {
+            var addIn = new ApplicationAddIn { ClientId = "{" + server.GetType().GUID.ToString().ToUpperInvariant() + "}", Server = server };
+            addIns.Add(addIn);
+            return addIn;
+        }
+        public ApplicationAddIn ItemById(string clientId) =>
+            addIns.FirstOrDefault(a => string.Equals(a.ClientId, clientId, StringComparison.OrdinalIgnoreCase)) ?? throw new ArgumentException("No add-in " + clientId);
+    }
+
+    public class ApplicationAddIn
+    {
+        internal ApplicationAddInServer Server;
+        public string ClientId { get; internal set; }
+        /// <summary>What the add-in hands to programs that drive the application.</summary>
+        public object Automation => Server?.Automation;
     }
 
     /// <summary>The PDF translator: writes a plain PDF that lists each sheet and its annotations (no rendering).</summary>
-    public class TranslatorAddIn
+    public class TranslatorAddIn : ApplicationAddIn
     {
         internal const string PdfId = "{0AC6FD96-2F4D-42CE-8BE0-8AEA580399E4}";
+        public TranslatorAddIn() { ClientId = PdfId; }
         public bool HasSaveCopyAsOptions(object source, TranslationContext context, NameValueMap options) => true;
         public void SaveCopyAs(object source, TranslationContext context, NameValueMap options, DataMedium targetData) =>
             PdfWriter.Write((DrawingDocument)source, targetData.FileName);
@@ -201,16 +219,23 @@ namespace Inventor
             OnTerminate?.Invoke();
         }
 
-        /// <summary>A click on the sheet (sheet coordinates in centimetres), as the host passes it on.</summary>
+        object selected;
+
+        /// <summary>A click on the sheet (sheet coordinates in centimetres), as the host passes it on: what was
+        /// selected before is unselected unless it is picked again.</summary>
         public void Click(MouseButtonEnum button, Point2d sheetPoint, object entity)
         {
             var model = new Point(sheetPoint.X, sheetPoint.Y, 0);
+            object picked = null;
             if (entity != null && SelectEvents.Enabled)
             {
                 object e = entity; bool highlight = true; var more = new ObjectCollection();
                 SelectEvents.RaisePreSelect(ref e, out highlight, ref more, model, sheetPoint);
-                if (highlight) SelectEvents.RaiseSelect(new ObjectsEnumerator(new[] { e }), model, sheetPoint);
+                if (highlight) picked = e;
             }
+            if (selected != null && selected != picked) SelectEvents.RaiseUnSelect(new ObjectsEnumerator(new[] { selected }));
+            if (picked != null && picked != selected) SelectEvents.RaiseSelect(new ObjectsEnumerator(new[] { picked }), model, sheetPoint);
+            selected = picked;
             MouseEvents.RaiseClick(button, model, sheetPoint);
         }
     }

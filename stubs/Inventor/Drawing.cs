@@ -134,6 +134,7 @@ namespace Inventor
     /// <summary>A straight edge of a view, in sheet coordinates.</summary>
     public class DrawingCurve : InvObject
     {
+        public new DrawingView Parent => Owner as DrawingView;
         public override ObjectTypeEnum Type => ObjectTypeEnum.kDrawingCurveObject;
         public CurveTypeEnum CurveType => CurveTypeEnum.kLineSegmentCurve;
         public Point2d StartPoint => Pt("Start");
@@ -167,10 +168,17 @@ namespace Inventor
     /// <summary>Base of annotations placed on a sheet: position, layer, leader, attached view curve.</summary>
     public class Annotation : InvObject, IPlaced
     {
+        public new Sheet Parent => Owner as Sheet;
+        /// <summary>Moving the object moves the root of its leader with it.</summary>
         public Point2d Position
         {
             get => Pt("Position");
-            set { SetPt("Position", value); Doc?.RaiseChange(CommandTypesEnum.kShapeEditCmdType); }
+            set
+            {
+                SetPt("Position", value);
+                Kids.OfType<LeaderNode>().FirstOrDefault()?.SetPt("Position", value);
+                Doc?.RaiseChange(CommandTypesEnum.kShapeEditCmdType);
+            }
         }
         Point2d IPlaced.Place => Position;
         public Layer Layer
@@ -192,8 +200,10 @@ namespace Inventor
     {
         readonly Annotation owner;
         internal Leader(Annotation o) { owner = o; }
-        public Coll<LeaderNode> AllNodes => new Coll<LeaderNode>(owner.Of<LeaderNode>);
-        public Coll<LeaderNode> AllLeafNodes => new Coll<LeaderNode>(() => owner.Of<LeaderNode>().Skip(1));
+        bool Any => owner.Kids.OfType<LeaderNode>().Any();
+        /// <summary>Nothing when the object has no leader.</summary>
+        public Coll<LeaderNode> AllNodes => Any ? new Coll<LeaderNode>(owner.Of<LeaderNode>) : null;
+        public Coll<LeaderNode> AllLeafNodes => Any ? new Coll<LeaderNode>(() => owner.Of<LeaderNode>().Skip(1)) : null;
         public LeaderNode RootNode => owner.Of<LeaderNode>().FirstOrDefault();
     }
 
@@ -254,10 +264,15 @@ namespace Inventor
         public double OverrideModelValue => D("OverrideModelValue");
         public DimensionStyle Style => new DimensionStyle();
         public bool Attached => View != null;
-        /// <summary>Where the dimension is attached: the first view curve it names, at its text position.</summary>
-        public GeometryIntent Intent => new GeometryIntent(Curve("CurveOne"), Position);
+        /// <summary>Where the dimension is attached: the first view curve it names, at the curve's middle (else its text position).</summary>
+        public GeometryIntent Intent => OnCurve("CurveOne");
         public GeometryIntent IntentOne => Intent;
-        public GeometryIntent IntentTwo => P.ContainsKey("CurveTwo") ? new GeometryIntent(Curve("CurveTwo"), Position) : null;
+        public GeometryIntent IntentTwo => P.ContainsKey("CurveTwo") ? OnCurve("CurveTwo") : null;
+        GeometryIntent OnCurve(string key)
+        {
+            var c = Curve(key);
+            return new GeometryIntent(c, c == null ? Position : new Point2d((c.StartPoint.X + c.EndPoint.X) / 2, (c.StartPoint.Y + c.EndPoint.Y) / 2));
+        }
     }
 
     public class GeneralDimension : DrawingDimension { }
@@ -371,6 +386,7 @@ namespace Inventor
 
     public class FeatureControlFrameRow : InvObject
     {
+        public new FeatureControlFrame Parent => Owner as FeatureControlFrame;
         public override ObjectTypeEnum Type => ObjectTypeEnum.kFeatureControlFrameRowObject;
         public GeometricCharacteristicEnum GeometricCharacteristic => (GeometricCharacteristicEnum)I("GeometricCharacteristic", 1);
         public string Tolerance => S("Tolerance");

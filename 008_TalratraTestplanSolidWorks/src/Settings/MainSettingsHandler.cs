@@ -83,6 +83,8 @@ namespace Talratra.Testplan.SolidWorks.Settings
             _customSettingsHandler.Add(ProjectParameterSettingsHandler);
 
             TableSettingsHandler = new Common.Tables.Settings.SettingsHandler(CommonSettings.CommonSettingsPath, InstallationPath, true);
+            // As in the Inventor add-in: the reload seeds the table definitions from the shipped default on first start.
+            TableSettingsHandler.ReloadSettings();
             _customSettingsHandler.Add(TableSettingsHandler);
 
             var customExportOptions = new CustomExportOptions
@@ -188,6 +190,17 @@ namespace Talratra.Testplan.SolidWorks.Settings
             set
             {
                 CommonSettings.SetCustomStringValue("TrialCode", value);
+            }
+        }
+
+        /// <summary>
+        /// The licence web service of the cloud mode.
+        /// </summary>
+        private string WebServiceUrl
+        {
+            get
+            {
+                return CommonSettings.GetCustomStringValue("WebServiceUrl", "https://license.vendor.example/");
             }
         }
 
@@ -357,6 +370,9 @@ namespace Talratra.Testplan.SolidWorks.Settings
             CommonSettings.UpdateCommonSettingsPath(newPath);
             TableSettingsHandler.UpdateCommonSettingsPath(newPath);
             CalculationSettingsHandler.UpdateCommonSettingsPath(newPath);
+            TestplanTypeSettings.UpdateCommonSettingsPath(newPath);
+            _licenseSettings.UpdateCommonSettingsPath(newPath);
+            FilePropertySettings.UpdateCommonSettingsPath(newPath);
         }
         #endregion
         #region INIT_SETTINGS
@@ -425,7 +441,7 @@ namespace Talratra.Testplan.SolidWorks.Settings
                 EnumLicenseMode.Network,
                 EnumLicenseMode.Cloud
             });
-            _nativeLicenseSettings.WebServiceUrl = "https://license.vendor.example/";
+            _nativeLicenseSettings.WebServiceUrl = WebServiceUrl;
             _nativeLicenseSettings.CustomerNumber = _licenseSettings.CustomerNumber;
             _nativeLicenseSettings.Version = System.Reflection.Assembly.GetExecutingAssembly().GetName().Version.ToString();
         }
