@@ -34,12 +34,14 @@ Public Class InventorOptionsTests
         mAddIn?.Deactivate()
         System.Environment.SetEnvironmentVariable("XDG_CONFIG_HOME", mConfigHome)
         ForgetSettings()
+        If Directory.Exists(mFolder) Then Directory.Delete(mFolder, True)
     End Sub
 
     Private Shared Sub ForgetSettings()
         For Each lType In {GetType(Talratra.Testplan.SettingsHandler), GetType(Talratra.Testplan.PatternSettingsHandler)}
             lType.GetField("mSettingsHandler", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
         Next
+        Talratra.Testplan.Common.TestplanTypes.TestplanTypeHandler.Instance.ActiveType = Nothing
     End Sub
 
     Private Shared ReadOnly Property Settings As Talratra.Testplan.SettingsHandler
@@ -147,7 +149,6 @@ Public Class InventorOptionsTests
     Public Sub OptionsPagesSaveTheirFilesOnCloseAndAreReadBackAtTheNextStart()
         Start()
         Settings.OptionsPassword = PasswordHash.CreateHash("secret")
-        Dim lOldFolder As String = Settings.CommonSettingsPath
         Dim lNewFolder As String = Path.Combine(mFolder, "shared")
         Directory.CreateDirectory(lNewFolder)
 
@@ -209,5 +210,130 @@ Public Class InventorOptionsTests
         ' Each wrong password is refused with an error and asked again; the right one unlocks the page.
         Assert.Equal({False, False, False, True}, lEnabled)
         Assert.Equal({"Error: The password is not correct.", "Error: The password is not correct."}, mMessages)
+    End Sub
+    <Fact>
+    Public Sub PatternTesterParsesAHoleNoteWithTheConfiguredPatterns()
+        ' A pattern for bores with a fit ("Ø10 H7": the diameter and its ISO tolerance) and one for threads.
+        System.IO.File.WriteAllText(Path.Combine(Settings.CommonSettingsPath, "Pattern.settings"),
+            "<PatternSettings>" &
+            "<PatternDefinitions><PatternId>1</PatternId><Name>Bore with fit</Name><ObjectType>10</ObjectType><EndMarker>THRU</EndMarker></PatternDefinitions>" &
+            "<Conditions><PatternId>1</PatternId><ConditionType>2</ConditionType><Negate>true</Negate><Value>M</Value></Conditions>" &
+            "<Elements><PatternId>1</PatternId><Name>Diameter</Name><Position>1</Position><Quantity>0</Quantity><Exported>true</Exported></Elements>" &
+            "<Elements><PatternId>1</PatternId><Name>Fit</Name><Position>2</Position><Quantity>0</Quantity><Exported>false</Exported><Tolerance>true</Tolerance></Elements>" &
+            "<PatternDefinitions><PatternId>2</PatternId><Name>Thread</Name><ObjectType>10</ObjectType></PatternDefinitions>" &
+            "<Conditions><PatternId>2</PatternId><ConditionType>2</ConditionType><Negate>false</Negate><Value>M</Value></Conditions>" &
+            "</PatternSettings>")
+        Start("<DrawingDocument><Sheet Name=""Sheet:1"" Width=""42"" Height=""29.7""><DrawingView Name=""Front"" Position=""14 15"" Width=""18"" Height=""10""><DrawingCurve Start=""6 11"" End=""22 11"" /></DrawingView>" &
+              "<HoleThreadNote Name=""Bore"" View=""Front"" CurveOne=""0"" Position=""30 21"" Text=""Ø10 H7 THRU"" FormattedHoleThreadNote=""&lt;HoleDiameter&gt;Ø10&lt;/HoleDiameter&gt; H7 THRU"" ModelValue=""1"" Precision=""0"" /></Sheet></DrawingDocument>")
+        Dim lDocument = CType(mApplication.ActiveDocument, DrawingDocument)
+        lDocument.SelectSet.Select(lDocument.ActiveSheet.DrawingNotes.HoleThreadNotes(1))
+        Dim lMatching, lNotMatching, lValues, lConditions As String
+
+        Run("CmdDebug", Function(f)
+                            If f.GetType().Name = "frmMaintenance" Then
+                                Find(Of Button)(f, "btnShowPatternTester").PerformClick()
+                                Return True
+                            End If
+                            Find(Of Button)(f, "btnSearchPattern").PerformClick()
+                            lMatching = String.Join("|", Find(Of ComboBox)(f, "cmbMatchingPatterns").Items.Cast(Of Object)())
+                            lNotMatching = String.Join("|", Find(Of ComboBox)(f, "cmbNotMatchingPattern").Items.Cast(Of Object)())
+                            lValues = Rows(Find(Of ListView)(f, "lvValues"))
+                            lConditions = Rows(Find(Of ListView)(f, "lvConditionResult"))
+                            Return False
+                        End Function)
+
+        Assert.Equal("Bore with fit", lMatching)
+        Assert.Equal("Thread", lNotMatching)
+        Assert.Equal("Diameter 10 H7 0 0.015 0", lValues)
+        Assert.Equal("Contains Character M False False", lConditions)
+    End Sub
+
+    Private Shared Function Rows(ByVal List As ListView) As String
+        Return String.Join("|", List.Items.Cast(Of ListViewItem)().Select(
+                           Function(i) String.Join(" ", i.SubItems.Cast(Of ListViewItem.ListViewSubItem)().Select(Function(s) s.Text))))
+    End Function
+    <Fact>
+    Public Sub UpgradeTurnsTheStampsOfAnOldDrawingIntoTestStepsAfterSavingACopy()
+        ' An old drawing: stamps and numbered objects, no PROJECT. Stamp 1 belongs to the dimension, stamp 2
+        ' to no object; the note's number 3 has no stamp.
+        Dim lCopy As String = Path.Combine(Path.GetTempPath(), "InventorOptionsTests.Old.idw")
+        System.IO.File.Delete(lCopy)
+        Start("<DrawingDocument><Sheet Name=""Sheet:1"" Width=""42"" Height=""29.7"">" &
+              "<DrawingView Name=""Front"" Position=""14 15"" Width=""18"" Height=""10""><DrawingCurve Start=""6 11"" End=""22 11"" /><DrawingCurve Start=""6 19"" End=""22 19"" /></DrawingView>" &
+              "<LinearGeneralDimension Name=""Height"" View=""Front"" CurveOne=""0"" CurveTwo=""1"" Position=""24 15"" Text=""80 ±0,1"" ModelValue=""8"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""2"">" &
+              Numbered("<Attribute Name=""NUMBER"" ValueType=""3"" Value=""1"" />") & "</LinearGeneralDimension>" &
+              "<GeneralNote Name=""Note"" Position=""6 4"" Text=""Deburred"">" & Numbered("<Attribute Name=""NUMBER"" ValueType=""3"" Value=""3"" />") & "</GeneralNote>" &
+              Stamp(1, 26, "Height", "") & Stamp(2, 10, "Check", "Visual inspection") &
+              "</Sheet></DrawingDocument>", "InventorOptionsTests.Old.idw")
+        Dim lDocument = CType(mApplication.ActiveDocument, DrawingDocument)
+        Dim lUpgradeOffered As New List(Of Boolean)
+        Dim lMaintenance = Function(Action As String) Function(f As Form)
+                                                          If f.GetType().Name <> "frmMaintenance" Then Return False
+                                                          lUpgradeOffered.Add(Find(Of Button)(f, "btnUpgradeFile").Enabled)
+                                                          Find(Of Button)(f, Action).PerformClick()
+                                                          Return True
+                                                      End Function
+
+        Run("CmdDebug", lMaintenance("btnUpgradeFile"))
+
+        Assert.Equal({"Information: The testplan of this drawing has been upgraded." & System.Environment.NewLine & "Please check the stamps."}, mMessages)
+        Assert.True(System.IO.File.Exists(lCopy))
+        Dim lSteps = New Talratra.Testplan.ProjectHandler(mApplication).GetProject().TestSteps.OrderBy(Function(t) t.Number).ToList()
+        Assert.Equal({1, 2}, lSteps.Select(Function(t) t.Number))
+        Assert.IsType(Of TestStepDimension)(lSteps(0))
+        Assert.Equal("Visual inspection", Assert.IsType(Of TestStepText)(lSteps(1)).Text)
+        Assert.All(lSteps, Sub(t) Assert.Equal(1, t.Page))
+        Assert.Equal(0, lDocument.ActiveSheet.DrawingNotes(1).AttributeSets("TPAUTOMATION").Count)
+
+        ' The upgraded drawing is offered no upgrade; resetting the dimension removes its attributes.
+        Dim lDimension = lDocument.ActiveSheet.DrawingDimensions(1)
+        lDocument.SelectSet.Select(lDimension)
+        Run("CmdDebug", lMaintenance("btnResetElement"))
+        Assert.Equal({True, False}, lUpgradeOffered)
+        Assert.False(lDimension.AttributeSets.NameIsUsed("TPAUTOMATION"))
+    End Sub
+
+    Private Shared Function Numbered(ByVal Attributes As String) As String
+        Return "<AttributeSet Name=""TPAUTOMATION"">" & Attributes & "</AttributeSet>"
+    End Function
+
+    ''' <summary>
+    ''' A stamp of the old add-in: the sub number in its name, the element's name, class and value in its attributes.
+    ''' </summary>
+    Private Shared Function Stamp(ByVal Number As Integer, ByVal X As Integer, ByVal Name As String, ByVal Value As String) As String
+        Return "<SketchedSymbol Definition=""VDA_Stamp_" & Number & """ Position=""" & X & " 17"">" & Numbered(
+            "<Attribute Name=""NUMBER"" ValueType=""1"" Value=""" & Number & """ /><Attribute Name=""NAME"" ValueType=""3"" Value=""" & Name & """ />" &
+            "<Attribute Name=""MULTIVALUE"" ValueType=""1"" Value=""1"" /><Attribute Name=""VALUE"" ValueType=""3"" Value=""" & Value & """ />") & "</SketchedSymbol>"
+    End Function
+
+    <Fact>
+    Public Sub InfoShowsTheUnlicensedStateAndRegisterKeepsTheLicenceFileForTheNextStart()
+        Start()
+        Dim lLicenceFile As String = Path.Combine(mFolder, "Talratra.lic")
+        System.IO.File.WriteAllText(lLicenceFile, "licence")
+        Dim lState, lVersion As String
+        Dim lRequestCode As Boolean
+
+        Run("CmdInfo", Function(f)
+                           If f.GetType().Name = "frmInfo" Then
+                               lState = Find(Of System.Windows.Forms.TextBox)(f, "txtState").Text
+                               lVersion = Find(Of Label)(f, "lblBuild").Text
+                               lRequestCode = Find(Of Button)(f, "btnRequestCode").Visible
+                               Find(Of Button)(f, "btnRegister").PerformClick()
+                               Return False
+                           End If
+                           ' The file dialog: the file name box and the Open button.
+                           All(f).OfType(Of ComboBox)().Single(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = lLicenceFile
+                           All(f).OfType(Of Button)().Single(Function(b) b.Text = "Open").PerformClick()
+                           Return True
+                       End Function)
+
+        ' The add-in runs unlicensed (local mode, the licence check never passed).
+        Assert.Equal("No licence", lState)
+        Assert.Equal("Version " & GetType(Talratra.Testplan.AddInApplication).Assembly.GetName().Version.ToString(), lVersion)
+        Assert.True(lRequestCode)
+        Assert.Equal({"Information: Please restart Inventor for the change to take effect."}, mMessages)
+        Restart()
+        Assert.Equal(lLicenceFile, Settings.LicenseSettings.LicenseFile)
     End Sub
 End Class
