@@ -66,10 +66,12 @@ Public Class CommonSettingsTests
         tables.ReloadSettings()
         tables.TableDefinitionList.Single().Columns.First().Width = 123
         tables.Save()
-        ' A new types handler registers itself for the whole process: the add-in's own is put back at the end.
-        Dim registered = TestplanTypeHandler.SettingsHandler
         Dim type As New TestplanType With {.Key = "A", .DisplayName = "Main", .Layer = "Stamps"}
         type.StampDefinition.Radius = 0.8
+        ' A types handler registers itself with the process-wide TestplanTypeHandler: the add-in's
+        ' own registration and active type come back at the end.
+        Dim registered = TestplanTypeHandler.SettingsHandler
+        Dim active = TestplanTypeHandler.Instance.ActiveType
         Dim types As New TestplanTypes.SettingsHandler(settings.Folder, type)
         types.TestplanTypes.Add(New TestplanType With {.Key = types.GetNextTestplanTypeKey(), .DisplayName = "Second", .Layer = ""})
         types.Save()
@@ -89,6 +91,7 @@ Public Class CommonSettingsTests
         Assert.Equal(0.8, typesAgain.TestplanTypes(0).StampDefinition.Radius)
         Assert.Same(typesAgain.TestplanTypes(1), TestplanTypeHandler.Instance.GetTypeByKey("b"))
         TestplanTypeHandler.SettingsHandler = registered
+        TestplanTypeHandler.Instance.ActiveType = active
     End Sub
 
     <Fact>

@@ -153,7 +153,7 @@ Public Class InventorExportTests
 
             Dim lLines = System.IO.File.ReadAllLines(mTarget & ".csv", System.Text.Encoding.Default)
             Assert.Equal(Header, lLines(0))
-            Assert.Equal({"1" & BoreRow, "2" & LengthRow}, lLines.Skip(1).OrderBy(Function(l) l).ToArray())
+            Assert.Equal({"1" & LengthRow, "2" & BoreRow}, lLines.Skip(1).OrderBy(Function(l) l).ToArray())
             Assert.Contains("VDA_Stamp_", System.IO.File.ReadAllText(mTarget & ".pdf"))
             Assert.Contains("VDA_Stamp_", System.IO.File.ReadAllText(Path.Combine(mFolder, "plan.pdf")))
             Assert.DoesNotContain("VDA_Stamp_", System.IO.File.ReadAllText(mTarget & "_Author.pdf"))
@@ -241,6 +241,11 @@ Public Class InventorExportTests
         System.IO.File.WriteAllText(lFile, System.IO.File.ReadAllText(lFile).Replace("ModelValue=""16""", "ModelValue=""16.5"""))
         Start(System.IO.File.ReadAllText(lFile))
         Try
+            ' An export cancelled in its options dialog before any file type was ever chosen writes nothing.
+            ExportSettings().ExportOptions.DefaultFileType = Nothing
+            Answering(Sub() Execute("CmdExport"), Sub(f) f.Close())
+            Assert.False(System.IO.File.Exists(mTarget & ".csv"))
+
             ExportInteractive(mTarget & ".csv", "btnCancel")
             Assert.Equal({"frmExportOptions", "frmExportValidation"}, mForms.Distinct())
             Assert.False(System.IO.File.Exists(mTarget & ".csv"))
