@@ -58,7 +58,7 @@ Public Class frmExportOptions
         If FormSettings.DefaultTestplanType IsNot Nothing AndAlso FormSettings.TestplanTypes.Contains(FormSettings.DefaultTestplanType) Then
             cmbTestplanTypes.SelectedItem = FormSettings.DefaultTestplanType
         Else
-            If cmbTestplanTypes.SelectedIndex > 0 Then
+            If cmbTestplanTypes.Items.Count > 0 Then
                 cmbTestplanTypes.SelectedIndex = 0
             End If
         End If
