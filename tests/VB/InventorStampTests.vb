@@ -310,9 +310,16 @@ Public Class InventorStampTests
     Public Sub FreeStampsTakeTheirStepFromTheEditorAndGoWhereTheSheetIsClicked()
         Start()
         mClicks.Enqueue(New Point2d(30, 10))
-        Execute("CmdCreateFreeStampValue", SaveStep(Name:="Hardness"))
+        Execute("CmdCreateFreeStampValue", Sub(f)
+                                               Field(f, "Value").Text = "58"
+                                               Field(f, "Unit").Text = "HRC"
+                                               SaveStep(Name:="Hardness")(f)
+                                           End Sub)
         mClicks.Enqueue(New Point2d(32, 10))
-        Execute("CmdCreateFreeStampText", SaveStep(Name:="Marking"))
+        Execute("CmdCreateFreeStampText", Sub(f)
+                                              Field(f, "Text").Text = "Batch number"
+                                              SaveStep(Name:="Marking")(f)
+                                          End Sub)
         ' Other: the type is chosen first.
         mClicks.Enqueue(New Point2d(34, 10))
         Execute("CmdCreateFreeStampOther",
@@ -327,6 +334,9 @@ Public Class InventorStampTests
         Dim lSteps = Steps()
         Assert.Equal({EnumTestStepType.Value, EnumTestStepType.Text, EnumTestStepType.Surface}, {1, 2, 3}.Select(Function(n) lSteps(n).TestStepType).ToArray())
         Assert.Equal({"Hardness", "Marking"}, {1, 2}.Select(Function(n) lSteps(n).Name))
+        Assert.Equal({58.0, 3.0}, {CType(lSteps(1), TestStepValue).NominalValue, CType(lSteps(1), TestStepValue).Precision})
+        Assert.Equal("HRC", CType(lSteps(1), TestStepValue).Unit)
+        Assert.Equal("Batch number", CType(lSteps(2), TestStepText).Text)
         mAddIn.Deactivate()
     End Sub
 

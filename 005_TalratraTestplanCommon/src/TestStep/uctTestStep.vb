@@ -89,6 +89,8 @@ Namespace Talratra.Testplan.Common.TestStep
             mIsNewTestStep = IsNewTestStep
             mNumberValidator = NumberValidator
             ShowFields(mTestStep)
+            ' frmEditTestStep places no control for a value step: its value is edited here.
+            If TypeOf CurrentTestStep Is TestStepValue Then panControls.Controls.Add(New uctTestStepValue(mFormSettingsHandler))
         End Sub
 
         ''' <summary>
@@ -103,8 +105,8 @@ Namespace Talratra.Testplan.Common.TestStep
         Private Sub ShowFields(TestStep As TestStepBase)
             txtNumber.Text = TestStep.Number.ToString()
             txtName.Text = TestStep.Name
-            txtText.Text = TestStep.Text
-            txtText.Enabled = TestStep.TestStepType <> EnumTestStepType.Text
+            ' A text step keeps its own text, which this field edits.
+            txtText.Text = If(TypeOf TestStep Is TestStepText, CType(TestStep, TestStepText).Text, TestStep.Text)
             txtType.Text = TestStepInfo.GetByType(TestStep.TestStepType).DisplayName
             txtPosition.Text = String.Format("Page {0} ({1:N2}/{2:N2})", TestStep.Page, TestStep.StampPosition.X, TestStep.StampPosition.Y)
             uctMultiValue.Checked = TestStep.MultiValue > 1
@@ -157,7 +159,7 @@ Namespace Talratra.Testplan.Common.TestStep
 
             mTestStep.Number = number
             mTestStep.Name = txtName.Text
-            If txtText.Enabled Then mTestStep.Text = txtText.Text
+            If TypeOf mTestStep Is TestStepText Then CType(mTestStep, TestStepText).Text = txtText.Text Else mTestStep.Text = txtText.Text
             mTestStep.MultiValue = uctMultiValue.Value
             If mTestStep.StampAngle <> numAngle.Value Then mTestStep.OverwriteStampAngle = True
             mTestStep.StampAngle = CInt(numAngle.Value)
