@@ -33,7 +33,7 @@ namespace Talratra.Tests
         <Value value=""80"" param=""swDimensionParamTypeDoubleLinear"" direction=""1 0 0"" tol=""swTolBILAT"" min=""-0.0001"" max=""0.0002"" />
       </Dimension>
       <Dimension id=""e2"" x=""0.165"" y=""0.2"" type=""swLinearDimension"" all=""25"">
-        <Value value=""25"" param=""swDimensionParamTypeDoubleLinear"" direction=""0 1 0"" tol=""swTolSYMMETRIC"" min=""-0.00005"" max=""0.00005"" />
+        <Value value=""25"" param=""swDimensionParamTypeDoubleLinear"" direction=""0 1 0"" tol=""swTolSYMMETRIC"" min=""-0.00003"" max=""0.00003"" />
       </Dimension>
     </View>
   </Sheet>
@@ -129,13 +129,14 @@ namespace Talratra.Tests
         {
             string csv = Export(".csv", pdf: true);
 
+            // Unchanged since stamping, ±0.03 mm (0.00003 m × 1000) included: no validation results.
             Assert.Equal(new[] { "frmExportOptions", "frmExportSuccess" }, _dialogs.Skip(1));
             Assert.Equal(new byte[] { 0xEF, 0xBB, 0xBF }, File.ReadAllBytes(csv).Take(3));
             Assert.Equal(new[]
             {
                 "Number;Type;Text;NominalValue;LowerDeviation;UpperDeviation;Unit",
                 "1;Dimension;80;80.00;-0.10;0.20;mm",
-                "2;Dimension;25;25.00;-0.05;0.05;mm",
+                "2;Dimension;25;25.00;-0.03;0.03;mm",
             }, File.ReadAllLines(csv, Encoding.UTF8));
 
             // The output and drawing PDFs show the stamps; the author PDF is written with the stamp layer hidden.

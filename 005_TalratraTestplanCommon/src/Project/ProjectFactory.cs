@@ -116,6 +116,7 @@ namespace Talratra.Testplan.Common.Project
                 case Talratra.Standards.Thread thread: return thread.Id;
                 case FastenerData fastener: return fastener.SerializeToString();
                 case Unit unit: return unit.Identifier;
+                case double number: return number.ToString("R", CultureInfo.InvariantCulture);
                 case IFormattable formattable when !(value is Enum): return formattable.ToString(null, CultureInfo.InvariantCulture);
                 default: return value.ToString();
             }
