@@ -44,7 +44,8 @@ namespace Talratra.Tests
         public readonly AddInApplication Host;
         private readonly string _configHome = Environment.GetEnvironmentVariable("XDG_CONFIG_HOME");
 
-        public SolidWorksSession()
+        /// <summary>The plate drawing; further sheets are added after its first.</summary>
+        public SolidWorksSession(string moreSheets = "")
         {
             Directory.CreateDirectory(Folder);
             // The add-in keeps its settings under the application data folder: a fresh one, seeded from the shipped defaults.
@@ -54,7 +55,7 @@ namespace Talratra.Tests
             Manager = Application.GetCommandManager(1);
             Host = (AddInApplication)typeof(SwAddin).GetProperty("AddInApplication", BindingFlags.NonPublic | BindingFlags.Instance).GetValue(AddIn);
             var file = Path.Combine(Folder, "drawing.swdrw");
-            File.WriteAllText(file, Plate);
+            File.WriteAllText(file, Plate.Replace("</Drawing>", moreSheets + "</Drawing>"));
             Drawing = (DrawingDoc)Application.OpenDoc(file);
         }
 
@@ -94,6 +95,8 @@ namespace Talratra.Tests
         }
 
         public string PersistId(object entity) => Convert.ToBase64String(Drawing.Extension.GetPersistReference3(entity));
+
+        public Sheet SheetOf(Entity entity) => Drawing.AllSheets.Single(s => s.Contents.Concat(s.AllViews.SelectMany(v => v.Contents)).Contains(entity));
 
         /// <summary>
         /// Runs an action that opens modal dialogs; each answer in turn is given the topmost open form. Fails when an
@@ -224,7 +227,9 @@ namespace Talratra.Tests
         [Fact]
         public void CopyToLayerGivesTheTargetTypeCopiesOfTheStepsWithStampsOfItsOwnAndTheParameters()
         {
-            using (var session = new SolidWorksSession())
+            // A second sheet with one dimension: each sheet copies its own steps, their stamps on that sheet.
+            using (var session = new SolidWorksSession(@"<Sheet name=""Sheet2""><View name=""V2"" x=""0.1"" y=""0.1"" outline=""0.05 0.05 0.15 0.15"">
+  <Dimension id=""e3"" x=""0.1"" y=""0.16"" all=""20""><Value value=""20"" tol=""swTolNONE"" /></Dimension></View></Sheet>"))
             {
                 var inspection = session.AddType("Inspection", "INSPECTION");
                 session.AddParameter("Order");
@@ -245,12 +250,14 @@ namespace Talratra.Tests
 
                 Assert.Same(standard, TestplanTypeHandler.Instance.ActiveType);
                 var copies = session.Stamps.Except(sourceStamps).ToList();
-                Assert.Equal(2, copies.Count);
+                Assert.Equal(3, copies.Count);
                 Assert.All(copies, s => Assert.Equal("INSPECTION", s.Layer));
                 var target = session.Host.ProjectHandler.GetProject(inspection);
                 source = session.Host.ProjectHandler.GetProject(standard);
                 Assert.Equal(source.TestSteps.Select(t => t.GetElementId()), target.TestSteps.Select(t => t.GetElementId()));
                 Assert.Equal(source.TestSteps.Select(t => t.Number), target.TestSteps.Select(t => t.Number));
+                Assert.All(target.TestSteps, t => Assert.Same(session.SheetOf(session.Entities.Single(e => session.PersistId(e) == t.GetElementId())),
+                    session.SheetOf(copies.Single(c => session.PersistId(c) == t.GetStampId()))));
                 Assert.Equal(copies.Select(session.PersistId).OrderBy(i => i), target.TestSteps.Select(t => t.GetStampId()).OrderBy(i => i));
                 Assert.Equal(sourceStamps.Select(session.PersistId).OrderBy(i => i), source.TestSteps.Select(t => t.GetStampId()).OrderBy(i => i));
                 Assert.Equal("4711", target.Parameters.Single().Value);

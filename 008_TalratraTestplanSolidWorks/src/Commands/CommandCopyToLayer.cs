@@ -84,7 +84,8 @@ namespace Talratra.Testplan.SolidWorks.Commands
                 activeDrawingDoc.ActivateSheet(selectedSheet.GetName());
                 // An empty name leaves the sheet itself active with no view selected.
                 activeDrawingDoc.ActivateView("");
-                testSteps = _addinApplication.ProjectHandler.GetProject().TestSteps;
+                var page = _addinApplication.StampHandler.GetPageNumber();
+                testSteps = _addinApplication.ProjectHandler.GetProject().TestSteps.FindAll(t => t.Page == page);
                 TestplanTypeHandler.Instance.ActiveType = targetType;
                 var targetProject = _addinApplication.ProjectHandler.GetProject();
                 foreach (var testStep in testSteps)
