@@ -254,6 +254,20 @@ namespace Talratra.Tests
         }
 
         [Fact]
+        public void ASettingSavedEmptyAndThenSetKeepsOneRow()
+        {
+            using (var setup = new CommonSetup())
+            {
+                var settings = new Talratra.Testplan.Common.Settings.SettingsHandler(setup.Folder);
+                foreach (string value in new[] { null, "ISO 2768-m", null, "ISO 2768-f" }) settings.SetCustomStringValue("TableToleranceClass", value);
+
+                XElement file = XElement.Load(Path.Combine(setup.Folder, "CustomApplication.settings"));
+                XNamespace store = file.Name.Namespace;
+                Assert.Equal(new[] { "ISO 2768-f" }, file.Elements().Where(r => (string)r.Element(store + "Name") == "TableToleranceClass").Select(r => (string)r.Element(store + "Value")));
+            }
+        }
+
+        [Fact]
         public void HandlersSeedFromTheShippedDefaultFiles()
         {
             using (var setup = new CommonSetup())

@@ -79,11 +79,13 @@ namespace Talratra.Testplan.Common.Settings
         }
 
         /// <summary>
-        /// Names match case-insensitively; rows without a name or value are ignored.
+        /// Names match case-insensitively; rows without a name or value are ignored, except that a
+        /// setter takes a row of the name without a value rather than adding a second one.
         /// </summary>
         private static SettingsStore.ValuesRow GetValueRow(string name, SettingsStore store, bool createRow)
         {
-            var row = store.Values.FirstOrDefault(r => !r.IsNameNull() && !r.IsValueNull() && string.Equals(r.Name, name, StringComparison.OrdinalIgnoreCase));
+            Func<SettingsStore.ValuesRow, bool> named = r => !r.IsNameNull() && string.Equals(r.Name, name, StringComparison.OrdinalIgnoreCase);
+            var row = store.Values.FirstOrDefault(r => named(r) && !r.IsValueNull()) ?? (createRow ? store.Values.FirstOrDefault(named) : null);
             if (row == null && createRow)
             {
                 row = store.Values.NewValuesRow();
