@@ -28,6 +28,12 @@ Public Class CommonSettingsTests
         Assert.False(valuesAgain.GetCustomBoolValue("FillArrow", True))
         Assert.Equal("Stamps", valuesAgain.GetCommonStringValue("Layer", ""))
         Assert.Equal(7, valuesAgain.GetCommonIntValue("Missing", 7))
+        ' A setting saved empty and then set again keeps one row.
+        For Each value In {Nothing, "ISO 2768-m", Nothing, "ISO 2768-f"}
+            values.SetCustomStringValue("TableToleranceClass", value)
+        Next
+        Dim file = XElement.Load(values.CustomSettingsFileName())
+        Assert.Equal({"ISO 2768-f"}, file.Elements().Where(Function(r) CStr(r.Element(file.Name.Namespace + "Name")) = "TableToleranceClass").Select(Function(r) CStr(r.Element(file.Name.Namespace + "Value"))))
 
         Dim licence As New Licensing.SettingsHandler("License.settings", folder, folder) With {.LicenseMode = "SERVER", .ServerName = "localhost", .Port = 9000}
         licence.Save()

@@ -151,8 +151,12 @@ Public Class SettingsHandler
 
     Private Function GetValueRow(Name As String, SettingsStore As SettingsStore, CreateRow As Boolean) As SettingsStore.ValuesRow
         ' Names match without regard to case, and the first match wins. Rows whose Name or Value
-        ' is null are treated as absent.
+        ' is null are treated as absent, except that a setter takes a row of the name left without
+        ' a value rather than adding a second one.
         Dim VRow = SettingsStore.Values.FirstOrDefault(Function(r) (Not r.IsNameNull AndAlso Not r.IsValueNull AndAlso String.Equals(r.Name, Name, StringComparison.OrdinalIgnoreCase)))
+        If VRow Is Nothing AndAlso CreateRow Then
+            VRow = SettingsStore.Values.FirstOrDefault(Function(r) (Not r.IsNameNull AndAlso String.Equals(r.Name, Name, StringComparison.OrdinalIgnoreCase)))
+        End If
         ' A row is created only for setters; getters never add rows.
         If VRow Is Nothing AndAlso CreateRow Then
             VRow = SettingsStore.Values.NewValuesRow
