@@ -445,10 +445,14 @@ namespace DevExpress.XtraGrid.Views.Grid
                         column.GridColumnOf = type == typeof(bool) || type == typeof(bool?) || column.ColumnEdit is RepositoryItemCheckEdit
                             ? new DataGridViewCheckBoxColumn() : typeof(Image).IsAssignableFrom(type ?? typeof(object)) ? new DataGridViewImageColumn() : (DataGridViewColumn)new DataGridViewTextBoxColumn();
                         column.GridColumnOf.Tag = column;
-                        column.GridColumnOf.DataPropertyName = column.FieldName ?? "";
+                        // The DataGridView resolves no nested field ("SymbolDefinition.DisplayName"): such a column's cells are formatted from the row.
+                        column.GridColumnOf.DataPropertyName = column.IsNested ? "" : column.FieldName ?? "";
                         grid.Columns.Add(column.GridColumnOf);
                     }
                 }
+                // The same list set again shows no rows added to it or removed from it: it is bound anew.
+                if (ReferenceEquals(grid.DataSource, source))
+                    grid.DataSource = null;
                 grid.DataSource = source;
                 ApplyOptions();
                 var sort = SortInfo.FirstOrDefault(s => s.SortOrder != ColumnSortOrder.None);
@@ -531,6 +535,9 @@ namespace DevExpress.XtraGrid.Views.Grid
         {
             if (e.RowIndex < 0 || e.ColumnIndex < 0 || !(grid.Columns[e.ColumnIndex].Tag is GridColumn column) || column.GridColumnOf is DataGridViewCheckBoxColumn || column.GridColumnOf is DataGridViewImageColumn)
                 return;
+            if (column.IsNested && IsDataRow(e.RowIndex))
+                e.Value = column.FieldName.Split('.').Aggregate(grid.Rows[e.RowIndex].DataBoundItem,
+                    (item, name) => item == null ? null : TypeDescriptor.GetProperties(item).Find(name, true)?.GetValue(item));
             var text = column.DisplayFormat.Format(e.Value);
             if (CustomColumnDisplayText != null && IsDataRow(e.RowIndex))
             {
@@ -600,6 +607,7 @@ namespace DevExpress.XtraGrid.Columns
 
         public string Name { get; set; } = "";
         public string FieldName { get; set; } = "";
+        internal bool IsNested => FieldName?.Contains('.') == true;
         public RepositoryItem ColumnEdit { get; set; }
         public FormatInfo DisplayFormat { get; } = new FormatInfo();
         public OptionsColumn OptionsColumn { get; } = new OptionsColumn();
