@@ -80,7 +80,11 @@ namespace Talratra.Tests
                     foreach (var form in Application.OpenForms.Cast<Form>().Where(f => f.Visible).ToList())
                     {
                         _dialogs.Add(form.GetType().Name);
-                        if (_dialogs.Count > 20 || !(answer?.Invoke(form) ?? false)) form.Close();
+                        bool answered;
+                        // A failed answer is listed among the dialogs, and the dialog closed.
+                        try { answered = answer?.Invoke(form) ?? false; }
+                        catch (Exception failure) { _dialogs.Add(failure.Message); answered = false; }
+                        if (_dialogs.Count > 20 || !answered) form.Close();
                     }
                 };
                 timer.Start();
@@ -110,13 +114,14 @@ namespace Talratra.Tests
                 var fileTypes = Find<ComboBoxEdit>(form, "cmbFileType");
                 fileTypes.SelectedItem = fileTypes.Properties.Items.Cast<FileTypeInfo>().Single(t => t.Extension == extension);
                 Find<ButtonEdit>(form, "txtTargetFileName").Text = target;
-                Find<CheckEdit>(form, "chkHideWorksheet").Checked = hideWorksheet;
+                // The options are set through what a click at their middle reaches: each must be in sight at the dialog's first size.
+                ((CheckBox)SolidWorksSession.Reach(form, "chkHideWorksheet")).Checked = hideWorksheet;
                 foreach (var name in new[] { "chkCreatePDFTarget", "chkCreatePDFSource", "chkExportAuthorData" })
-                    Find<CheckEdit>(form, name).Checked = pdf;
+                    ((CheckBox)SolidWorksSession.Reach(form, name)).Checked = pdf;
                 Find<CheckEdit>(form, "chkAddTolerances").Checked = toleranceClass != null;
                 var classes = Find<ComboBoxEdit>(form, "cmbCommonTolerances");
                 if (toleranceClass != null) classes.SelectedItem = classes.Properties.Items.OfType<ClassDefinition>().Single(c => c.Name == toleranceClass);
-                Find<Button>(form, cancel ? "btnCancel" : "btnExport").PerformClick();
+                SolidWorksSession.Click(form, cancel ? "btnCancel" : "btnExport");
                 return true;
             });
             return target;

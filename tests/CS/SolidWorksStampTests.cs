@@ -90,16 +90,17 @@ namespace Talratra.Tests
             using (var s = new Session(Bracket))
             {
                 s.Drawing.SelectByUser(new[] { s.Find("d1") });
-                Run(s.Addin.CommandCreateManualExecute, Dialog(f => Click(f, "btnSave")));
+                Run(s.Addin.CommandCreateManualExecute, Dialog(f => { SolidWorksSession.Reach(f, "txtName").Text = "Length"; Click(f, "btnSave"); }));
                 Assert.Equal(1, s.StepOf("d1").Number);
+                Assert.Equal("Length", s.StepOf("d1").Name);
 
                 // d1 is already stamped and skipped; d2 takes number 1 (inserted before d1), the rest follow without a dialog.
                 s.Drawing.SelectByUser(new[] { s.Find("d1"), s.Find("d2"), s.Find("s1"), s.Find("g1") });
                 Run(s.Addin.CommandCreateManualExecute,
                     Dialog(f =>
                     {
-                        f.Controls.Find("txtNumber", true).Single().Text = "1";
-                        Controls(f.Controls.Find("chkAutoNumber", true).Single()).OfType<CheckBox>().Single().Checked = true;
+                        SolidWorksSession.Reach(f, "txtNumber").Text = "1";
+                        ((CheckBox)SolidWorksSession.Reach(f, "chkAutoNumber")).Checked = true;
                         Click(f, "btnSave");
                     }),
                     Dialog(f => Click(f, "Yes")));
@@ -153,8 +154,8 @@ namespace Talratra.Tests
                 Run(s.Addin.CommandEditExecute,
                     Dialog(f =>
                     {
-                        f.Controls.Find("txtNumber", true).Single().Text = "1";
-                        f.Controls.Find("txtText", true).Single().Text = "Face A";
+                        SolidWorksSession.Reach(f, "txtNumber").Text = "1";
+                        SolidWorksSession.Reach(f, "txtText").Text = "Face A";
                         Click(f, "btnSave");
                     }),
                     Dialog(f => Click(f, "Yes")));
@@ -372,7 +373,7 @@ namespace Talratra.Tests
         }
 
         private static void Click(Form form, string button) =>
-            Controls(form).OfType<Button>().First(b => b.Name == button || b.Text.Replace("&", "") == button).PerformClick();
+            ((Button)SolidWorksSession.Reach(Controls(form).OfType<Button>().First(b => b.Name == button || b.Text.Replace("&", "") == button))).PerformClick();
 
         private static IEnumerable<Control> Controls(Control parent) => parent.Controls.Cast<Control>().SelectMany(c => new[] { c }.Concat(Controls(c)));
     }

@@ -8,6 +8,7 @@ using SolidWorks.Interop.sldworks;
 using DevExpress.XtraEditors;
 using DevExpress.XtraGrid;
 using DevExpress.XtraGrid.Views.Grid;
+using Talratra.Testplan.Common.CommonTolerances.Settings;
 using Talratra.Testplan.Common.Project;
 using Talratra.Testplan.Common.TestplanTypes;
 using Talratra.Testplan.SolidWorks;
@@ -139,7 +140,24 @@ namespace Talratra.Tests
 
         public static T Find<T>(Form form, string name) where T : Control => (T)form.Controls.Find(name, true).Single();
 
-        public static void Click(Form form, string name) => Find<Button>(form, name).PerformClick();
+        public static void Click(Form form, string name) => ((Button)Reach(form, name)).PerformClick();
+
+        public static Control Reach(Form form, string name) => Reach(Find<Control>(form, name));
+
+        /// <summary>
+        /// What a click at the middle of the control reaches, going down from its window through the visible child at
+        /// that point: the control or a part of it (an editor's text box). Fails when another control covers it or it
+        /// lies outside the window.
+        /// </summary>
+        public static Control Reach(Control target)
+        {
+            var point = target.FindForm().PointToClient(target.PointToScreen(new System.Drawing.Point(target.Width / 2, target.Height / 2)));
+            Control hit = target.FindForm();
+            for (Control child; hit.ClientRectangle.Contains(point) && (child = hit.GetChildAtPoint(point, GetChildAtPointSkip.Invisible)) != null; hit = child)
+                point = child.PointToClient(hit.PointToScreen(point));
+            Assert.True(hit == target || target.Contains(hit), $"A click on {target.Name} '{target.Text}' reaches {hit.Name} ({hit.GetType().Name}).");
+            return hit;
+        }
 
         public void Dispose()
         {
@@ -204,15 +222,31 @@ namespace Talratra.Tests
             {
                 session.Host.SettingsHandler.OptionsPassword = (string)Talratra.Security.PasswordHash.CreateHash("admin");
                 string page = null;
+                List<string[]> rows = null;
                 session.Call("CommandEditTestplanTypesExecute",
                     f => { page = SolidWorksSession.Find<Control>(f, "tvNavigation").Text; SolidWorksSession.Click(f, "btnUnlock"); },
                     f => { SolidWorksSession.Find<Control>(f, "txtPassword").Text = "admin"; SolidWorksSession.Click(f, "btnOK"); },
                     f => SolidWorksSession.Click(f, "btnAddTestplanType"),
-                    f => { SolidWorksSession.Find<Control>(f, "txtDisplayName").Text = "Incoming goods"; SolidWorksSession.Find<Control>(f, "cmbLayer").Text = "INCOMING"; SolidWorksSession.Click(f, "btnOK"); },
-                    f => SolidWorksSession.Click(f, "btnClose"),
+                    f =>
+                    {
+                        SolidWorksSession.Reach(f, "txtDisplayName").Text = "Incoming goods";
+                        SolidWorksSession.Reach(f, "cmbLayer").Text = "INCOMING";
+                        ((CheckBox)SolidWorksSession.Reach(f, "chkAddToleranceClass")).Checked = true;
+                        var classes = (ComboBox)SolidWorksSession.Reach(f, "cmbToleranceClass");
+                        classes.SelectedItem = classes.Items.OfType<ClassDefinition>().Single(c => c.Name == "ISO 2768-m");
+                        SolidWorksSession.Click(f, "btnOK");
+                    },
+                    f =>
+                    {
+                        // The page's grid as it shows the types, the new one included.
+                        rows = SolidWorksSession.Find<Control>(f, "gridTestplanTypes").Controls.OfType<DataGridView>().Single().Rows.Cast<DataGridViewRow>()
+                            .Select(r => r.Cells.Cast<DataGridViewCell>().Select(c => (string)c.FormattedValue).ToArray()).ToList();
+                        SolidWorksSession.Click(f, "btnClose");
+                    },
                     // The licence page, saved in admin mode, finds its local-mode fields differ from the stored defaults and asks for a restart.
                     f => f.Close());
                 Assert.Equal("Testplan types", page);
+                Assert.Equal(new[] { new[] { "Default", "TALRATRA.Testplan.SolidWorks", "", "Circle" }, new[] { "Incoming goods", "INCOMING", "ISO 2768-m", "Circle" } }, rows);
 
                 session.Call("SelectTestplanCallback");
                 Assert.Equal(new[] { "Default", "Incoming goods" }, session.Manager.Flyouts.Single().Items.Select(i => i.Name));
@@ -311,7 +345,7 @@ namespace Talratra.Tests
                         ((GridView)SolidWorksSession.Find<GridControl>(f, "gridTestSteps").MainView).FocusedRowHandle = 1;
                         SolidWorksSession.All(f).OfType<Button>().First(b => b.Text == "Edit").PerformClick();
                     },
-                    f => { SolidWorksSession.Find<Control>(f, "txtNumber").Text = "5"; SolidWorksSession.Click(f, "btnSave"); },
+                    f => { SolidWorksSession.Reach(f, "txtNumber").Text = "5"; SolidWorksSession.Click(f, "btnSave"); },
                     f => { read(f); f.Close(); });
 
                 Assert.Equal(new[] { new[] { "1", "2" }, new[] { "1", "5" } }, rows);
