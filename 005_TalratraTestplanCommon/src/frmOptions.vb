@@ -71,8 +71,8 @@ Public Class frmOptions
 
         ' Größe einstellen
         Dim vMaxHeight As Integer = ControlList.Max(Function(c) DirectCast(c, Control).Height)
-        If spcMain.Panel2.Height < vMaxHeight Then
-            Me.Height += (vMaxHeight - spcMain.Panel2.Height)
+        If spcMain.Panel2.Size.Height < vMaxHeight Then
+            Me.Height += (vMaxHeight - spcMain.Panel2.Size.Height)
         End If
 
         ' Control selektieren

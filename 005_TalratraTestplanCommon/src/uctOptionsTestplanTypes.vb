@@ -45,6 +45,9 @@ Namespace Talratra.Testplan.Common
                 tlp.Controls.Add(entry.Item2, 1, row)
                 AddHandler entry.Item2.TextChanged, AddressOf Field_Changed
             Next
+            ' The last row takes the spare height, so the rows above keep their labels beside their fields.
+            tlp.RowCount += 1
+            tlp.RowStyles.Add(New RowStyle(SizeType.Percent, 100))
             For Each c In {chkCreateArrow, chkFillArrow}
                 AddHandler c.CheckedChanged, AddressOf Field_Changed
             Next

@@ -131,6 +131,25 @@ Public Class InventorOptionsTests
         Return Parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
     End Function
 
+    ''' <summary>
+    ''' The visible controls of the form that a click at their middle does not reach: cut off by a
+    ''' container, covered by another control or of no size.
+    ''' </summary>
+    Private Shared Function Unreachable(ByVal Form As Form) As List(Of String)
+        Return All(Form).Where(Function(c) c.Visible AndAlso Not Reaches(Form, c)).Select(Function(c) If(c.Name = "", c.GetType().Name, c.Name)).ToList()
+    End Function
+
+    Private Shared Function Reaches(ByVal Form As Form, ByVal Target As Control) As Boolean
+        Dim lMiddle = Target.PointToScreen(New System.Drawing.Point(Target.Width \ 2, Target.Height \ 2))
+        Dim lHit As Control = Form
+        Dim lNext = lHit.GetChildAtPoint(lHit.PointToClient(lMiddle), GetChildAtPointSkip.Invisible)
+        While lNext IsNot Nothing
+            lHit = lNext
+            lNext = lHit.GetChildAtPoint(lHit.PointToClient(lMiddle), GetChildAtPointSkip.Invisible)
+        End While
+        Return lHit Is Target OrElse Target.Contains(lHit)
+    End Function
+
     Private Shared Sub ShowPage(ByVal Options As Form, ByVal Name As String)
         Dim lTree = Find(Of TreeView)(Options, "tvNavigation")
         lTree.SelectedNode = lTree.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = Name)
@@ -210,6 +229,27 @@ Public Class InventorOptionsTests
         ' Each wrong password is refused with an error and asked again; the right one unlocks the page.
         Assert.Equal({False, False, False, True}, lEnabled)
         Assert.Equal({"Error: The password is not correct.", "Error: The password is not correct."}, mMessages)
+    End Sub
+
+    <Fact>
+    Public Sub EveryOptionsPageShowsItsControlsAtTheOpeningSize()
+        Start()
+        Dim lPages As New List(Of String)
+        Dim lHidden As New List(Of String)
+
+        Run("CmdOptions", Function(f)
+                              Dim lTree = Find(Of TreeView)(f, "tvNavigation")
+                              For Each lNode As TreeNode In lTree.Nodes
+                                  lTree.SelectedNode = lNode
+                                  lPages.Add(lNode.Text)
+                                  lHidden.AddRange(Unreachable(f).Select(Function(c) lNode.Text & ": " & c))
+                              Next
+                              Return False
+                          End Function)
+
+        ' The pages are found by their names in the tree.
+        Assert.Equal(lPages.Distinct(), lPages)
+        Assert.Empty(lHidden)
     End Sub
     <Fact>
     Public Sub PatternTesterParsesAHoleNoteWithTheConfiguredPatterns()
