@@ -274,7 +274,7 @@ Public Class PatternDefinitionInfo
 
     Public Function Clone(Name As String) As PatternDefinitionInfo
 
-        Dim Result As New PatternDefinitionInfo(Me.Name, ObjectType, EndMarker)
+        Dim Result As New PatternDefinitionInfo(Name, ObjectType, EndMarker)
 
         Result.Conditions.AddRange(From c In Conditions Select Copy = c.Clone)
         Result.Elements.AddRange(From e In Elements Select Copy = e.Clone)

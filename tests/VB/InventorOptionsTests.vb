@@ -267,25 +267,42 @@ Public Class InventorOptionsTests
               "<HoleThreadNote Name=""Bore"" View=""Front"" CurveOne=""0"" Position=""30 21"" Text=""Ø10 H7 THRU"" FormattedHoleThreadNote=""&lt;HoleDiameter&gt;Ø10&lt;/HoleDiameter&gt; H7 THRU"" ModelValue=""1"" Precision=""0"" /></Sheet></DrawingDocument>")
         Dim lDocument = CType(mApplication.ActiveDocument, DrawingDocument)
         lDocument.SelectSet.Select(lDocument.ActiveSheet.DrawingNotes.HoleThreadNotes(1))
+        Settings.OptionsPassword = PasswordHash.CreateHash("secret")
         Dim lMatching, lNotMatching, lValues, lConditions As String
+        Dim lHidden As New List(Of String)
 
         Run("CmdDebug", Function(f)
-                            If f.GetType().Name = "frmMaintenance" Then
-                                Find(Of Button)(f, "btnShowPatternTester").PerformClick()
-                                Return True
-                            End If
-                            Find(Of Button)(f, "btnSearchPattern").PerformClick()
-                            lMatching = String.Join("|", Find(Of ComboBox)(f, "cmbMatchingPatterns").Items.Cast(Of Object)())
-                            lNotMatching = String.Join("|", Find(Of ComboBox)(f, "cmbNotMatchingPattern").Items.Cast(Of Object)())
-                            lValues = Rows(Find(Of ListView)(f, "lvValues"))
-                            lConditions = Rows(Find(Of ListView)(f, "lvConditionResult"))
-                            Return False
+                            Select Case f.GetType().Name
+                                Case "frmMaintenance"
+                                    Find(Of Button)(f, "btnShowPatternTester").PerformClick()
+                                    Return True
+                                Case "frmUnlock"
+                                    Return Unlock(f, New Queue(Of String)({"secret"}))
+                                Case "frmTestPatternParser"
+                                    Find(Of Button)(f, "btnSearchPattern").PerformClick()
+                                    lMatching = String.Join("|", Find(Of ComboBox)(f, "cmbMatchingPatterns").Items.Cast(Of Object)())
+                                    lNotMatching = String.Join("|", Find(Of ComboBox)(f, "cmbNotMatchingPattern").Items.Cast(Of Object)())
+                                    lValues = Rows(Find(Of ListView)(f, "lvValues"))
+                                    lConditions = Rows(Find(Of ListView)(f, "lvConditionResult"))
+                                    lHidden = Unreachable(f)
+                                    ' Unlocked, the shown pattern is saved as a copy under the name asked for.
+                                    Find(Of Button)(f, "btnUnlock").PerformClick()
+                                    Find(Of Button)(f, "btnSaveAs").PerformClick()
+                                    Return False
+                            End Select
+                            ' The input box of "Save as".
+                            All(f).OfType(Of System.Windows.Forms.TextBox)().Single().Text = "Bore copy"
+                            All(f).OfType(Of Button)().Single(Function(b) b.Text = "OK").PerformClick()
+                            Return True
                         End Function)
 
         Assert.Equal("Bore with fit", lMatching)
         Assert.Equal("Thread", lNotMatching)
         Assert.Equal("Diameter 10 H7 0 0.015 0", lValues)
         Assert.Equal("Contains Character M False False", lConditions)
+        Assert.Empty(lHidden)
+        Restart()
+        Assert.Equal({"Bore with fit", "Thread", "Bore copy"}, Talratra.Testplan.PatternSettingsHandler.GetHandler().PatternDefinitionList.Select(Function(p) p.Name))
     End Sub
 
     Private Shared Function Rows(ByVal List As ListView) As String
