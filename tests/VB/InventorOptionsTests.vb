@@ -227,8 +227,10 @@ Public Class InventorOptionsTests
                           End Function)
 
         ' Each wrong password is refused with an error and asked again; the right one unlocks the page.
+        ' Closed unlocked, the licence page saves local mode without the seed's server, for the next start.
         Assert.Equal({False, False, False, True}, lEnabled)
-        Assert.Equal({"Error: The password is not correct.", "Error: The password is not correct."}, mMessages)
+        Assert.Equal({"Error: The password is not correct.", "Error: The password is not correct.",
+                      "Information: Some options take effect after a restart of Inventor."}, mMessages)
     End Sub
 
     <Fact>
@@ -250,6 +252,13 @@ Public Class InventorOptionsTests
         ' The pages are found by their names in the tree.
         Assert.Equal(lPages.Distinct(), lPages)
         Assert.Empty(lHidden)
+    End Sub
+
+    <Fact>
+    Public Sub TheFirstStartReadsTheShippedCommonSettings()
+        Start()
+        ' The seed beside the add-in names a licence server; without it the add-in has none.
+        Assert.Equal("localhost", Settings.LicenseSettings.ServerName)
     End Sub
     <Fact>
     Public Sub PatternTesterParsesAHoleNoteWithTheConfiguredPatterns()
