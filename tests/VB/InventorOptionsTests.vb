@@ -131,6 +131,25 @@ Public Class InventorOptionsTests
         Return Parent.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(All(c)))
     End Function
 
+    ''' <summary>
+    ''' The visible controls of the form that a click at their middle does not reach: cut off by a
+    ''' container, covered by another control or of no size.
+    ''' </summary>
+    Private Shared Function Unreachable(ByVal Form As Form) As List(Of String)
+        Return All(Form).Where(Function(c) c.Visible AndAlso Not Reaches(Form, c)).Select(Function(c) If(c.Name = "", c.GetType().Name, c.Name)).ToList()
+    End Function
+
+    Private Shared Function Reaches(ByVal Form As Form, ByVal Target As Control) As Boolean
+        Dim lMiddle = Target.PointToScreen(New System.Drawing.Point(Target.Width \ 2, Target.Height \ 2))
+        Dim lHit As Control = Form
+        Dim lNext = lHit.GetChildAtPoint(lHit.PointToClient(lMiddle), GetChildAtPointSkip.Invisible)
+        While lNext IsNot Nothing
+            lHit = lNext
+            lNext = lHit.GetChildAtPoint(lHit.PointToClient(lMiddle), GetChildAtPointSkip.Invisible)
+        End While
+        Return lHit Is Target OrElse Target.Contains(lHit)
+    End Function
+
     Private Shared Sub ShowPage(ByVal Options As Form, ByVal Name As String)
         Dim lTree = Find(Of TreeView)(Options, "tvNavigation")
         lTree.SelectedNode = lTree.Nodes.Cast(Of TreeNode)().First(Function(n) n.Text = Name)
@@ -208,8 +227,38 @@ Public Class InventorOptionsTests
                           End Function)
 
         ' Each wrong password is refused with an error and asked again; the right one unlocks the page.
+        ' Closed unlocked, the licence page saves local mode without the seed's server, for the next start.
         Assert.Equal({False, False, False, True}, lEnabled)
-        Assert.Equal({"Error: The password is not correct.", "Error: The password is not correct."}, mMessages)
+        Assert.Equal({"Error: The password is not correct.", "Error: The password is not correct.",
+                      "Information: Some options take effect after a restart of Inventor."}, mMessages)
+    End Sub
+
+    <Fact>
+    Public Sub EveryOptionsPageShowsItsControlsAtTheOpeningSize()
+        Start()
+        Dim lPages As New List(Of String)
+        Dim lHidden As New List(Of String)
+
+        Run("CmdOptions", Function(f)
+                              Dim lTree = Find(Of TreeView)(f, "tvNavigation")
+                              For Each lNode As TreeNode In lTree.Nodes
+                                  lTree.SelectedNode = lNode
+                                  lPages.Add(lNode.Text)
+                                  lHidden.AddRange(Unreachable(f).Select(Function(c) lNode.Text & ": " & c))
+                              Next
+                              Return False
+                          End Function)
+
+        ' The pages are found by their names in the tree.
+        Assert.Equal(lPages.Distinct(), lPages)
+        Assert.Empty(lHidden)
+    End Sub
+
+    <Fact>
+    Public Sub TheFirstStartReadsTheShippedCommonSettings()
+        Start()
+        ' The seed beside the add-in names a licence server; without it the add-in has none.
+        Assert.Equal("localhost", Settings.LicenseSettings.ServerName)
     End Sub
     <Fact>
     Public Sub PatternTesterParsesAHoleNoteWithTheConfiguredPatterns()
@@ -227,25 +276,42 @@ Public Class InventorOptionsTests
               "<HoleThreadNote Name=""Bore"" View=""Front"" CurveOne=""0"" Position=""30 21"" Text=""Ø10 H7 THRU"" FormattedHoleThreadNote=""&lt;HoleDiameter&gt;Ø10&lt;/HoleDiameter&gt; H7 THRU"" ModelValue=""1"" Precision=""0"" /></Sheet></DrawingDocument>")
         Dim lDocument = CType(mApplication.ActiveDocument, DrawingDocument)
         lDocument.SelectSet.Select(lDocument.ActiveSheet.DrawingNotes.HoleThreadNotes(1))
+        Settings.OptionsPassword = PasswordHash.CreateHash("secret")
         Dim lMatching, lNotMatching, lValues, lConditions As String
+        Dim lHidden As New List(Of String)
 
         Run("CmdDebug", Function(f)
-                            If f.GetType().Name = "frmMaintenance" Then
-                                Find(Of Button)(f, "btnShowPatternTester").PerformClick()
-                                Return True
-                            End If
-                            Find(Of Button)(f, "btnSearchPattern").PerformClick()
-                            lMatching = String.Join("|", Find(Of ComboBox)(f, "cmbMatchingPatterns").Items.Cast(Of Object)())
-                            lNotMatching = String.Join("|", Find(Of ComboBox)(f, "cmbNotMatchingPattern").Items.Cast(Of Object)())
-                            lValues = Rows(Find(Of ListView)(f, "lvValues"))
-                            lConditions = Rows(Find(Of ListView)(f, "lvConditionResult"))
-                            Return False
+                            Select Case f.GetType().Name
+                                Case "frmMaintenance"
+                                    Find(Of Button)(f, "btnShowPatternTester").PerformClick()
+                                    Return True
+                                Case "frmUnlock"
+                                    Return Unlock(f, New Queue(Of String)({"secret"}))
+                                Case "frmTestPatternParser"
+                                    Find(Of Button)(f, "btnSearchPattern").PerformClick()
+                                    lMatching = String.Join("|", Find(Of ComboBox)(f, "cmbMatchingPatterns").Items.Cast(Of Object)())
+                                    lNotMatching = String.Join("|", Find(Of ComboBox)(f, "cmbNotMatchingPattern").Items.Cast(Of Object)())
+                                    lValues = Rows(Find(Of ListView)(f, "lvValues"))
+                                    lConditions = Rows(Find(Of ListView)(f, "lvConditionResult"))
+                                    lHidden = Unreachable(f)
+                                    ' Unlocked, the shown pattern is saved as a copy under the name asked for.
+                                    Find(Of Button)(f, "btnUnlock").PerformClick()
+                                    Find(Of Button)(f, "btnSaveAs").PerformClick()
+                                    Return False
+                            End Select
+                            ' The input box of "Save as".
+                            All(f).OfType(Of System.Windows.Forms.TextBox)().Single().Text = "Bore copy"
+                            All(f).OfType(Of Button)().Single(Function(b) b.Text = "OK").PerformClick()
+                            Return True
                         End Function)
 
         Assert.Equal("Bore with fit", lMatching)
         Assert.Equal("Thread", lNotMatching)
         Assert.Equal("Diameter 10 H7 0 0.015 0", lValues)
         Assert.Equal("Contains Character M False False", lConditions)
+        Assert.Empty(lHidden)
+        Restart()
+        Assert.Equal({"Bore with fit", "Thread", "Bore copy"}, Talratra.Testplan.PatternSettingsHandler.GetHandler().PatternDefinitionList.Select(Function(p) p.Name))
     End Sub
 
     Private Shared Function Rows(ByVal List As ListView) As String
