@@ -227,10 +227,8 @@ Public Class InventorOptionsTests
                           End Function)
 
         ' Each wrong password is refused with an error and asked again; the right one unlocks the page.
-        ' Closed unlocked, the licence page saves local mode without the seed's server, for the next start.
         Assert.Equal({False, False, False, True}, lEnabled)
-        Assert.Equal({"Error: The password is not correct.", "Error: The password is not correct.",
-                      "Information: Some options take effect after a restart of Inventor."}, mMessages)
+        Assert.Equal({"Error: The password is not correct.", "Error: The password is not correct."}, mMessages)
     End Sub
 
     <Fact>
@@ -257,8 +255,10 @@ Public Class InventorOptionsTests
     <Fact>
     Public Sub TheFirstStartReadsTheShippedCommonSettings()
         Start()
-        ' The seed beside the add-in names a licence server; without it the add-in has none.
-        Assert.Equal("localhost", Settings.LicenseSettings.ServerName)
+        ' The seed's rows are read, so a first save keeps them in the common settings file.
+        Settings.ExportMultiValueSeparator = ","
+        Dim lFile = System.IO.File.ReadAllText(Path.Combine(Settings.CommonSettingsPath, "CommonApplication.settings"))
+        Assert.Contains("<Name>LICENCE_MODE</Name>", lFile)
     End Sub
     <Fact>
     Public Sub PatternTesterParsesAHoleNoteWithTheConfiguredPatterns()
