@@ -244,6 +244,25 @@ namespace Inventor
         public double Lower => d.D("Lower");
         public string HoleTolerance => d.S("HoleTolerance");
         public string ShaftTolerance => d.S("ShaftTolerance");
+        /// <summary>The tolerance as drawn after the dimension's text (which holds none): in millimetres or degrees.</summary>
+        internal string Shown
+        {
+            get
+            {
+                bool angle = d is AngularGeneralDimension;
+                string V(double v) => (v * (angle ? 180 / Math.PI : 10)).ToString("F" + d.TolerancePrecision, System.Globalization.CultureInfo.InvariantCulture) + (angle ? "\u00B0" : "");
+                string Signed(double v) => (v >= 0 ? "+" : "") + V(v);
+                switch (ToleranceType)
+                {
+                    case ToleranceTypeEnum.kSymmetricTolerance: return " \u00B1" + V(Upper);
+                    case ToleranceTypeEnum.kDeviationTolerance: return " " + Signed(Upper) + "/" + Signed(Lower);
+                    case ToleranceTypeEnum.kLimitsFitsStackedTolerance: case ToleranceTypeEnum.kLimitsFitsLinearTolerance:
+                    case ToleranceTypeEnum.kLimitsFitsShowTolerance: case ToleranceTypeEnum.kLimitsFitsShowSizeTolerance:
+                        return " " + string.Join("/", new[] { HoleTolerance, ShaftTolerance }.Where(t => t != ""));
+                    default: return "";
+                }
+            }
+        }
     }
 
     public class DimensionStyle : InvObject

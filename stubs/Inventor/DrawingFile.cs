@@ -37,6 +37,7 @@ namespace Inventor
             var parts = new List<string> { o.GetType().Name };
             foreach (var k in new[] { "Name", "Definition", "Text", "FormattedHoleThreadNote", "FormattedChamferNote", "Title", "Prompts" })
                 if (o.S(k) != "") parts.Add(o.S(k).Replace("\n", " / "));
+            if (o is DrawingDimension d && d.Tolerance.Shown != "") parts.Add(d.Tolerance.Shown.Trim());
             if (o is FeatureControlFrame f)
                 parts.AddRange(f.Of<FeatureControlFrameRow>().Select(r => r.GeometricCharacteristic + " " + r.Tolerance + " " + r.DatumOne));
             if (o is SurfaceTextureSymbol s) parts.Add(s.SurfaceTextureType + " " + s.SamplingLength);

@@ -100,7 +100,7 @@ namespace InventorHost
         {
             var text = new[] { "Prompts", "Text", "FormattedHoleThreadNote", "Title", "Name" }.Select(k => o.S(k)).FirstOrDefault(s => s != "");
             var name = o is SketchedSymbol s ? s.Name : o.GetType().Name;
-            return name + ": " + (text ?? "").Replace("\n", " ");
+            return name + ": " + (text ?? "").Replace("\n", " ") + (o as DrawingDimension)?.Tolerance.Shown;
         }
 
         /// <summary>Clicks go to the running interaction (with the annotation under the pointer); otherwise they select.</summary>

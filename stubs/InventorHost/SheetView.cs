@@ -76,7 +76,7 @@ namespace InventorHost
                 }
                 else
                 {
-                    string text = a is ChamferNote cn ? cn.Text : a is DrawingDimension d ? d.Text.Text : a is DrawingNote n ? n.Text
+                    string text = a is ChamferNote cn ? cn.Text : a is DrawingDimension d ? d.Text.Text + d.Tolerance.Shown : a is DrawingNote n ? n.Text
                         : a is FeatureControlFrame f ? "[" + string.Join("|", f.FeatureControlFrameRows.Cast<FeatureControlFrameRow>().Select(r => r.GeometricCharacteristic.ToString().Substring(1) + " " + r.Tolerance + " " + r.DatumOne)) + "]"
                         : a is SurfaceTextureSymbol t ? "\u221A " + t.SamplingLength : a is CustomTable ct ? "Table " + ct.Title : a.GetType().Name;
                     if (a.Leader.AllNodes != null) foreach (LeaderNode node in a.Leader.AllNodes) g.FillEllipse(brush, ToScreen(node.Position).X - 2, ToScreen(node.Position).Y - 2, 4, 4);

@@ -105,7 +105,7 @@ Public Class InventorAddInTests
     Public Sub CreateStampPutsANumberedStampOnTheSelectedDimension()
         Start("<DrawingDocument><Sheet Name=""Sheet:1"" Width=""42"" Height=""29.7"">" &
               "<DrawingView Name=""Front"" Position=""14 15"" Width=""18"" Height=""10""><DrawingCurve Start=""6 11"" End=""22 11"" /><DrawingCurve Start=""6 19"" End=""22 19"" /></DrawingView>" &
-              "<LinearGeneralDimension Name=""Height"" View=""Front"" CurveOne=""0"" CurveTwo=""1"" Position=""24 15"" Text=""80 ±0,1"" ModelValue=""8"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""2"" />" &
+              "<LinearGeneralDimension Name=""Height"" View=""Front"" CurveOne=""0"" CurveTwo=""1"" Position=""24 15"" Text=""80"" ModelValue=""8"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""2"" />" &
               "</Sheet></DrawingDocument>")
         Dim lDocument = CType(mApplication.ActiveDocument, DrawingDocument)
         Dim lDimension As DrawingDimension = lDocument.ActiveSheet.DrawingDimensions(1)

@@ -20,8 +20,8 @@ Public Class InventorExportTests
     Private Const Drawing As String = "<DrawingDocument><Layer Name=""Testplan"" /><Sheet Name=""Sheet:1"" Width=""42"" Height=""29.7"">" &
         "<DrawingView Name=""Front"" Position=""14 15"" Width=""18"" Height=""10""><DrawingCurve Start=""6 11"" End=""22 11"" />" &
         "<DrawingCurve Start=""22 11"" End=""22 19"" /><DrawingCurve Start=""22 19"" End=""6 19"" /><DrawingCurve Start=""6 19"" End=""6 11"" /></DrawingView>" &
-        "<LinearGeneralDimension Name=""Length"" View=""Front"" CurveOne=""3"" CurveTwo=""1"" Position=""14 21"" Text=""160 ±0,1"" ModelValue=""16"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""1"" />" &
-        "<DiameterGeneralDimension Name=""Bore"" View=""Front"" CurveOne=""1"" Position=""3 16"" Text=""Ø20 H7"" ModelValue=""2"" Precision=""0"" TolerancePrecision=""3"" ToleranceType=""10"" HoleTolerance=""H7"" Upper=""0.0021"" Lower=""0"" />" &
+        "<LinearGeneralDimension Name=""Length"" View=""Front"" CurveOne=""3"" CurveTwo=""1"" Position=""14 21"" Text=""160"" ModelValue=""16"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""1"" />" &
+        "<DiameterGeneralDimension Name=""Bore"" View=""Front"" CurveOne=""1"" Position=""3 16"" Text=""Ø20"" ModelValue=""2"" Precision=""0"" TolerancePrecision=""3"" ToleranceType=""10"" HoleTolerance=""H7"" Upper=""0.0021"" Lower=""0"" />" &
         "<FeatureControlFrame Name=""Frame"" View=""Front"" Position=""18 24""><LeaderNode Position=""16 19"" Curve=""2"" /><FeatureControlFrameRow GeometricCharacteristic=""8"" Tolerance=""0.05"" DatumOne=""A"" /></FeatureControlFrame>" &
         "</Sheet></DrawingDocument>"
 

@@ -26,15 +26,15 @@ Public Class InventorStampTests
         "<DrawingView Name=""Front"" Position=""12 18"" Width=""12"" Height=""8""><DrawingCurve Start=""6 14"" End=""18 14"" /><DrawingCurve Start=""18 14"" End=""18 22"" />" &
         "<DrawingCurve Start=""18 22"" End=""6 22"" /><DrawingCurve Start=""6 22"" End=""6 14"" /><DrawingCurve Start=""6 21"" End=""7 22"" /></DrawingView>" &
         "<DrawingView Name=""Side"" Position=""32 22"" Width=""8"" Height=""6""><DrawingCurve Start=""28 19"" End=""36 19"" /><DrawingCurve Start=""28 19"" End=""32 23"" /><DrawingCurve Start=""36 19"" End=""36 25"" /></DrawingView>" &
-        "<LinearGeneralDimension Name=""Length"" View=""Front"" CurveOne=""3"" CurveTwo=""1"" Position=""12 23.5"" Text=""120 ±0,1"" ModelValue=""12"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""1"" />" &
-        "<DiameterGeneralDimension Name=""Bore"" View=""Front"" CurveOne=""1"" Position=""20 18"" Text=""Ø20 H7"" ModelValue=""2"" Precision=""0"" TolerancePrecision=""3"" ToleranceType=""10"" HoleTolerance=""H7"" Upper=""0.0021"" Lower=""0"" />" &
+        "<LinearGeneralDimension Name=""Length"" View=""Front"" CurveOne=""3"" CurveTwo=""1"" Position=""12 23.5"" Text=""120"" ModelValue=""12"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""1"" />" &
+        "<DiameterGeneralDimension Name=""Bore"" View=""Front"" CurveOne=""1"" Position=""20 18"" Text=""Ø20"" ModelValue=""2"" Precision=""0"" TolerancePrecision=""3"" ToleranceType=""10"" HoleTolerance=""H7"" Upper=""0.0021"" Lower=""0"" />" &
         "<LinearGeneralDimension Name=""Reference"" View=""Front"" CurveOne=""0"" CurveTwo=""2"" Position=""16 15"" Text=""(80)"" ModelValue=""8"" Precision=""0"" ToleranceType=""13"" DimensionType=""2"" />" &
         "<SurfaceTextureSymbol Name=""Surface"" View=""Front"" Position=""12 13"" SurfaceTextureType=""2"" SamplingLength=""Ra 1,6""><LeaderNode Position=""12 13"" /><LeaderNode Position=""12 14"" Curve=""0"" /></SurfaceTextureSymbol>" &
         "<ChamferNote Name=""Chamfer"" View=""Front"" CurveOne=""4"" Position=""4 21"" Text=""1 x 45°"" FormattedChamferNote=""&lt;DistanceValue Precision='0'&gt;1&lt;/DistanceValue&gt; x &lt;AngleValue Precision='0'&gt;45°&lt;/AngleValue&gt;"" ModelValue=""0.1"" Precision=""0"">" &
         "<LeaderNode Position=""4 21"" /><LeaderNode Position=""6.5 21.5"" Curve=""4"" /></ChamferNote>" &
         "<FeatureControlFrame Name=""Frame"" View=""Front"" Position=""10 17"" Notes=""""><LeaderNode Position=""9 17"" /><LeaderNode Position=""6 17"" Curve=""3"" />" &
         "<FeatureControlFrameRow GeometricCharacteristic=""8"" Tolerance=""0.05"" DatumOne=""A"" /><FeatureControlFrameRow GeometricCharacteristic=""10"" Tolerance=""0.1"" DatumOne=""A"" /></FeatureControlFrame>" &
-        "<AngularGeneralDimension Name=""Angle"" View=""Side"" CurveOne=""0"" CurveTwo=""1"" Position=""31 26"" Text=""45° ±0,5°"" ModelValue=""0.785398163397448"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.00872664625997165"" Lower=""-0.00872664625997165"" />" &
+        "<AngularGeneralDimension Name=""Angle"" View=""Side"" CurveOne=""0"" CurveTwo=""1"" Position=""31 26"" Text=""45°"" ModelValue=""0.785398163397448"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.00872664625997165"" Lower=""-0.00872664625997165"" />" &
         "<HoleThreadNote Name=""Thread"" View=""Side"" CurveOne=""2"" Position=""38 21"" Text=""M8 - 6H"" FormattedHoleThreadNote=""&lt;ThreadDesignation&gt;M8&lt;/ThreadDesignation&gt; - &lt;ThreadClass&gt;6H&lt;/ThreadClass&gt;"" ModelValue=""0.8"" Precision=""0"" />" &
         "<GeneralNote Name=""Note"" Position=""6 4"" Text=""All edges deburred"" />" &
         "<SketchedSymbol Name=""Weld1"" Definition=""Weld"" Position=""30 5"" Prompts=""a5"" />" &
@@ -216,6 +216,7 @@ Public Class InventorStampTests
         Assert.Empty(Numbers(lDimensions(3)))
         Assert.Equal(120, CDbl(CType(lSteps(3), Object).NominalValue.Value))
         Assert.Equal(0.1, CDbl(CType(lSteps(3), Object).NominalValue.Deviation.UpperDeviation), 6)
+        Assert.Equal("120 ±0.1", CType(lSteps(3), TestStepDimension).Text)
         Assert.Equal("H7", CType(lSteps(4), Object).NominalValue.Deviation.ISODeviation)
         Assert.Equal("°", CType(lSteps(1), Object).NominalValue.Unit.Unit)
         mAddIn.Deactivate()

@@ -20,7 +20,7 @@ Public Class InventorTypesTests
         "<Layer Name=""Stamps B"" /><PartDocument FullFileName=""Shaft.ipt""><PropertySet Name=""Design"" InternalName=""{32853F0F-3444-11D1-9E93-0060B03C1CA6}""><Property Name=""Material"" Value=""S235"" /></PropertySet></PartDocument>" &
         "<Sheet Name=""Sheet:1"" Width=""42"" Height=""29.7""><DrawingView Name=""Front"" Position=""14 15"" Width=""18"" Height=""10"">" &
         "<DrawingCurve Start=""6 11"" End=""22 11"" /><DrawingCurve Start=""22 11"" End=""22 19"" /><DrawingCurve Start=""6 19"" End=""22 19"" /><DrawingCurve Start=""6 11"" End=""6 19"" /></DrawingView>" &
-        "<LinearGeneralDimension Name=""Height"" View=""Front"" CurveOne=""0"" CurveTwo=""2"" Position=""24 15"" Text=""80 ±0,1"" ModelValue=""8"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""2"" />" &
+        "<LinearGeneralDimension Name=""Height"" View=""Front"" CurveOne=""0"" CurveTwo=""2"" Position=""24 15"" Text=""80"" ModelValue=""8"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""2"" />" &
         "<LinearGeneralDimension Name=""Length"" View=""Front"" CurveOne=""3"" CurveTwo=""1"" Position=""14 21"" Text=""160"" ModelValue=""16"" Precision=""0"" DimensionType=""1"" />" &
         "</Sheet><Sheet Name=""Sheet:2"" Width=""42"" Height=""29.7"" /></DrawingDocument>"
 
