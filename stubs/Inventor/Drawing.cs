@@ -169,14 +169,18 @@ namespace Inventor
     public class Annotation : InvObject, IPlaced
     {
         public new Sheet Parent => Owner as Sheet;
-        /// <summary>Moving the object moves the root of its leader with it.</summary>
+        /// <summary>Moving the object moves the root of its leader with it, and the leader nodes attached to it by the same way.</summary>
         public Point2d Position
         {
             get => Pt("Position");
             set
             {
+                var old = Pt("Position");
                 SetPt("Position", value);
                 Kids.OfType<LeaderNode>().FirstOrDefault()?.SetPt("Position", value);
+                if (old != null && S("Name") != "" && Owner is Sheet sheet)
+                    foreach (var n in sheet.Kids.SelectMany(k => k.Of<LeaderNode>()).Where(n => n.S("Target") == S("Name")))
+                        n.Position = new Point2d(n.Position.X + value.X - old.X, n.Position.Y + value.Y - old.Y);
                 Doc?.RaiseChange(CommandTypesEnum.kShapeEditCmdType);
             }
         }

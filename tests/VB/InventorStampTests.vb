@@ -70,6 +70,18 @@ Public Class InventorStampTests
     End Sub
 
     ''' <summary>
+    ''' Saves the drawing with the stand-in's drawing file, ends the add-in and starts it again on the
+    ''' drawing loaded back (its file changed first, where a change is given).
+    ''' </summary>
+    Private Sub Reopen(Optional ByVal Change As Func(Of String, String) = Nothing)
+        Dim lFile As String = Path.Combine(Path.GetTempPath(), "InventorStampTests.Saved.idw.xml")
+        DrawingFile.Save(mDocument, lFile)
+        mAddIn.Deactivate()
+        Dim lXml As String = System.IO.File.ReadAllText(lFile)
+        Start(If(Change Is Nothing, lXml, Change(lXml)))
+    End Sub
+
+    ''' <summary>
     ''' Runs the command behind the licence check: the button definition is executed as the host does it.
     ''' </summary>
     Private Sub Execute(ByVal Command As String, ParamArray Answers As Action(Of Form)())
@@ -345,6 +357,8 @@ Public Class InventorStampTests
     Public Sub EditingTheStepBehindAStampToATakenNumberShiftsTheFollowingStepsAndStamps()
         Start()
         StampAll()
+        ' The drawing is saved and opened again: the add-in knows its stamps and objects from the drawing alone.
+        Reopen()
         Dim lThread As Object = mDocument.ActiveSheet.DrawingNotes.HoleThreadNotes(1)
         Dim lSurface As Object = mDocument.ActiveSheet.SurfaceTextureSymbols(1)
         Assert.Equal({2}, Numbers(lThread))
@@ -382,21 +396,32 @@ Public Class InventorStampTests
     End Sub
 
     <Fact>
-    Public Sub RefreshTurnsAMovedStampTowardsItsObjectAndKeepsTheNumbers()
+    Public Sub RefreshTurnsMovedStampsTowardsTheirObjectsTakesTheirDataAndKeepsTheNumbers()
         Start()
         StampAll()
+        ' The drawing is saved and opened again, its length changed from 120 to 125 meanwhile.
+        Reopen(Function(x) x.Replace("Text=""120""", "Text=""125""").Replace("ModelValue=""12""", "ModelValue=""12.5"""))
         Dim lLength As Object = mDocument.ActiveSheet.DrawingDimensions(1)
-        Dim lName As String = Stamps()(3).Name
-        ' The length's stamp is dragged to the other side of the dimension.
+        Dim lNames = Stamps().ToDictionary(Function(s) s.Key, Function(s) s.Value.Name)
+        ' The length's stamp is dragged to the other side of the dimension; the angle is moved below its stamp.
         Stamps()(3).Position = New Point2d(20, 24)
+        mDocument.ActiveSheet.DrawingDimensions(4).Position = New Point2d(31, 20)
 
-        Execute("CmdRefreshStamps")
+        Try
+            SettingsHandler.GetHandler().RefreshStampData = True
+            Execute("CmdRefreshStamps")
+        Finally
+            SettingsHandler.GetHandler().RefreshStampData = False
+        End Try
         Assert.Equal(Enumerable.Range(1, 11), Stamps().Keys.OrderBy(Function(n) n))
         Assert.Equal(Enumerable.Range(1, 11), Steps().Keys.OrderBy(Function(n) n))
-        Assert.NotEqual(lName, Stamps()(3).Name)
-        Assert.Equal("VDA_Stamp_" & Steps()(3).StampAngle, Stamps()(3).Name)
+        For Each lNumber In {1, 3}
+            Assert.NotEqual(lNames(lNumber), Stamps()(lNumber).Name)
+            Assert.Equal("VDA_Stamp_" & Steps()(lNumber).StampAngle, Stamps()(lNumber).Name)
+        Next
         Assert.Equal(20, Stamps()(3).Position.X)
         Assert.Equal({3}, Numbers(lLength))
+        Assert.Equal(125, CDbl(CType(Steps()(3), Object).NominalValue.Value))
         mAddIn.Deactivate()
     End Sub
 

@@ -65,7 +65,8 @@ Namespace Global.Talratra.Testplan
         End Sub
 
         ''' <summary>
-        ''' The document events follow the active document.
+        ''' The document events follow the active document; a drawing's stamps and stamped objects
+        ''' are looked up anew.
         ''' </summary>
         Private Sub SetActiveDocument(Document As Document)
             If mDocumentEvents IsNot Nothing Then
@@ -79,6 +80,10 @@ Namespace Global.Talratra.Testplan
                 AddHandler mDocumentEvents.OnChangeSelectSet, AddressOf DocumentEvents_OnChangeSelectSet
                 AddHandler mDocumentEvents.OnDelete, AddressOf DocumentEvents_OnDelete
                 AddHandler mDocumentEvents.OnChange, AddressOf DocumentEvents_OnChange
+            End If
+            If TypeOf Document Is DrawingDocument Then
+                mAddInApplication.StampHandler.UpdateStampCache()
+                mAddInApplication.StampHandler.UpdateObjectCache()
             End If
         End Sub
 
