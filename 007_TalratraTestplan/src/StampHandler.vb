@@ -1340,6 +1340,11 @@ Public Class StampHandler
                 AddObjectToCache(InventorObject, "NUMBER")
             Next
 
+            'ChamferNotes
+            For Each InventorObject In Sheet.DrawingNotes.ChamferNotes
+                AddObjectToCache(InventorObject, "NUMBER")
+            Next
+
             'FeatureControlFrames Notes
             Dim FeatureControlFrames As FeatureControlFrames = Sheet.FeatureControlFrames
             For Each fcf As FeatureControlFrame In FeatureControlFrames

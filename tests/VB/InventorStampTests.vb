@@ -454,7 +454,7 @@ Public Class InventorStampTests
         Assert.Empty(Steps())
         Dim lSheet As Sheet = mDocument.ActiveSheet
         For Each lObject In lSheet.DrawingDimensions.Cast(Of Object)().Concat(lSheet.DrawingNotes.HoleThreadNotes.Cast(Of Object)()).Concat(
-                lSheet.FeatureControlFrames.Cast(Of Object)()).Concat(lSheet.SketchedSymbols.Cast(Of Object)())
+                lSheet.DrawingNotes.ChamferNotes.Cast(Of Object)()).Concat(lSheet.FeatureControlFrames.Cast(Of Object)()).Concat(lSheet.SketchedSymbols.Cast(Of Object)())
             Assert.Empty(Numbers(lObject))
         Next
         mAddIn.Deactivate()
@@ -466,6 +466,8 @@ Public Class InventorStampTests
         StampAll()
         Dim lSheet As Sheet = mDocument.ActiveSheet
         Dim lBore As Object = lSheet.DrawingDimensions(2)
+        Dim lChamfer As Object = lSheet.DrawingNotes.ChamferNotes(1)
+        Assert.Equal({6}, Numbers(lChamfer))
 
         ' Edit follows a selection of exactly one stamp.
         mDocument.SelectSet.Select(Stamps()(1))
@@ -477,12 +479,14 @@ Public Class InventorStampTests
         ' Deleting a stamped object deletes its stamps (a frame's, one a row) and their steps.
         lSheet.DrawingDimensions(1).Delete()
         lSheet.FeatureControlFrames(1).Delete()
-        ' Deleting a stamp takes its number from the object and deletes its step.
+        ' Deleting a stamp takes its number from the object (a dimension, a chamfer note) and deletes its step.
         Stamps()(4).Delete()
-        Dim lLeft = {1, 2, 5, 6, 9, 10, 11}
+        Stamps()(6).Delete()
+        Dim lLeft = {1, 2, 5, 9, 10, 11}
         Assert.Equal(lLeft, Stamps().Keys.OrderBy(Function(n) n))
         Assert.Equal(lLeft, Steps().Keys.OrderBy(Function(n) n))
         Assert.Empty(Numbers(lBore))
+        Assert.Empty(Numbers(lChamfer))
         mAddIn.Deactivate()
     End Sub
 
