@@ -203,14 +203,19 @@ Public Class InventorStampTests
     Public Sub AutomaticStampingFiltersAndNumbersTheAnnotationsViewByViewClockwise()
         Start()
         SettingsHandler.GetHandler().FilterDisplay = True
-        ' The filter dialog: reference dimensions off, hole and thread notes on, shown again next time.
+        ' The filter dialog: reference dimensions off, hole and thread notes on, not shown again (the ticked box says so).
+        Dim lCaption As String = Nothing
         Execute("CmdAutomaticCreateStamp",
                 Sub(f)
                     For Each lBox In Controls(f).OfType(Of CheckBox)()
-                        lBox.Checked = Not {"chkReferenceDimensions", "chkDimensionWithTolerancesOnly", "chkHolesThreadsWithTolerances", "chkDisplayAgain"}.Contains(lBox.Name)
+                        lBox.Checked = Not {"chkReferenceDimensions", "chkDimensionWithTolerancesOnly", "chkHolesThreadsWithTolerances"}.Contains(lBox.Name)
                     Next
+                    lCaption = Find(Of CheckBox)(f, "chkDisplayAgain").Text
                     Click(f, "Continue filter")
                 End Sub)
+        Assert.Equal("Don't show again", lCaption)
+        Assert.False(SettingsHandler.GetHandler().FilterDisplay)
+        SettingsHandler.GetHandler().FilterDisplay = True
 
         ' The side view (upper right) first, then the front view, each clockwise from the top, then what lies in no view.
         Dim lStamps = Stamps()
