@@ -169,14 +169,18 @@ namespace Inventor
     public class Annotation : InvObject, IPlaced
     {
         public new Sheet Parent => Owner as Sheet;
-        /// <summary>Moving the object moves the root of its leader with it.</summary>
+        /// <summary>Moving the object moves the root of its leader with it, and the leader nodes attached to it by the same way.</summary>
         public Point2d Position
         {
             get => Pt("Position");
             set
             {
+                var old = Pt("Position");
                 SetPt("Position", value);
                 Kids.OfType<LeaderNode>().FirstOrDefault()?.SetPt("Position", value);
+                if (old != null && S("Name") != "" && Owner is Sheet sheet)
+                    foreach (var n in sheet.Kids.SelectMany(k => k.Of<LeaderNode>()).Where(n => n.S("Target") == S("Name")))
+                        n.Position = new Point2d(n.Position.X + value.X - old.X, n.Position.Y + value.Y - old.Y);
                 Doc?.RaiseChange(CommandTypesEnum.kShapeEditCmdType);
             }
         }
@@ -244,6 +248,25 @@ namespace Inventor
         public double Lower => d.D("Lower");
         public string HoleTolerance => d.S("HoleTolerance");
         public string ShaftTolerance => d.S("ShaftTolerance");
+        /// <summary>The tolerance as drawn after the dimension's text (which holds none): in millimetres or degrees.</summary>
+        internal string Shown
+        {
+            get
+            {
+                bool angle = d is AngularGeneralDimension;
+                string V(double v) => (v * (angle ? 180 / Math.PI : 10)).ToString("F" + d.TolerancePrecision, System.Globalization.CultureInfo.InvariantCulture) + (angle ? "\u00B0" : "");
+                string Signed(double v) => (v >= 0 ? "+" : "") + V(v);
+                switch (ToleranceType)
+                {
+                    case ToleranceTypeEnum.kSymmetricTolerance: return " \u00B1" + V(Upper);
+                    case ToleranceTypeEnum.kDeviationTolerance: return " " + Signed(Upper) + "/" + Signed(Lower);
+                    case ToleranceTypeEnum.kLimitsFitsStackedTolerance: case ToleranceTypeEnum.kLimitsFitsLinearTolerance:
+                    case ToleranceTypeEnum.kLimitsFitsShowTolerance: case ToleranceTypeEnum.kLimitsFitsShowSizeTolerance:
+                        return " " + string.Join("/", new[] { HoleTolerance, ShaftTolerance }.Where(t => t != ""));
+                    default: return "";
+                }
+            }
+        }
     }
 
     public class DimensionStyle : InvObject

@@ -26,15 +26,15 @@ Public Class InventorStampTests
         "<DrawingView Name=""Front"" Position=""12 18"" Width=""12"" Height=""8""><DrawingCurve Start=""6 14"" End=""18 14"" /><DrawingCurve Start=""18 14"" End=""18 22"" />" &
         "<DrawingCurve Start=""18 22"" End=""6 22"" /><DrawingCurve Start=""6 22"" End=""6 14"" /><DrawingCurve Start=""6 21"" End=""7 22"" /></DrawingView>" &
         "<DrawingView Name=""Side"" Position=""32 22"" Width=""8"" Height=""6""><DrawingCurve Start=""28 19"" End=""36 19"" /><DrawingCurve Start=""28 19"" End=""32 23"" /><DrawingCurve Start=""36 19"" End=""36 25"" /></DrawingView>" &
-        "<LinearGeneralDimension Name=""Length"" View=""Front"" CurveOne=""3"" CurveTwo=""1"" Position=""12 23.5"" Text=""120 ±0,1"" ModelValue=""12"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""1"" />" &
-        "<DiameterGeneralDimension Name=""Bore"" View=""Front"" CurveOne=""1"" Position=""20 18"" Text=""Ø20 H7"" ModelValue=""2"" Precision=""0"" TolerancePrecision=""3"" ToleranceType=""10"" HoleTolerance=""H7"" Upper=""0.0021"" Lower=""0"" />" &
+        "<LinearGeneralDimension Name=""Length"" View=""Front"" CurveOne=""3"" CurveTwo=""1"" Position=""12 23.5"" Text=""120"" ModelValue=""12"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.01"" Lower=""-0.01"" DimensionType=""1"" />" &
+        "<DiameterGeneralDimension Name=""Bore"" View=""Front"" CurveOne=""1"" Position=""20 18"" Text=""Ø20"" ModelValue=""2"" Precision=""0"" TolerancePrecision=""3"" ToleranceType=""10"" HoleTolerance=""H7"" Upper=""0.0021"" Lower=""0"" />" &
         "<LinearGeneralDimension Name=""Reference"" View=""Front"" CurveOne=""0"" CurveTwo=""2"" Position=""16 15"" Text=""(80)"" ModelValue=""8"" Precision=""0"" ToleranceType=""13"" DimensionType=""2"" />" &
         "<SurfaceTextureSymbol Name=""Surface"" View=""Front"" Position=""12 13"" SurfaceTextureType=""2"" SamplingLength=""Ra 1,6""><LeaderNode Position=""12 13"" /><LeaderNode Position=""12 14"" Curve=""0"" /></SurfaceTextureSymbol>" &
         "<ChamferNote Name=""Chamfer"" View=""Front"" CurveOne=""4"" Position=""4 21"" Text=""1 x 45°"" FormattedChamferNote=""&lt;DistanceValue Precision='0'&gt;1&lt;/DistanceValue&gt; x &lt;AngleValue Precision='0'&gt;45°&lt;/AngleValue&gt;"" ModelValue=""0.1"" Precision=""0"">" &
         "<LeaderNode Position=""4 21"" /><LeaderNode Position=""6.5 21.5"" Curve=""4"" /></ChamferNote>" &
         "<FeatureControlFrame Name=""Frame"" View=""Front"" Position=""10 17"" Notes=""""><LeaderNode Position=""9 17"" /><LeaderNode Position=""6 17"" Curve=""3"" />" &
         "<FeatureControlFrameRow GeometricCharacteristic=""8"" Tolerance=""0.05"" DatumOne=""A"" /><FeatureControlFrameRow GeometricCharacteristic=""10"" Tolerance=""0.1"" DatumOne=""A"" /></FeatureControlFrame>" &
-        "<AngularGeneralDimension Name=""Angle"" View=""Side"" CurveOne=""0"" CurveTwo=""1"" Position=""31 26"" Text=""45° ±0,5°"" ModelValue=""0.785398163397448"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.00872664625997165"" Lower=""-0.00872664625997165"" />" &
+        "<AngularGeneralDimension Name=""Angle"" View=""Side"" CurveOne=""0"" CurveTwo=""1"" Position=""31 26"" Text=""45°"" ModelValue=""0.785398163397448"" Precision=""0"" TolerancePrecision=""1"" ToleranceType=""2"" Upper=""0.00872664625997165"" Lower=""-0.00872664625997165"" />" &
         "<HoleThreadNote Name=""Thread"" View=""Side"" CurveOne=""2"" Position=""38 21"" Text=""M8 - 6H"" FormattedHoleThreadNote=""&lt;ThreadDesignation&gt;M8&lt;/ThreadDesignation&gt; - &lt;ThreadClass&gt;6H&lt;/ThreadClass&gt;"" ModelValue=""0.8"" Precision=""0"" />" &
         "<GeneralNote Name=""Note"" Position=""6 4"" Text=""All edges deburred"" />" &
         "<SketchedSymbol Name=""Weld1"" Definition=""Weld"" Position=""30 5"" Prompts=""a5"" />" &
@@ -67,6 +67,18 @@ Public Class InventorStampTests
             mControls(lDefinition.InternalName.Replace(Prefix, "")) = lDefinition
         Next
         mMessages.Clear()
+    End Sub
+
+    ''' <summary>
+    ''' Saves the drawing with the stand-in's drawing file, ends the add-in and starts it again on the
+    ''' drawing loaded back (its file changed first, where a change is given).
+    ''' </summary>
+    Private Sub Reopen(Optional ByVal Change As Func(Of String, String) = Nothing)
+        Dim lFile As String = Path.Combine(Path.GetTempPath(), "InventorStampTests.Saved.idw.xml")
+        DrawingFile.Save(mDocument, lFile)
+        mAddIn.Deactivate()
+        Dim lXml As String = System.IO.File.ReadAllText(lFile)
+        Start(If(Change Is Nothing, lXml, Change(lXml)))
     End Sub
 
     ''' <summary>
@@ -191,14 +203,19 @@ Public Class InventorStampTests
     Public Sub AutomaticStampingFiltersAndNumbersTheAnnotationsViewByViewClockwise()
         Start()
         SettingsHandler.GetHandler().FilterDisplay = True
-        ' The filter dialog: reference dimensions off, hole and thread notes on, shown again next time.
+        ' The filter dialog: reference dimensions off, hole and thread notes on, not shown again (the ticked box says so).
+        Dim lCaption As String = Nothing
         Execute("CmdAutomaticCreateStamp",
                 Sub(f)
                     For Each lBox In Controls(f).OfType(Of CheckBox)()
-                        lBox.Checked = Not {"chkReferenceDimensions", "chkDimensionWithTolerancesOnly", "chkHolesThreadsWithTolerances", "chkDisplayAgain"}.Contains(lBox.Name)
+                        lBox.Checked = Not {"chkReferenceDimensions", "chkDimensionWithTolerancesOnly", "chkHolesThreadsWithTolerances"}.Contains(lBox.Name)
                     Next
+                    lCaption = Find(Of CheckBox)(f, "chkDisplayAgain").Text
                     Click(f, "Continue filter")
                 End Sub)
+        Assert.Equal("Don't show again", lCaption)
+        Assert.False(SettingsHandler.GetHandler().FilterDisplay)
+        SettingsHandler.GetHandler().FilterDisplay = True
 
         ' The side view (upper right) first, then the front view, each clockwise from the top, then what lies in no view.
         Dim lStamps = Stamps()
@@ -216,6 +233,7 @@ Public Class InventorStampTests
         Assert.Empty(Numbers(lDimensions(3)))
         Assert.Equal(120, CDbl(CType(lSteps(3), Object).NominalValue.Value))
         Assert.Equal(0.1, CDbl(CType(lSteps(3), Object).NominalValue.Deviation.UpperDeviation), 6)
+        Assert.Equal("120 ±0.1", CType(lSteps(3), TestStepDimension).Text)
         Assert.Equal("H7", CType(lSteps(4), Object).NominalValue.Deviation.ISODeviation)
         Assert.Equal("°", CType(lSteps(1), Object).NominalValue.Unit.Unit)
         mAddIn.Deactivate()
@@ -344,6 +362,8 @@ Public Class InventorStampTests
     Public Sub EditingTheStepBehindAStampToATakenNumberShiftsTheFollowingStepsAndStamps()
         Start()
         StampAll()
+        ' The drawing is saved and opened again: the add-in knows its stamps and objects from the drawing alone.
+        Reopen()
         Dim lThread As Object = mDocument.ActiveSheet.DrawingNotes.HoleThreadNotes(1)
         Dim lSurface As Object = mDocument.ActiveSheet.SurfaceTextureSymbols(1)
         Assert.Equal({2}, Numbers(lThread))
@@ -381,21 +401,32 @@ Public Class InventorStampTests
     End Sub
 
     <Fact>
-    Public Sub RefreshTurnsAMovedStampTowardsItsObjectAndKeepsTheNumbers()
+    Public Sub RefreshTurnsMovedStampsTowardsTheirObjectsTakesTheirDataAndKeepsTheNumbers()
         Start()
         StampAll()
+        ' The drawing is saved and opened again, its length changed from 120 to 125 meanwhile.
+        Reopen(Function(x) x.Replace("Text=""120""", "Text=""125""").Replace("ModelValue=""12""", "ModelValue=""12.5"""))
         Dim lLength As Object = mDocument.ActiveSheet.DrawingDimensions(1)
-        Dim lName As String = Stamps()(3).Name
-        ' The length's stamp is dragged to the other side of the dimension.
+        Dim lNames = Stamps().ToDictionary(Function(s) s.Key, Function(s) s.Value.Name)
+        ' The length's stamp is dragged to the other side of the dimension; the angle is moved below its stamp.
         Stamps()(3).Position = New Point2d(20, 24)
+        mDocument.ActiveSheet.DrawingDimensions(4).Position = New Point2d(31, 20)
 
-        Execute("CmdRefreshStamps")
+        Try
+            SettingsHandler.GetHandler().RefreshStampData = True
+            Execute("CmdRefreshStamps")
+        Finally
+            SettingsHandler.GetHandler().RefreshStampData = False
+        End Try
         Assert.Equal(Enumerable.Range(1, 11), Stamps().Keys.OrderBy(Function(n) n))
         Assert.Equal(Enumerable.Range(1, 11), Steps().Keys.OrderBy(Function(n) n))
-        Assert.NotEqual(lName, Stamps()(3).Name)
-        Assert.Equal("VDA_Stamp_" & Steps()(3).StampAngle, Stamps()(3).Name)
+        For Each lNumber In {1, 3}
+            Assert.NotEqual(lNames(lNumber), Stamps()(lNumber).Name)
+            Assert.Equal("VDA_Stamp_" & Steps()(lNumber).StampAngle, Stamps()(lNumber).Name)
+        Next
         Assert.Equal(20, Stamps()(3).Position.X)
         Assert.Equal({3}, Numbers(lLength))
+        Assert.Equal(125, CDbl(CType(Steps()(3), Object).NominalValue.Value))
         mAddIn.Deactivate()
     End Sub
 
@@ -428,7 +459,7 @@ Public Class InventorStampTests
         Assert.Empty(Steps())
         Dim lSheet As Sheet = mDocument.ActiveSheet
         For Each lObject In lSheet.DrawingDimensions.Cast(Of Object)().Concat(lSheet.DrawingNotes.HoleThreadNotes.Cast(Of Object)()).Concat(
-                lSheet.FeatureControlFrames.Cast(Of Object)()).Concat(lSheet.SketchedSymbols.Cast(Of Object)())
+                lSheet.DrawingNotes.ChamferNotes.Cast(Of Object)()).Concat(lSheet.FeatureControlFrames.Cast(Of Object)()).Concat(lSheet.SketchedSymbols.Cast(Of Object)())
             Assert.Empty(Numbers(lObject))
         Next
         mAddIn.Deactivate()
@@ -440,6 +471,8 @@ Public Class InventorStampTests
         StampAll()
         Dim lSheet As Sheet = mDocument.ActiveSheet
         Dim lBore As Object = lSheet.DrawingDimensions(2)
+        Dim lChamfer As Object = lSheet.DrawingNotes.ChamferNotes(1)
+        Assert.Equal({6}, Numbers(lChamfer))
 
         ' Edit follows a selection of exactly one stamp.
         mDocument.SelectSet.Select(Stamps()(1))
@@ -451,12 +484,14 @@ Public Class InventorStampTests
         ' Deleting a stamped object deletes its stamps (a frame's, one a row) and their steps.
         lSheet.DrawingDimensions(1).Delete()
         lSheet.FeatureControlFrames(1).Delete()
-        ' Deleting a stamp takes its number from the object and deletes its step.
+        ' Deleting a stamp takes its number from the object (a dimension, a chamfer note) and deletes its step.
         Stamps()(4).Delete()
-        Dim lLeft = {1, 2, 5, 6, 9, 10, 11}
+        Stamps()(6).Delete()
+        Dim lLeft = {1, 2, 5, 9, 10, 11}
         Assert.Equal(lLeft, Stamps().Keys.OrderBy(Function(n) n))
         Assert.Equal(lLeft, Steps().Keys.OrderBy(Function(n) n))
         Assert.Empty(Numbers(lBore))
+        Assert.Empty(Numbers(lChamfer))
         mAddIn.Deactivate()
     End Sub
 
