@@ -56,7 +56,7 @@ Public Class InventorAddInTests
                                                 mMessages.Add(lForm.Text)
                                                 lForm.Close()
                                             Else
-                                                Buttons(lForm).FirstOrDefault(Function(b) b.Text = "Save" OrElse b.Text = "Continue no filter")?.PerformClick()
+                                                Buttons(lForm).FirstOrDefault(Function(b) b.Text = "Save" OrElse b.Text = "Continue without filter")?.PerformClick()
                                             End If
                                         Next
                                     End Sub

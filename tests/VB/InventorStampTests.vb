@@ -164,7 +164,7 @@ Public Class InventorStampTests
     ''' </summary>
     Private Sub StampAll()
         SettingsHandler.GetHandler().FilterDisplay = True
-        Execute("CmdAutomaticCreateStamp", Sub(f) Click(f, "Continue no filter"))
+        Execute("CmdAutomaticCreateStamp", Sub(f) Click(f, "Continue without filter"))
     End Sub
 
     ''' <summary>
@@ -211,7 +211,7 @@ Public Class InventorStampTests
                         lBox.Checked = Not {"chkReferenceDimensions", "chkDimensionWithTolerancesOnly", "chkHolesThreadsWithTolerances"}.Contains(lBox.Name)
                     Next
                     lCaption = Find(Of CheckBox)(f, "chkDisplayAgain").Text
-                    Click(f, "Continue filter")
+                    Click(f, "Continue with filter")
                 End Sub)
         Assert.Equal("Don't show again", lCaption)
         Assert.False(SettingsHandler.GetHandler().FilterDisplay)
