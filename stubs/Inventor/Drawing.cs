@@ -169,7 +169,7 @@ namespace Inventor
     public class Annotation : InvObject, IPlaced
     {
         public new Sheet Parent => Owner as Sheet;
-        /// <summary>Moving the object moves the root of its leader with it, and the leader nodes attached to it by the same way.</summary>
+        /// <summary>Moving the object moves the root of its leader with it, and the leader nodes attached to it by the same distance.</summary>
         public Point2d Position
         {
             get => Pt("Position");
