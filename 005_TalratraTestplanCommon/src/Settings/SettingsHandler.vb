@@ -153,9 +153,10 @@ Public Class SettingsHandler
         ' Names match without regard to case, and the first match wins. Rows whose Name or Value
         ' is null are treated as absent, except that a setter takes a row of the name left without
         ' a value rather than adding a second one.
-        Dim VRow = SettingsStore.Values.FirstOrDefault(Function(r) (Not r.IsNameNull AndAlso Not r.IsValueNull AndAlso String.Equals(r.Name, Name, StringComparison.OrdinalIgnoreCase)))
+        Dim Named = Function(r As SettingsStore.ValuesRow) Not r.IsNameNull AndAlso String.Equals(r.Name, Name, StringComparison.OrdinalIgnoreCase)
+        Dim VRow = SettingsStore.Values.FirstOrDefault(Function(r) Named(r) AndAlso Not r.IsValueNull)
         If VRow Is Nothing AndAlso CreateRow Then
-            VRow = SettingsStore.Values.FirstOrDefault(Function(r) (Not r.IsNameNull AndAlso String.Equals(r.Name, Name, StringComparison.OrdinalIgnoreCase)))
+            VRow = SettingsStore.Values.FirstOrDefault(Named)
         End If
         ' A row is created only for setters; getters never add rows.
         If VRow Is Nothing AndAlso CreateRow Then
