@@ -63,7 +63,9 @@ Friend Class cmdSelectTestplanType
             i += 1
         Next
 
+        ' The entry shown is the type the add-in works in, also after the types were read anew.
         ComboBoxDefinition.ListIndex = DefaultIndex
+        OnSelect()
     End Sub
 
     Private Sub TestplanTypesChanged()

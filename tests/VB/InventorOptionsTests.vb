@@ -41,6 +41,7 @@ Public Class InventorOptionsTests
         For Each lType In {GetType(Talratra.Testplan.SettingsHandler), GetType(Talratra.Testplan.PatternSettingsHandler)}
             lType.GetField("mSettingsHandler", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, Nothing)
         Next
+        Talratra.Testplan.Common.TestplanTypes.TestplanTypeHandler.SettingsHandler = Nothing
         Talratra.Testplan.Common.TestplanTypes.TestplanTypeHandler.Instance.ActiveType = Nothing
     End Sub
 
@@ -196,6 +197,9 @@ Public Class InventorOptionsTests
         For Each lFile In {"CommonApplication.settings", "Application.settings", "TestplanType.settings", "Table.settings", "TestplanWizard.settings"}
             Assert.True(System.IO.File.Exists(Path.Combine(lNewFolder, lFile)), lFile)
         Next
+        ' The types were read anew from there: stamps go on in the type that the type list shows, one of those read.
+        Dim lTypes = Talratra.Testplan.Common.TestplanTypes.TestplanTypeHandler.Instance
+        Assert.Same(lTypes.GetAll()(CType(mControls("CmdSelectTestplanType"), ComboBoxDefinition).ListIndex - 1), lTypes.ActiveType)
 
         Restart()
         Assert.Equal(lNewFolder, Settings.CommonSettingsPath)
