@@ -217,6 +217,15 @@ namespace Talratra.Tests
                 var expression = Talratra.Testplan.Common.Calculations.CalculationSolver.CreateExpression(name + " * 2 + 1", values);
                 Assert.Equal(51.0, Convert.ToDouble(expression.Evaluate()));
                 Assert.True(Talratra.Testplan.Common.Calculations.CalculationSolver.CreateExpression(name + " * (2 +", values).HasErrors());
+
+                // A value edited in the calculation's grid is saved back into its test value.
+                var grid = new DevExpress.XtraVerticalGrid.VGridControl();
+                var row = new Talratra.Testplan.Common.Calculations.UI.TestValueEditorRow(nominal, grid);
+                grid.Rows.Add(row);
+                IEnumerable<System.Windows.Forms.Control> All(System.Windows.Forms.Control c) => c.Controls.Cast<System.Windows.Forms.Control>().SelectMany(x => All(x).Prepend(x));
+                All(grid).OfType<DevExpress.XtraEditors.SpinEdit>().Single().Value = 30m;
+                row.Save();
+                Assert.Equal(30.0, nominal.ValueDouble);
             }
         }
 

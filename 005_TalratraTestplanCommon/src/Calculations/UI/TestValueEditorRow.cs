@@ -145,7 +145,7 @@ namespace Talratra.Testplan.Common.Calculations.UI
 
         /// <summary>
         /// Copies the edited value back into TestValue by the same type rules the constructor used;
-        /// the casts expect the value types the constructor put into the row.
+        /// numbers are converted, as the spin editor holds a decimal after an edit.
         /// </summary>
         public void Save()
         {
@@ -155,12 +155,12 @@ namespace Talratra.Testplan.Common.Calculations.UI
                 switch (propType)
                 {
                     case EnumPropertyType.Float:
-                        // The unboxing cast needs a boxed double; a value of any other type throws
-                        // InvalidCastException.
-                        TestValue.ValueDouble = (double)Properties.Value;
+                        // The value is converted, so the boxed decimal the spin editor holds after
+                        // editing is accepted as well as a boxed double.
+                        TestValue.ValueDouble = Convert.ToDouble(Properties.Value);
                         break;
                     case EnumPropertyType.Integer:
-                        TestValue.ValueInteger = (int)Properties.Value;
+                        TestValue.ValueInteger = Convert.ToInt32(Properties.Value);
                         break;
                     case EnumPropertyType.Check:
                         TestValue.ValueBoolean = (bool)Properties.Value;
@@ -187,11 +187,11 @@ namespace Talratra.Testplan.Common.Calculations.UI
 
                 if (propertyType == typeof(double) || propertyType == typeof(double?))
                 {
-                    TestValue.ValueDouble = (double)Properties.Value;
+                    TestValue.ValueDouble = Convert.ToDouble(Properties.Value);
                 }
                 if (propertyType == typeof(int) || propertyType == typeof(int?))
                 {
-                    TestValue.ValueInteger = (int)Properties.Value;
+                    TestValue.ValueInteger = Convert.ToInt32(Properties.Value);
                 }
                 if (propertyType == typeof(string))
                 {
