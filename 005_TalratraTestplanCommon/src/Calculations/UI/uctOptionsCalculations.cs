@@ -25,8 +25,8 @@ namespace Talratra.Testplan.Common.Calculations.UI
         private Talratra.Testplan.Common.Forms.Settings.SettingsHandler _formSettingsHandler;
         private ExportTypeInfo _selectedExportType;
         /// <summary>
-        /// Admin mode is on from the start on the two named machines; ChangeAdminMode keeps it on
-        /// there whatever it is passed.
+        /// Admin mode is on from the start on the two named machines; ChangeAdminMode sets it to
+        /// the value it is passed.
         /// </summary>
         private bool _isAdminModeActive = (Environment.MachineName == "PCDEVUSER07" || Environment.MachineName == "DESKTOP01");
 
@@ -80,7 +80,7 @@ namespace Talratra.Testplan.Common.Calculations.UI
 
         public void ChangeAdminMode(bool enabled)
         {
-            _isAdminModeActive = enabled || Environment.MachineName == "PCDEVUSER07" || Environment.MachineName == "DESKTOP01";
+            _isAdminModeActive = enabled;
             UpdateButtonStatus();
         }
 
