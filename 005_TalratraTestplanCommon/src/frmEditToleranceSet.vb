@@ -97,8 +97,8 @@ Public Class frmEditToleranceSet
         cmbDefinitionType.Enabled = Not SetInfo.BuildIn
         cmbUnit.Enabled = Not SetInfo.BuildIn
 
-        ' Shown once here, after mBuildIn is known, since the handlers skip DisplayRows in edit
-        ' mode.
+        ' Shown here, after mBuildIn is known, since the type handler skips DisplayRows in edit
+        ' mode until the dialog is shown.
         DisplayRows()
     End Sub
 
@@ -147,7 +147,7 @@ Public Class frmEditToleranceSet
 #Region "Form Event Handler"
 
     Private Sub cmbDefinitionType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbDefinitionType.SelectedIndexChanged
-        If Not mEditMode Then DisplayRows()
+        If Not mEditMode OrElse Visible Then DisplayRows()
     End Sub
 
     Private Sub cmbDimensionClass_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbDimensionClass.SelectedIndexChanged

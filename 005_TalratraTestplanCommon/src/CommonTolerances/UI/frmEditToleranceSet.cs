@@ -196,9 +196,9 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
 
         private void CmbDefinitionType_SelectedIndexChanged(object sender, EventArgs e)
         {
-            // In edit mode the row panel is built once, at the end of Init(SetDefinition), and is
-            // not rebuilt here.
-            if (!_editMode)
+            // In edit mode the row panel is built at the end of Init(SetDefinition), and is
+            // rebuilt here only when the type changes while the dialog is shown.
+            if (!_editMode || Visible)
             {
                 DisplayRows();
             }
