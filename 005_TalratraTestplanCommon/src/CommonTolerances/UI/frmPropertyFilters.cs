@@ -126,6 +126,8 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
 			_filters.Remove(_selectedFilterItem.FilterDefinition);
 			_filterItems.Remove(_selectedFilterItem);
 			gridFilterItems.RefreshDataSource();
+			_selectedFilterItem = viewItems.GetRow(viewItems.FocusedRowHandle) as FilterItem;
+			UpdateButtonStatus();
 		}
 
 		private void btnCancel_Click(object sender, System.EventArgs e)
