@@ -175,7 +175,8 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
 
 			// After the delete and refresh, this re-reads whatever row the grid now selects, so
 			// the button states follow the new selection.
-			_selectedClassDefinition = gridViewClass.GetRow(gridViewClass.GetSelectedRows()[0]) as ClassDefinition;
+			_selectedClassDefinition = gridViewClass.GetSelectedRows().Length > 0 ? gridViewClass.GetRow(gridViewClass.GetSelectedRows()[0]) as ClassDefinition : null;
+			gridControlClassSet.DataSource = _selectedClassDefinition?.Sets;
 			EnableClassButtons();
 		}
 
@@ -325,15 +326,16 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
 			_commonToleranceSettings.DeleteSet(focusedSet);
 			gridControlSet.RefreshDataSource();
 
+			_selectedSetDefinition = gridViewSet.GetSelectedRows().Length > 0 ? gridViewSet.GetRow(gridViewSet.GetSelectedRows()[0]) as SetDefinition : null;
 			EnableSetButtons();
 		}
 
 		private void GridViewClass_FocusedRowChanged(object sender, FocusedRowChangedEventArgs e)
 		{
-			_selectedClassDefinition = gridViewClass.GetRow(gridViewClass.GetSelectedRows()[0]) as ClassDefinition;
+			_selectedClassDefinition = gridViewClass.GetSelectedRows().Length > 0 ? gridViewClass.GetRow(gridViewClass.GetSelectedRows()[0]) as ClassDefinition : null;
 			// The assigned-sets grid binds directly to the selected class's Sets list. Add and
 			// remove therefore change that list in place and then refresh the grid.
-			gridControlClassSet.DataSource = _selectedClassDefinition.Sets;
+			gridControlClassSet.DataSource = _selectedClassDefinition?.Sets;
 			EnableClassButtons();
 		}
 
@@ -344,7 +346,7 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
 
 		private void GridViewSet_FocusedRowChanged(object sender, FocusedRowChangedEventArgs e)
 		{
-			_selectedSetDefinition = gridViewSet.GetRow(gridViewSet.GetSelectedRows()[0]) as SetDefinition;
+			_selectedSetDefinition = gridViewSet.GetSelectedRows().Length > 0 ? gridViewSet.GetRow(gridViewSet.GetSelectedRows()[0]) as SetDefinition : null;
 			EnableSetButtons();
 		}
 
