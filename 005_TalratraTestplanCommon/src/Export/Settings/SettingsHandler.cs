@@ -184,6 +184,7 @@ namespace Talratra.Testplan.Common.Export.Settings
                 // leaves the lists empty.
                 try
                 {
+                    Directory.CreateDirectory(this.CommonSettingsPath);
                     File.Copy(oldPath, newPath);
                 }
                 catch (System.Exception)
