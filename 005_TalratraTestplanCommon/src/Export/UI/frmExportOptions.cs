@@ -382,6 +382,7 @@ namespace Talratra.Testplan.Common.Export.UI
                 // file type is never kept.
                 txtExcelTemplateFileName.Text = "";
                 if (!string.IsNullOrEmpty(_excelTemplateFile)
+                    && System.IO.File.Exists(_excelTemplateFile)
                     && string.Equals(System.IO.Path.GetExtension(_excelTemplateFile), selectedFile.Extension, StringComparison.OrdinalIgnoreCase)
                     )
                 {
