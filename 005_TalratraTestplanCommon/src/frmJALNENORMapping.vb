@@ -161,12 +161,13 @@ Public Class frmJALNENORMapping
             Else
                 Dim exportValue As ExportValueTestStep = mMapping.Value
                 Dim exportValueType As Type
-                ' Only ChildProperty or ValueProperty is used for the source value list.
+                ' The deepest property set decides the type, as in the type check above.
                 If exportValue.ChildProperty IsNot Nothing Then
                     exportValueType = exportValue.ChildProperty.PropertyType
                 Else
                     exportValueType = exportValue.ValueProperty.PropertyType
                 End If
+                If exportValue.NextChildProperty IsNot Nothing Then exportValueType = exportValue.NextChildProperty.PropertyType
 
                 sourceValues = EnumTypeInfoHelper.GetValuesByType(exportValueType)
             End If

@@ -44,14 +44,14 @@ Public Class frmJALNENORValueMapping
     End Sub
 
     ''' <summary>
-    ''' The mapping list is rebuilt from the rows only for text sources; otherwise this method
+    ''' This field's mappings are rebuilt from the rows only for text sources; otherwise this method
     ''' leaves Mapping unchanged.
     ''' </summary>
     Public Sub Save(Mapping As MappingInfo)
 
         If Mapping.Value.IsTextSource Then
 
-            Mapping.ValueMappings.Clear()
+            Mapping.ValueMappings.RemoveAll(Function(v) v.JALNENORValue Is mJALNENORValue)
             For Each Elem As ValueMappingItem In lvMappings.Items
                 Mapping.ValueMappings.Add(Elem.Mapping)
             Next

@@ -223,11 +223,12 @@ namespace Talratra.Testplan.Common.Export.UI
                 else
                 {
                     ExportValueTestStep valueStep = ((ExportValueTestStep)_mappingDefinition.Value);
-                    // Only ChildProperty is checked here, not NextChildProperty, so the enum type
-                    // can differ from the one used for the type check above.
+                    // The innermost property wins, as in the type check above.
                     Type enumType = valueStep.ValueProperty.PropertyType;
                     if (valueStep.ChildProperty != null)
                         enumType = valueStep.ChildProperty.PropertyType;
+                    if (valueStep.NextChildProperty != null)
+                        enumType = valueStep.NextChildProperty.PropertyType;
                     valuesToSkip = EnumTypeInfoHelper.GetValuesByType(enumType);
                 }
                 foreach(IEnumTypeInfo valueToSkip in valuesToSkip)
@@ -273,9 +274,9 @@ namespace Talratra.Testplan.Common.Export.UI
             // passed in being changed in place.
             if (jalnenorMapping.ShowDialog() == DialogResult.OK && _mappingDefinition.Value.IsTextSource)
             {
-                // Clear removes the mappings of every field, not just the selected one, and is
-                // then refilled only from the dialog's result.
-                this._mappingDefinition.ValueMappings.Clear();
+                // Removes the mappings of the selected field only, which are then refilled from
+                // the dialog's result.
+                this._mappingDefinition.ValueMappings.RemoveAll(m => m.JALNENORValue == jalnenorValue);
                 this._mappingDefinition.ValueMappings.AddRange(jalnenorMapping.ValueMappingDefinitions);
             }
         }
