@@ -106,6 +106,13 @@ Public Class uctOptionsExportMapping
                                MessageBoxButtons.YesNo,
                                MessageBoxIcon.Question) = DialogResult.Yes Then
                 lbColumns.Items.Remove(selectedColInfo)
+                ' The mappings of every step type let go of the column.
+                For Each mapping In mExportSettingsHandler.Mappings
+                    If mapping.Column Is selectedColInfo Then mapping.Column = Nothing
+                Next
+                For Each item As MappingItem In lvMapping.Items
+                    item.RefreshData()
+                Next
             End If
         End If
     End Sub

@@ -84,6 +84,7 @@ namespace Talratra.Testplan.Common.Export.UI
             cmbTestStepTypes.Properties.Items.AddRange(ExportTypeInfo.TypeList.ToArray());
             // Selecting the first type fills the mapping grid through the selection changed
             // handler.
+            cmbTestStepTypes.SelectedIndex = -1;
             cmbTestStepTypes.SelectedIndex = 0;
 
             // Button states depend on admin mode and current selections, so they are refreshed
@@ -185,6 +186,12 @@ namespace Talratra.Testplan.Common.Export.UI
                             mapping.Column = null;  // value will not displayed anymore...
                             gridViewMapping.RefreshRow(i);
                         }
+                    }
+                    // Mappings of the step types not shown let go of the column too.
+                    foreach (var otherMapping in _exportSettingsHandler.Mappings)
+                    {
+                        if (otherMapping.Column == columnDefinition)
+                            otherMapping.Column = null;
                     }
                 }
             }
