@@ -29,10 +29,9 @@ namespace Talratra.Testplan.Common.Export.UI
         private Testplan.Common.Project.Settings.SettingsHandler _projectSettingsHandler;
 
         /// <summary>
-        /// Admin mode starts on for the two listed machine names regardless of the mode passed in
-        /// later.
+        /// Admin mode starts off until it is switched on through ChangeAdminMode.
         /// </summary>
-        private bool IsAdminModeActive = System.Environment.MachineName == "PCDEV07" || System.Environment.MachineName == "DESKTOP01";
+        private bool IsAdminModeActive = false;
 
         #endregion
 
@@ -79,6 +78,7 @@ namespace Talratra.Testplan.Common.Export.UI
 
             // Selecting index 0 raises SelectedIndexChanged, which fills the value grid, so the
             // settings handlers must be assigned before this line.
+            cmbTestStepTypes.SelectedIndex = -1;
             cmbTestStepTypes.SelectedIndex = 0;
 
             ChangeAdminMode(this.IsAdminModeActive);
@@ -120,9 +120,8 @@ namespace Talratra.Testplan.Common.Export.UI
         /// </summary>
         public void ChangeAdminMode(bool enabled)
         {
-            // The machine-name check is repeated so that passing false cannot switch admin mode
-            // off on those machines.
-            this.IsAdminModeActive = enabled || System.Environment.MachineName == "PCDEV07" || System.Environment.MachineName == "DESKTOP01";
+            // The mode follows the value passed in.
+            this.IsAdminModeActive = enabled;
             UpdateButtonStatus();
         }
 
