@@ -230,6 +230,21 @@ namespace Talratra.Tests
         }
 
         [Fact]
+        public void CheckingAFolderForWriteRightsLeavesItsFilesAlone()
+        {
+            using (var setup = new CommonSetup())
+            {
+                var file = Path.Combine(setup.Folder, "Test.txt");
+                File.WriteAllText(file, "kept");
+                var input = new Talratra.Testplan.Common.Options.UI.uctButtonEditValidate();
+                input.Init(setup.Folder);
+                Assert.True(input.ValidateData());
+                Assert.Equal("kept", File.ReadAllText(file));
+                Assert.Equal(new[] { file }, Directory.GetFiles(setup.Folder, "Test*"));
+            }
+        }
+
+        [Fact]
         public void SettingsWrittenByTheirHandlersReadBackEqual()
         {
             using (var setup = new CommonSetup())

@@ -198,7 +198,7 @@ namespace Talratra.Testplan.Common.Options.UI
         }
 
         /// <summary>
-        /// Tests write access by appending to and then deleting Test.txt in the folder. Any
+        /// Tests write access by creating and then deleting a new, uniquely named file in the folder. Any
         /// exception, such as access denied or a bad path, makes the result false.
         /// </summary>
         private bool CheckRights(string path)
@@ -207,10 +207,11 @@ namespace Talratra.Testplan.Common.Options.UI
 
             try
             {
-                var sw = new StreamWriter(System.IO.Path.Combine(path,"Test.txt"), true);
+                var testFile = System.IO.Path.Combine(path, "Test_" + Guid.NewGuid().ToString("N") + ".txt");
+                var sw = new StreamWriter(new FileStream(testFile, FileMode.CreateNew, FileAccess.Write));
                 sw.WriteLine("Here is the first string.");
                 sw.Close();
-                File.Delete(System.IO.Path.Combine(path,"Test.txt"));
+                File.Delete(testFile);
                 result = true;
             }
             catch (Exception ex) {
