@@ -124,9 +124,11 @@ namespace Talratra.Testplan.Common.Project.UI
 				// Ranking neu vergeben
 				if (_projectSettingsHandler.ParameterDefinitions.Count > 0)
 				{
-					// Ranks are renumbered by list position, 0 to n-1, so gaps left by the delete
-					// disappear. This follows list order, not the previous rank order.
-					_projectSettingsHandler.ParameterDefinitions.ForEach(p => p.Rank = _projectSettingsHandler.ParameterDefinitions.IndexOf(p));					
+					// Ranks are renumbered by previous rank order, 0 to n-1, so gaps left by the delete
+					// disappear. This follows the previous rank order, not the list order.
+					var ordered = _projectSettingsHandler.ParameterDefinitions.OrderBy(p => p.Rank).ToList();
+					for (int i = 0; i < ordered.Count; i++)
+						ordered[i].Rank = i;
 				}
 
 				_projectSettingsHandler.Save();
