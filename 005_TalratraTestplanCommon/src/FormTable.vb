@@ -96,6 +96,10 @@ Namespace Talratra.Testplan.Common
 
             cmbOtherColumnsAlignment.Items.AddRange(ColumnAlignmentInfo.GetList.ToArray)
             cmbOtherColumnsAlignment.SelectedIndex = 0
+
+            ' Applies the initial enabled states once, since the handlers only run on later changes.
+            txtName_TextChanged(Me, EventArgs.Empty)
+            chkSwitch_CheckedChanged(Me, EventArgs.Empty)
         End Sub
 
         Public Sub Init(ByVal table As TableDefinitionInfo)

@@ -57,6 +57,10 @@ namespace Talratra.Testplan.Common.Tables.UI
             btnCancel.Click += new EventHandler(BtnCancel_Click);
             txtName.TextChanged += new EventHandler(TxtName_TextChanged);
             chkSwitch.CheckedChanged += new EventHandler(ChkSwitch_CheckedChanged);
+
+            // Apply the initial enabled states once, since the handlers only run on later changes.
+            TxtName_TextChanged(this, EventArgs.Empty);
+            ChkSwitch_CheckedChanged(this, EventArgs.Empty);
         }
 
         /// <summary>
