@@ -370,11 +370,11 @@ namespace Talratra.Testplan.Common.Tables.UI
             {
                 // Delete
                 table.Columns.Remove(column);
-                // After a removal the ranks are renumbered to each column's position in
-                // table.Columns, giving 0..n-1. For example, removing the middle one of three
+                // After a removal the ranks are renumbered in their current rank order, giving
+                // 0..n-1. For example, removing the middle one of three
                 // columns leaves ranks 0 and 1.
                 if (table.Columns.Count > 0)
-                    table.Columns.ForEach(c => c.Rank = table.Columns.IndexOf(c));
+                    table.Columns.OrderBy(c => c.Rank).Select((c, i) => new { c, i }).ToList().ForEach(x => x.c.Rank = x.i);
                 _tableSettingsHandler.Save();
                 this.gridControlColumn.RefreshDataSource();
                 // Focus moves to the row above the removed one. When the grid is empty, nothing is
@@ -526,10 +526,10 @@ namespace Talratra.Testplan.Common.Tables.UI
             {
                 // Delete
                 table.Rows.Remove(row);
-                // The remaining rows are renumbered to their positions in table.Rows, giving
+                // The remaining rows are renumbered in their current rank order, giving
                 // 0..n-1.
                 if (table.Rows.Count > 0)
-                    table.Rows.ForEach(c => c.Rank = table.Rows.IndexOf(c));
+                    table.Rows.OrderBy(c => c.Rank).Select((c, i) => new { c, i }).ToList().ForEach(x => x.c.Rank = x.i);
                 _tableSettingsHandler.Save();
                 this.gridControlRow.RefreshDataSource();
                 if (this.gridViewRow.RowCount > 0)
