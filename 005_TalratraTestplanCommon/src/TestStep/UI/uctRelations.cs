@@ -172,8 +172,9 @@ namespace Talratra.Testplan.Common.TestStep.UI
             this._relations.Remove(this._currentRelation);
             // Renumbers Order so it stays 0..Count-1 without a gap where the deleted entry was.
             this.UpdateOrder();
-            // The grid may not move focus after a removal, so the buttons are refreshed here
-            // directly.
+            // The grid may not move focus after a removal, so the current relation and the buttons
+            // are refreshed here directly.
+            this._currentRelation = this.viewTestSteps.GetRow(this.viewTestSteps.FocusedRowHandle) as Relation;
             this.UpdateButtonStatus();
         }
 
