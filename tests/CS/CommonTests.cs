@@ -325,15 +325,24 @@ namespace Talratra.Tests
                 var dialog = new Talratra.Testplan.Common.TestStep.UI.frmEditTestStep(new Talratra.Testplan.Common.TestStep.UI.TestStepEditSettings(), new Talratra.Testplan.Common.Forms.Settings.SettingsHandler(setup.Folder));
                 dialog.DisplayData(step, step.Copy(), false, project, project.TestSteps, symbol, new List<SymbolDefinition> { symbol });
                 var timer = new System.Windows.Forms.Timer { Interval = 200 };
+                Exception clearingTheNumber = null;
+                bool savesWithoutNumber = true;
                 timer.Tick += (s, e) =>
                 {
                     timer.Stop();
+                    var save = (System.Windows.Forms.Button)dialog.Controls.Find("btnSave", true).Single();
+                    var number = dialog.Controls.Find("txtNumber", true).Single();
+                    clearingTheNumber = Record.Exception(() => number.Text = "");
+                    savesWithoutNumber = save.Enabled;
+                    number.Text = step.Number.ToString();
                     dialog.Controls.Find("txtText", true).Single().Text = "Bore";
-                    ((System.Windows.Forms.Button)dialog.Controls.Find("btnSave", true).Single()).PerformClick();
+                    save.PerformClick();
                 };
                 timer.Start();
 
                 Assert.Equal(System.Windows.Forms.DialogResult.OK, dialog.ShowDialog());
+                Assert.Null(clearingTheNumber);
+                Assert.False(savesWithoutNumber);
                 Assert.Equal("Bore", step.Text);
                 Assert.Equal(25.0, ((TestStepDimension)step).NominalValue.Value);
             }

@@ -98,9 +98,10 @@ namespace Talratra.Testplan.Common.TestStep.UI
 			{
 				bool dataChanged = false;
 				dataChanged = dataChanged || _isNewTestStep;
-				// Convert.ToInt32 throws on text that is not a number, so an empty or over-long
-				// number field makes this property throw rather than return.
-				dataChanged = dataChanged || !(_testStep.Number == Convert.ToInt32(txtNumber.Text));
+				// Text that is not a number, such as an empty or over-long number field, counts
+				// as a change.
+				int number;
+				dataChanged = dataChanged || !(int.TryParse(txtNumber.Text, out number) && _testStep.Number == number);
 				dataChanged = dataChanged || !string.Equals(_testStep.Name, txtName.Text);
 				dataChanged = dataChanged || !string.Equals(_testStep.Text, txtText.Text);
 				dataChanged = dataChanged || !(_testStep.MultiValue == uctMultiValue.Value);
@@ -172,6 +173,7 @@ namespace Talratra.Testplan.Common.TestStep.UI
 			_defaultSymbolStyle = defaultSymbolStyle;
 			_symbolStyles = symbolStyles;
 
+			_validationResult = new TestStep.Validation.ValidationResult();
 			DisplayControl();
 
 			DisplayTestStepData(_testStep, false);
@@ -192,7 +194,7 @@ namespace Talratra.Testplan.Common.TestStep.UI
 		{
 			// While this flag is set, the field change handlers skip UpdateButtonStatus, so
 			// filling the fields does not re-run DataChanged on half-loaded values. The null
-			// branch returns early and leaves the flag set.
+			// branch clears the flag before it returns early.
 			_isLoading = true;
 
 			txtName.ReadOnly = testStep == null;
@@ -211,6 +213,8 @@ namespace Talratra.Testplan.Common.TestStep.UI
 				numAngle.Value = 0;
 				cmbStyles.SelectedItem = null;
 				uctProperties.DisplayData(new List<TestStepProperty>());
+				_isLoading = false;
+				UpdateButtonStatus();
 				return;
 			}
 			else
@@ -494,7 +498,8 @@ namespace Talratra.Testplan.Common.TestStep.UI
 			else
 			{
 				btnRelations.Enabled = true;
-				btnSave.Enabled = DataChanged && _validationResult.Valid;
+				// Save stays off while the number field holds no number, which SaveData could not read.
+				btnSave.Enabled = DataChanged && _validationResult.Valid && int.TryParse(txtNumber.Text, out _);
 				// Cancel can be forced on by settings even with nothing to discard, so the host
 				// still gets ActionCanceled.
 				btnCancel.Enabled = DataChanged || _settings.AlwaysEnableCancelButton;
