@@ -111,7 +111,7 @@ namespace Talratra.Testplan.Common.TestStep.UI
                 // the reference.
                 deviation.CopyTo(_currentValue.Deviation);
             }
-            DisplayNominalValue(_currentValue.Value.GetValueOrDefault(0));
+            DisplayNominalValue(nominalValue);
             _isLoading = false;
             ValidateData();
         }
