@@ -203,6 +203,15 @@ namespace Talratra.Tests
             Assert.Equal(-0.3, Deviation.GetDeviationValueNative(dimension, dimension.NominalValue, "LowerDeviation", length, toleranceClass).Value, 6);
             Assert.Equal(0.3, Deviation.GetDeviationValueNative(dimension, dimension.NominalValue, "UpperDeviation", length, toleranceClass).Value, 6);
             Assert.Null(Deviation.GetDeviationValueNative(dimension, dimension.NominalValue, "UpperDeviation", length, null));
+
+            // An inch reference value picks its row by its length in mm, converted once.
+            Unit inch = UnitHandler.Instance.GetUnitByIdentifier("in");
+            var inchDimension = new TestStepDimension();
+            inchDimension.NominalValue.Value = 1;
+            inchDimension.NominalValue.Unit = inch;
+            inchDimension.NominalValue.Deviation.ReferenceValue = 2;
+            inchDimension.NominalValue.Deviation.ReferenceUnit = inch;
+            Assert.Equal(0.3 / 25.4, Deviation.GetDeviationValueNative(inchDimension, inchDimension.NominalValue, "UpperDeviation", length, toleranceClass).Value, 6);
         }
 
         [Fact]

@@ -151,6 +151,10 @@ Public Class CommonTests
         Dim inch = Value(EnumDimensionType.Length, 1)
         inch.Unit = Unit.GetByUnit("in")
         Assert.Equal(0.2 / 25.4, CDbl(Deviation.GetDeviationValueNative(inch, "UpperDeviation", length, medium)), 6)
+        ' With an inch reference value too, the row is picked by its length in mm, converted once.
+        inch.Deviation.ReferenceValue = 2
+        inch.Deviation.ReferenceUnit = Unit.GetByUnit("in")
+        Assert.Equal(0.3 / 25.4, CDbl(Deviation.GetDeviationValueNative(inch, "UpperDeviation", length, medium)), 6)
 
         ' Precision-based sets give the row of the value's precision, as text with that precision.
         Dim precisionClass As New ClassInfo(9, "Precision", False)

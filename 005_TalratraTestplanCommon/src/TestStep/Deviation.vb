@@ -58,8 +58,8 @@ Namespace Talratra.Testplan.Common.TestStep
 
         ''' <summary>
         ''' The same result as text: empty where the native value is Nothing, 0 for an unknown
-        ''' tolerance name. Precision-based sets follow the nominal value's decimal places, every
-        ''' other case the deviation's own precision.
+        ''' tolerance name. A deviation taken from a precision-based set follows the nominal value's
+        ''' decimal places, every other case the deviation's own precision.
         ''' </summary>
         Public Shared Function GetDeviationValue(Value As NominalValue, Tolerance As String, DimensionClass As DimensionClassInfo, ToleranceClass As ClassInfo) As String
             If Value.Deviation.DeviationType = EnumDeviationType.None AndAlso ToleranceClass Is Nothing Then Return ""
@@ -74,7 +74,7 @@ Namespace Talratra.Testplan.Common.TestStep
                     deviation = GetDeviation(Value, toleranceSet, True)
             End Select
 
-            If toleranceSet IsNot Nothing AndAlso toleranceSet.DefinitionType.Type = EnumSetDefinitionType.PrecisionBased Then
+            If Value.Deviation.DeviationType = EnumDeviationType.None AndAlso toleranceSet IsNot Nothing AndAlso toleranceSet.DefinitionType.Type = EnumSetDefinitionType.PrecisionBased Then
                 Return deviation.ToString("N" & Value.Precision)
             End If
             Return deviation.ToString("N" & Value.Deviation.Precision)
@@ -103,15 +103,18 @@ Namespace Talratra.Testplan.Common.TestStep
                     Select Case ToleranceSet.DefinitionType.Type
                         Case EnumSetDefinitionType.TableBased
                             Dim nominal = Value.Value.GetValueOrDefault()
+                            Dim nominalUnit = Value.Unit
                             ' A positive reference value replaces the nominal for the lookup; an inch
                             ' reference is first converted to mm.
                             If Value.Deviation.ReferenceValue.HasValue AndAlso Value.Deviation.ReferenceValue > 0 Then
                                 nominal = Value.Deviation.ReferenceValue.Value
                                 If Value.Deviation.ReferenceUnit IsNot Nothing AndAlso Value.Deviation.ReferenceUnit.Unit = "in" Then
                                     nominal = Value.Deviation.ReferenceUnit.ConvertTo(nominal, Unit.GetByUnit("mm"))
+                                    nominalUnit = Unit.GetByUnit("mm")
                                 End If
                             End If
-                            If convert Then nominal = Value.Unit.ConvertTo(nominal, ToleranceSet.Unit)
+                            If ToleranceSet.DimensionClass.Type <> EnumDimensionClass.Angle AndAlso ToleranceSet.Unit IsNot nominalUnit AndAlso
+                               ToleranceSet.Unit.UnitClass = nominalUnit.UnitClass Then nominal = nominalUnit.ConvertTo(nominal, ToleranceSet.Unit)
                             ' Both bounds are inclusive, so on a shared bound the first row wins.
                             Dim row = ToleranceSet.TableRows.FirstOrDefault(Function(r) r.MinValue <= nominal AndAlso r.MaxValue >= nominal)
                             If row IsNot Nothing Then deviation = If(Upper, row.UpperDeviation, row.LowerDeviation)

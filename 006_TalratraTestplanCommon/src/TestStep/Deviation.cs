@@ -142,10 +142,10 @@ namespace Talratra.Testplan.Common.TestStep
                     break;
             }
 
-            // For precision-based sets the deviation follows the nominal value's decimal places,
-            // so 0.05 at precision 1 shows as "0.1". For other cases it uses the deviation's own
-            // precision.
-            if (toleranceSet != null && toleranceSet.DefinitionType.Type == EnumSetDefinitionType.PrecisionBased)
+            // When the deviation comes from a precision-based set it follows the nominal value's
+            // decimal places, so 0.05 at precision 1 shows as "0.1". For other cases it uses the
+            // deviation's own precision.
+            if (value.Deviation.DeviationType == EnumDeviationType.None && toleranceSet != null && toleranceSet.DefinitionType.Type == EnumSetDefinitionType.PrecisionBased)
             {
                 deviation_string = deviation.ToString("N" + value.Precision);
             }
@@ -271,6 +271,7 @@ namespace Talratra.Testplan.Common.TestStep
                     {
                         case EnumSetDefinitionType.TableBased:
                             var nominalValue = value.Value ?? 0.0;
+                            var nominalUnit = value.Unit;
                             // A positive reference value replaces the nominal for the table
                             // lookup. An inch reference is first converted to mm.
                             if (value.Deviation.ReferenceValue != null && value.Deviation.ReferenceValue > 0)
@@ -279,6 +280,7 @@ namespace Talratra.Testplan.Common.TestStep
                                 if (value.Deviation.ReferenceUnit != null && value.Deviation.ReferenceUnit.Identifier == "in")
                                 {
                                     nominalValue = Unit.Convert(nominalValue, value.Deviation.ReferenceUnit, UnitHandler.Instance.GetUnitByIdentifier("mm"));
+                                    nominalUnit = UnitHandler.Instance.GetUnitByIdentifier("mm");
                                 }
                             }
 
@@ -286,9 +288,9 @@ namespace Talratra.Testplan.Common.TestStep
                             // unit before the lookup, but only when both units share a unit class.
                             if (toleranceSet.DimensionClass.Type != EnumDimensionClass.Angle)
                             {
-                                if (toleranceSet.Unit != value.Unit && toleranceSet.Unit.UnitClass == value.Unit.UnitClass)
+                                if (toleranceSet.Unit != nominalUnit && toleranceSet.Unit.UnitClass == nominalUnit.UnitClass)
                                 {
-                                    nominalValue = Unit.Convert(nominalValue, value.Unit, toleranceSet.Unit);
+                                    nominalValue = Unit.Convert(nominalValue, nominalUnit, toleranceSet.Unit);
                                 }
                             }
 
@@ -364,20 +366,22 @@ namespace Talratra.Testplan.Common.TestStep
                     {
                         case EnumSetDefinitionType.TableBased:
                             var nominalValue = value.Value ?? 0.0;
+                            var nominalUnit = value.Unit;
                             if (value.Deviation.ReferenceValue != null && value.Deviation.ReferenceValue > 0)
                             {
                                 nominalValue = value.Deviation.ReferenceValue.Value;
                                 if (value.Deviation.ReferenceUnit != null && value.Deviation.ReferenceUnit.Identifier == "in")
                                 {
                                     nominalValue = Unit.Convert(nominalValue, value.Deviation.ReferenceUnit, UnitHandler.Instance.GetUnitByIdentifier("mm"));
+                                    nominalUnit = UnitHandler.Instance.GetUnitByIdentifier("mm");
                                 }
                             }
 
                             if (toleranceSet.DimensionClass.Type != EnumDimensionClass.Angle)
                             {
-                                if (toleranceSet.Unit != value.Unit && toleranceSet.Unit.UnitClass == value.Unit.UnitClass)
+                                if (toleranceSet.Unit != nominalUnit && toleranceSet.Unit.UnitClass == nominalUnit.UnitClass)
                                 {
-                                    nominalValue = Unit.Convert(nominalValue, value.Unit, toleranceSet.Unit);
+                                    nominalValue = Unit.Convert(nominalValue, nominalUnit, toleranceSet.Unit);
                                 }
                             }
 
