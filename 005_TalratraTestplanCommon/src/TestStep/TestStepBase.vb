@@ -133,6 +133,8 @@ Namespace Talratra.Testplan.Common.TestStep
                         End If
                     Next
                 Catch ex As Exception
+                    ' A failing group ends the loop, so the rows built so far are kept.
+                    Exit Do
                 End Try
             Loop While count <= valueCount
             Return dataArrays

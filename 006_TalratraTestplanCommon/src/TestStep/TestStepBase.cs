@@ -179,9 +179,8 @@ namespace Talratra.Testplan.Common.TestStep
             // down while only one row per pass is added.
             do
             {
-                // Any exception inside a pass is swallowed and the do-while condition is checked
-                // again, so a failing group leaves the rows built so far and the loop goes on with
-                // the same counters.
+                // Any exception inside a pass is swallowed and ends the loop, so a failing group
+                // leaves the rows built so far.
                 try
                 {
                     foreach (var tempMapping in mappingGroups)
@@ -240,7 +239,7 @@ namespace Talratra.Testplan.Common.TestStep
                 }
                 catch (Exception ex)
                 {
-
+                    break;
                 }
             }
             while (currentMultiValue <= maxCurrent);
@@ -254,9 +253,10 @@ namespace Talratra.Testplan.Common.TestStep
                 var numberValue = mappingList.FirstOrDefault().Where(d => d.Value.ValueType == EnumExportValueType.TestStep).Select(d => d.Value).Cast<ExportValueTestStep>().Where(m => m.IsNumber).FirstOrDefault();
                 var id = mappingList.FirstOrDefault().Where(m => m.Value == numberValue).FirstOrDefault();
                 var dataArrayFirst = dataArrays.FirstOrDefault();
-                if (id != null && dataArrayFirst[id.Column.Position] != null)
+                int idPosition = id == null ? 0 : id.Column.Position + (addIdColumns ? 2 : 0);
+                if (id != null && dataArrayFirst[idPosition] != null)
                 {
-                    dataArrayFirst[id.Column.Position] = dataArrayFirst[id.Column.Position].Replace(".1", "");
+                    dataArrayFirst[idPosition] = dataArrayFirst[idPosition].Replace(".1", "");
                 }
             }
             return dataArrays;
