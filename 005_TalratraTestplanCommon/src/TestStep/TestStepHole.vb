@@ -491,6 +491,9 @@ Namespace Talratra.Testplan.Common.TestStep
             t.DrillType = DrillType
             t.HoleType = HoleType
             t.TerminationType = TerminationType
+            t.ThreadClass = ThreadClass
+            t.ThreadSize = ThreadSize
+            t.ThreadFullDepth = ThreadFullDepth
             t.DrillPointType = DrillPointType
             Me.DrillPointAngle.CopyTo(t.DrillPointAngle)
             Me.CenterHoleDepth.CopyTo(t.CenterHoleDepth)

@@ -296,6 +296,9 @@ namespace Talratra.Testplan.Common.TestStep
             this.DrillType = testStepHole.DrillType;
             this.HoleType = testStepHole.HoleType;
             this.TerminationType = testStepHole.TerminationType;
+            this.ThreadClass = testStepHole.ThreadClass;
+            this.ThreadSize = testStepHole.ThreadSize;
+            this.ThreadFullDepth = testStepHole.ThreadFullDepth;
             // The enum values are plain value copies, so no instances are shared.
             this.DrillPointType = testStepHole.DrillPointType;
             // The nominal values have private setters, so they are never swapped for the source's
@@ -336,6 +339,9 @@ namespace Talratra.Testplan.Common.TestStep
             testStepHole.DrillType = this.DrillType;
             testStepHole.HoleType = this.HoleType;
             testStepHole.TerminationType = this.TerminationType;
+            testStepHole.ThreadClass = this.ThreadClass;
+            testStepHole.ThreadSize = this.ThreadSize;
+            testStepHole.ThreadFullDepth = this.ThreadFullDepth;
             // DrillPointType is copied explicitly, because the new instance starts at Flat.
             testStepHole.DrillPointType = this.DrillPointType;
             // Values are pushed into the NominalValue instances the constructor of the new step
