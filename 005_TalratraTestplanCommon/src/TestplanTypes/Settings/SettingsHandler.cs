@@ -138,7 +138,7 @@ namespace Talratra.Testplan.Common.TestplanTypes.Settings
                             defaultRow.FloatValue = v.FloatValue;
                             break;
                         case EnumPropertyType.List:
-                            defaultRow.ListValue = v.ListValue.Value;
+                            if (v.ListValue.HasValue) defaultRow.ListValue = v.ListValue.Value;
                             break;
                         case EnumPropertyType.Check:
                             defaultRow.BoolValue = v.CheckValue;

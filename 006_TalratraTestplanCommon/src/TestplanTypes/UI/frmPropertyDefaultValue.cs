@@ -114,7 +114,7 @@ namespace Talratra.Testplan.Common.TestplanTypes.UI
                 case EnumPropertyType.List:
                     // This stores the Id of the chosen entry, not the entry itself. Init looks the
                     // entry up again by that Id.
-                    defaultValue.ListValue = ((ListValueDefinition)cmbListValue.SelectedItem).Id;
+                    defaultValue.ListValue = (cmbListValue.SelectedItem as ListValueDefinition)?.Id;
                     break;
                 case EnumPropertyType.Check:
                     defaultValue.CheckValue = chkValue.Checked;
