@@ -85,7 +85,7 @@ namespace Talratra.Testplan.Common.TestplanTypes.UI
                 // Rebinds each cloned type to the cloned symbol with the same Id, compared
                 // case-insensitively, so editing a symbol here also updates the types that use it.
                 // If no clone matches, the reference becomes null.
-                tc.SymbolDefinition = _symbols.FirstOrDefault(s => string.Equals(s.Id, tc.SymbolDefinition.Id, StringComparison.OrdinalIgnoreCase));
+                tc.SymbolDefinition = tc.SymbolDefinition == null ? null : _symbols.FirstOrDefault(s => string.Equals(s.Id, tc.SymbolDefinition.Id, StringComparison.OrdinalIgnoreCase));
             });
             gridTestplanTypes.DataSource = _testplanTypes;
 
@@ -209,7 +209,7 @@ namespace Talratra.Testplan.Common.TestplanTypes.UI
             // A symbol counts as in use when any type's symbol Id matches, compared
             // case-insensitively as in Init. Deleting it would leave that type pointing at a
             // symbol that is no longer in the list.
-            if (_testplanTypes.Any(t => string.Equals(t.SymbolDefinition.Id, _selectedSymbol.Id, StringComparison.OrdinalIgnoreCase)))
+            if (_testplanTypes.Any(t => t.SymbolDefinition != null && string.Equals(t.SymbolDefinition.Id, _selectedSymbol.Id, StringComparison.OrdinalIgnoreCase)))
             {
                 XtraMessageBox.Show(Resources.Msg_Error_DeleteSymbol, Resources.Msg_TitleError, MessageBoxButtons.OK, MessageBoxIcon.Error);
                 return;

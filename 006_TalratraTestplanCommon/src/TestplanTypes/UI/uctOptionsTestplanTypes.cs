@@ -138,7 +138,7 @@ namespace Talratra.Testplan.Common.TestplanTypes.UI
                 // ignoring case, so that editing a symbol here also shows in the testplan type
                 // grid and the in-use check on delete compares against the same objects. If no
                 // symbol matches, SymbolDefinition becomes null.
-                clonedType.SymbolDefinition = _symbols.FirstOrDefault(s => string.Equals(s.Id, clonedType.SymbolDefinition.Id, StringComparison.OrdinalIgnoreCase));
+                clonedType.SymbolDefinition = clonedType.SymbolDefinition == null ? null : _symbols.FirstOrDefault(s => string.Equals(s.Id, clonedType.SymbolDefinition.Id, StringComparison.OrdinalIgnoreCase));
             });
             gridTestplanTypes.DataSource = _testplanTypes;
 
@@ -306,7 +306,7 @@ namespace Talratra.Testplan.Common.TestplanTypes.UI
             if (_selectedSymbol == null) return;
 
             // do not delete a symbol that is still used!
-            if (_testplanTypes.Any(t => string.Equals(t.SymbolDefinition.Id, _selectedSymbol.Id, StringComparison.OrdinalIgnoreCase)))
+            if (_testplanTypes.Any(t => t.SymbolDefinition != null && string.Equals(t.SymbolDefinition.Id, _selectedSymbol.Id, StringComparison.OrdinalIgnoreCase)))
             {
                 XtraMessageBox.Show(Properties.Resources.Msg_Error_DeleteSymbol, Properties.Resources.Msg_TitleError, MessageBoxButtons.OK, MessageBoxIcon.Error);
                 return;
@@ -317,10 +317,11 @@ namespace Talratra.Testplan.Common.TestplanTypes.UI
                 return;
             }
 
-            // Remove uses the list's own equality on the selected instance. Afterwards the grid
-            // moves focus, and FocusedRowChanged updates _selectedSymbol.
+            // Remove uses the list's own equality on the selected instance. The grid may keep the
+            // focused handle, so the selection is read again here.
             _symbols.Remove(_selectedSymbol);
             gridSymbols.RefreshDataSource();
+            _selectedSymbol = viewSymbols.GetRow(viewSymbols.FocusedRowHandle) as SymbolDefinition;
             UpdateButtonStatus();
         }
 
@@ -407,6 +408,7 @@ namespace Talratra.Testplan.Common.TestplanTypes.UI
             // change takes effect on Save.
             _testplanTypes.Remove(_selectedTestplanType);
             gridTestplanTypes.RefreshDataSource();
+            _selectedTestplanType = viewTestplanTypes.GetRow(viewTestplanTypes.FocusedRowHandle) as TestplanType;
             UpdateButtonStatus();
         }
 
