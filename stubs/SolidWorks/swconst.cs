@@ -11,7 +11,6 @@ namespace SolidWorks.Interop.swconst
     public enum swCommandItemType_e { swMenuItem = 1, swToolbarItem = 2 }
     public enum swCommandItemTextDisplay_e { swCommandItemText = 1, swCommandItemTextBelow = 2 }
     public enum swCommandTabButtonTextDisplay_e { swCommandTabButton_TextHorizontal = 1, swCommandTabButton_TextBelow = 2 }
-    public enum swCommandTabButtonTextDisplayStyle_e { swCommandTabButton_TextBelow = 2 }
     public enum swCommandTabButtonFlyoutStyle_e { swCommandTabButton_ActionFlyout = 16 }
     public enum swCommandFlyoutStyle_e { swCommandFlyoutStyle_Simple, swCommandFlyoutStyle_Favorite }
 

@@ -30,7 +30,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
             Id = 66119;
             ImageIndex = 0;
             Options = (int)(swCommandItemType_e.swToolbarItem);
-            TextDisplayOptions = (int)(swCommandTabButtonTextDisplayStyle_e.swCommandTabButton_TextBelow);
+            TextDisplayOptions = (int)(swCommandTabButtonTextDisplay_e.swCommandTabButton_TextBelow);
             // These strings must match the callback method names the add-in exposes to SolidWorks.
             CallbackFunction = "CommandCopyToLayerExecute";
             EnabledFunction = "CommandCopyToLayerEnabled";

@@ -31,7 +31,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
             Id = 66118;
             ImageIndex = 7;
             Options = (int)(swCommandItemType_e.swToolbarItem);
-            TextDisplayOptions = (int)(swCommandTabButtonTextDisplayStyle_e.swCommandTabButton_TextBelow);
+            TextDisplayOptions = (int)(swCommandTabButtonTextDisplay_e.swCommandTabButton_TextBelow);
             CallbackFunction = "CommandCommandShowTestStepseExecute";
             EnabledFunction = "CommandCommandShowTestStepsEnabled";
         }
