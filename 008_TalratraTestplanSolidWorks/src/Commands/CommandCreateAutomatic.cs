@@ -129,6 +129,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
 
                 var elementLists = new List<Data.ViewDrawingElementsCollection>();
                 viewElements.Values.ForEach(v => elementLists.Add(v));
+                viewElements.Clear();
                 // ViewSorter sets the order of the views, and stamps are inserted in this order.
                 elementLists.Sort(new Data.ViewSorter());
 
