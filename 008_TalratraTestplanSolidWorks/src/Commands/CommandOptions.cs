@@ -69,7 +69,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
 
             // The dialog may have removed or rekeyed plan types, so the active type is looked up
             // again by key.
-            TestplanType type = settingsHandler.TestplanTypes.FirstOrDefault(t => string.Equals(t.Key, TestplanTypeHandler.Instance.ActiveType.Key));
+            TestplanType type = settingsHandler.TestplanTypes.FirstOrDefault(t => TestplanTypeHandler.Instance.ActiveType != null && string.Equals(t.Key, TestplanTypeHandler.Instance.ActiveType.Key));
             if (type == null) {
                 // If the previous key is gone, the first configured type is used. With no types at
                 // all, ActiveType becomes null.
