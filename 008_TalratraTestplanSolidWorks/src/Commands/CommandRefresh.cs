@@ -27,6 +27,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
         public void Execute()
         {
             ModelDoc2 document = (ModelDoc2) _swxApplication.ActiveDoc;
+            if (document == null) return;
             bool isDrawing = ((IModelDoc2) document).GetType() == (int) swDocumentTypes_e.swDocDRAWING;
             if (!isDrawing) return;
 
