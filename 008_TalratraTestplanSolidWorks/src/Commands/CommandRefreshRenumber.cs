@@ -32,7 +32,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
         public void Execute()
         {
             global::SolidWorks.Interop.sldworks.ModelDoc2 modelDoc = _swxApplication.ActiveDoc;
-            if(modelDoc.GetType() != (int)global::SolidWorks.Interop.swconst.swDocumentTypes_e.swDocDRAWING)
+            if(modelDoc == null || modelDoc.GetType() != (int)global::SolidWorks.Interop.swconst.swDocumentTypes_e.swDocDRAWING)
             {
                 return;
             }
