@@ -223,7 +223,7 @@ namespace Talratra.Testplan.SolidWorks.Data
 
             // DispatchWrapper lets the sheet objects marshal as IDispatch in the array passed to
             // SetSheets.
-            swExportData.SetSheets(1, sheets);
+            swExportData.SetSheets((int)swExportDataSheetsToExport_e.swExportData_ExportSpecifiedSheets, sheets);
             swExportData.ViewPdfAfterSaving = false;
 
             int errors = 0;
