@@ -220,6 +220,29 @@ namespace Talratra.Tests
         }
 
         [Fact]
+        public void ChamferStepTakesAngleAndLengthWhateverTheOrderOfItsParts()
+        {
+            var chamfers = @"<Drawing lengthUnit='swMM' angularUnit='swDEGREES'>
+  <Sheet name='Sheet1'>
+    <View name='V1' x='0.1' y='0.22' outline='0.05 0.17 0.15 0.27'>
+      <Dimension id='c1' x='0.1' y='0.28' type='swChamferDimension'><Value value='1.414' /><Value value='45' param='swDimensionParamTypeDoubleAngular' /></Dimension>
+      <Dimension id='c2' x='0.17' y='0.22' type='swChamferDimension'><Value value='45' param='swDimensionParamTypeDoubleAngular' /><Value value='1.414' /></Dimension>
+    </View>
+  </Sheet>
+</Drawing>";
+            using (var s = new Session(chamfers))
+            {
+                s.Addin.CommandCreateAutomaticExecute();
+                foreach (var id in new[] { "c1", "c2" })
+                {
+                    var chamfer = Assert.IsType<TestStepChamfer>(s.StepOf(id));
+                    Assert.Equal(45, chamfer.Angle.Value.Value, 6);
+                    Assert.Equal(1.0, chamfer.Distance.Value.Value, 3);
+                }
+            }
+        }
+
+        [Fact]
         public void DeletionsFollowAndSavedStepsOfEveryTypeComeBackOnReopening()
         {
             using (var s = new Session(Bracket))

@@ -547,18 +547,18 @@ namespace Talratra.Testplan.SolidWorks.Data
             var dimension2 = displayDimension.GetDimension2(1);
 
             // A chamfer dimension holds one linear and one angular part, and their order is not
-            // fixed. After this swap dimension1 holds the linear length and dimension2 the angle.
+            // fixed. After this swap dimension1 holds the angle and dimension2 the linear length.
             if (dimension1.GetType() == (int)swDimensionParamType_e.swDimensionParamTypeDoubleLinear)
             {
                 dimension2 = displayDimension.GetDimension2(0);
                 dimension1 = displayDimension.GetDimension2(1);
             }
 
-            double[] dimensions = dimension2.GetValue3(1, null);
+            double[] dimensions = dimension1.GetValue3(1, null);
 
             testStep.Angle.Value = dimensions[0];
 
-            dimensions = dimension1.GetValue3(1, null);
+            dimensions = dimension2.GetValue3(1, null);
 
             int angUnit = displayDimension.GetUseDocUnits() ? (int)(swAngleUnit_e)element.Document.GetAngularUnits()[0] : displayDimension.GetUnits();
 
