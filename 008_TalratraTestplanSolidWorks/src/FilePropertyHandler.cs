@@ -171,7 +171,7 @@ namespace Talratra.Testplan.SolidWorks
       if (enumPropertySourceType == EnumPropertySourceType.Drawing)
       {
         // The names come from the manager for the active configuration.
-        CustomPropertyManager customPropertyManager = document.Extension.CustomPropertyManager[document.GetActiveConfiguration()];
+        CustomPropertyManager customPropertyManager = document.Extension.CustomPropertyManager[(document.GetActiveConfiguration() as Configuration)?.Name ?? ""];
         string[] names = customPropertyManager.GetNames();
         // A null result means there are no custom properties. The summary fields already added are
         // still returned.

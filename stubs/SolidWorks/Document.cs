@@ -297,8 +297,8 @@ namespace SolidWorks.Interop.sldworks
             _document.Preferences.TryGetValue((swUserPreferenceIntegerValue_e)preference, out var value) ? value : 2;
 
         /// <summary>The custom properties: "" (or no configuration) is the document's own set.</summary>
-        public Indexed<object, CustomPropertyManager> CustomPropertyManager =>
-            new Indexed<object, CustomPropertyManager>(configuration => new CustomPropertyManager(_document.CustomProperties));
+        public Indexed<string, CustomPropertyManager> CustomPropertyManager =>
+            new Indexed<string, CustomPropertyManager>(configuration => new CustomPropertyManager(_document.CustomProperties));
 
         /// <summary>Rotates the selected sketch segments about an axis through the base point.</summary>
         public bool RotateOrCopy(bool copy, int numCopies, bool keepRelations, double baseX, double baseY, double baseZ, double dirX, double dirY, double dirZ, double angle)
@@ -332,6 +332,12 @@ namespace SolidWorks.Interop.sldworks
                 return false;
             }
         }
+    }
+
+    /// <summary>A configuration of a part or assembly; drawings have none.</summary>
+    public class Configuration
+    {
+        public string Name { get; internal set; } = "";
     }
 
     public class CustomPropertyManager
