@@ -394,7 +394,7 @@ namespace Talratra.Testplan.SolidWorks
             string strTmp = assemblySearchPath;
             // Only a German UI culture redirects satellite lookups to the "de" subfolder. Every
             // other culture searches the base folder.
-            if (string.Equals(CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "DE"))
+            if (string.Equals(CultureInfo.CurrentUICulture.TwoLetterISOLanguageName, "DE", StringComparison.OrdinalIgnoreCase))
             {
                 strTmp = Path.Combine(strTmp, "de");
             }
