@@ -22,10 +22,9 @@ namespace Talratra.Testplan.SolidWorks.UI
         string _originalSettingsPath;
         ISldWorks _swxApplication;
         /// <summary>
-        /// Admin mode starts on only when the machine name matches, and ChangeAdminMode cannot turn
-        /// it off on that machine.
+        /// Admin mode starts off and is turned on or off only by ChangeAdminMode.
         /// </summary>
-        bool _isAdminModeActive = Environment.MachineName == "WORKSTATION01";
+        bool _isAdminModeActive = false;
         List<PropertySourceInfo> _propertyList = new List<PropertySourceInfo>();
 
         public uctOptionsCommon(ISldWorks swxApplication)
@@ -218,8 +217,8 @@ namespace Talratra.Testplan.SolidWorks.UI
 
         public void ChangeAdminMode(bool enabled)
         {
-            // On the matching machine admin mode stays on even when enabled is false.
-            _isAdminModeActive = enabled || Environment.MachineName == "WORKSTATION01";
+            // Admin mode follows the value passed in.
+            _isAdminModeActive = enabled;
             chkUpdateDataOnRefresh.Enabled = _isAdminModeActive;
             EnableButtons();
         }
