@@ -11,7 +11,7 @@ Public Class uctOptionsCalculations : Implements IOptionsControl
     Private mCalculationSettings As Calculations.SettingsHandler
     Private mFormSettingsHandler As Forms.SettingsHandler
 
-    Private IsAdminModeActive As Boolean = (Environment.MachineName = "WORKSTATION01")
+    Private IsAdminModeActive As Boolean = False
     Private mSelectedExportType As ExportTypeInfo
 
     Public Sub Init(ByVal SettingsHandler As ISettingsHandler) Implements IOptionsControl.Init
@@ -52,8 +52,7 @@ Public Class uctOptionsCalculations : Implements IOptionsControl
 
     Public Sub ChangeAdminMode(ByVal Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
 
-        ' Admin mode stays on for the named machine even when Enabled is False.
-        IsAdminModeActive = (Enabled OrElse Environment.MachineName = "WORKSTATION01")
+        IsAdminModeActive = Enabled
         UpdateButtonStatus()
 
     End Sub

@@ -7,10 +7,9 @@ Public Class uctOptionsCommonTolerances
     Private mCommonToleranceSettings As SettingsHandler
     Private mFormSettingsHandler As Forms.SettingsHandler
     ''' <summary>
-    ''' Admin mode starts on when the machine name equals this fixed value. ChangeAdminMode
-    ''' recomputes it, and that same machine stays in admin mode whatever the argument.
+    ''' Admin mode starts off; ChangeAdminMode sets it to the value it is passed.
     ''' </summary>
-    Private IsAdminModeActive As Boolean = (Environment.MachineName = "workstation01.example")
+    Private IsAdminModeActive As Boolean = False
 
     Public Event SettingsChanged(source As EnumOptionChangedSource) Implements IOptionsControl.SettingsChanged
 
@@ -277,8 +276,7 @@ Public Class uctOptionsCommonTolerances
     End Sub
 
     Public Sub ChangeAdminMode(Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
-        ' The fixed machine name forces admin mode on, even when Enabled is False.
-        IsAdminModeActive = (Enabled OrElse (Environment.MachineName = "workstation01.example"))
+        IsAdminModeActive = Enabled
         EnableSetButtons()
         EnableClassButtons()
     End Sub

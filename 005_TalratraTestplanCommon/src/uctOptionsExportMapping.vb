@@ -8,9 +8,9 @@ Public Class uctOptionsExportMapping
     Private mExportSettingsHandler As Export.SettingsHandler
     Private mFormSettingsHandler As Forms.SettingsHandler
     ''' <summary>
-    ''' Starts true only on the named machine. ChangeAdminMode can also turn it on.
+    ''' Starts false; ChangeAdminMode turns it on or off.
     ''' </summary>
-    Private IsAdminModeActive As Boolean = Environment.MachineName = "DEVWORKSTATION01"
+    Private IsAdminModeActive As Boolean = False
 
     Public Sub Init(SettingsHandler As ISettingsHandler) Implements IOptionsControl.Init
         mCommonSettingsHandler = SettingsHandler
@@ -243,8 +243,7 @@ Public Class uctOptionsExportMapping
     End Sub
 
     Public Sub ChangeAdminMode(Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
-        ' On the named machine, admin mode stays on whatever Enabled is.
-        IsAdminModeActive = (Enabled OrElse Environment.MachineName = "DEVWORKSTATION01")
+        IsAdminModeActive = Enabled
         UpdateButtonStatus()
     End Sub
 

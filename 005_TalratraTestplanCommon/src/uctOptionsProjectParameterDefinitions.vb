@@ -10,10 +10,9 @@ Public Class uctOptionsProjectParameterDefinitions
     Private mProjectSettingsHandler As Common.Project.SettingsHandler
     Private mFormSettingsHandler As Common.Forms.SettingsHandler
     ''' <summary>
-    ''' Starts in admin mode only on the workstation with this machine name, so editing works there
-    ''' before ChangeAdminMode is ever called.
+    ''' Starts out of admin mode, until ChangeAdminMode turns it on.
     ''' </summary>
-    Private IsAdminModeActive As Boolean = (Environment.MachineName = "DEVWORKSTATION01")
+    Private IsAdminModeActive As Boolean = False
     Public Event SettingsChanged(source As EnumOptionChangedSource) Implements IOptionsControl.SettingsChanged
 
     Public Sub Init(SettingsHandler As ISettingsHandler) Implements IOptionsControl.Init
@@ -126,9 +125,7 @@ Public Class uctOptionsProjectParameterDefinitions
     End Sub
 
     Public Sub ChangeAdminMode(Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
-        ' Passing False does not turn editing off on that workstation, because its machine-name
-        ' check is applied again here.
-        IsAdminModeActive = Enabled OrElse (Environment.MachineName = "DEVWORKSTATION01")
+        IsAdminModeActive = Enabled
         UpdateButtonStatus()
     End Sub
 

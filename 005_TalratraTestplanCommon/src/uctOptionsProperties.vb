@@ -15,10 +15,9 @@ Public Class uctOptionsProperties
     Private mFormSettingsHandler As Forms.SettingsHandler
 
     ''' <summary>
-    ''' Admin mode starts on only for the named machine, and ChangeAdminMode cannot turn it off
-    ''' there.
+    ''' Admin mode starts off; ChangeAdminMode sets it to the value it is passed.
     ''' </summary>
-    Private IsAdminModeActive As Boolean = (Environment.MachineName = "devpc.example")
+    Private IsAdminModeActive As Boolean = False
 
 #End Region 'Private members
 
@@ -58,8 +57,7 @@ Public Class uctOptionsProperties
     End Property
 
     Public Sub ChangeAdminMode(ByVal Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
-        ' An explicit disable still leaves admin mode on for the named machine.
-        IsAdminModeActive = Enabled OrElse (Environment.MachineName = "devpc.example")
+        IsAdminModeActive = Enabled
         UpdateButtonStatus()
     End Sub
 

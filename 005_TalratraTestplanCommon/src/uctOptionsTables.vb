@@ -13,7 +13,7 @@ Public Class uctOptionsTables
     Private mTableSettingsHandler As Tables.SettingsHandler
     Private mFormSettingsHandler As Forms.SettingsHandler
      
-    Private IsAdminModeActive As Boolean = Environment.MachineName = "DEVPC01.example"
+    Private IsAdminModeActive As Boolean = False
 
 #Region "Property/Event IOptionsControl"
     Public Event SettingsChanged As IOptionsControl.SettingsChangedEventHandler Implements IOptionsControl.SettingsChanged
@@ -52,7 +52,7 @@ Public Class uctOptionsTables
     End Property
 
     Public Sub ChangeAdminMode(Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
-        IsAdminModeActive = Enabled OrElse Environment.MachineName = "DEVPC01.example"
+        IsAdminModeActive = Enabled
         UpdateButtonState()
     End Sub
 

@@ -33,7 +33,7 @@ Public Class uctOptionsCommon
     ''' </summary>
     Private mCommonSettingsHandler As Common.Settings.SettingsHandler
 
-    Private IsAdminModeActive As Boolean = (Environment.MachineName = "WORKSTATION01")
+    Private IsAdminModeActive As Boolean = False
 
     Private IsPasteModeActive As Boolean = False
     Private mCurrentSettingsPath As String
@@ -177,9 +177,7 @@ Public Class uctOptionsCommon
     ''' </summary>
     ''' <param name="Enabled">Ist der AdminModus aktiv?</param>
     Public Sub ChangeAdminMode(Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
-        ' On the named machine admin mode stays on whatever is passed in. The controls below still
-        ' follow the Enabled argument itself.
-        IsAdminModeActive = (Enabled = True) OrElse (Environment.MachineName = "WORKSTATION01")
+        IsAdminModeActive = (Enabled = True)
 
         chkSymbolActiveSheet.Enabled = Enabled
         chkDisableNumberChange.Enabled = Enabled

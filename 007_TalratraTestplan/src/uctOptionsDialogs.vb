@@ -4,7 +4,7 @@ Public Class uctOptionsDialogs
     Implements IOptionsControl
 
     Private mSettingsHandler As SettingsHandler
-    Private IsAdminModeActive As Boolean = Environment.MachineName = "DEVPC01.example"
+    Private IsAdminModeActive As Boolean = False
 
     ''' <summary>
     ''' Must run before OnDisplayed or Save, since both dereference mSettingsHandler.
@@ -50,7 +50,7 @@ Public Class uctOptionsDialogs
     ''' way.
     ''' </summary>
     Public Sub ChangeAdminMode(ByVal Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
-        IsAdminModeActive = Enabled OrElse Environment.MachineName = "DEVPC01.example"
+        IsAdminModeActive = Enabled
 
         Me.chkUpgradeWarning.Enabled = IsAdminModeActive
     End Sub

@@ -17,7 +17,7 @@ Public Class uctOptionsExport
     Private mInventorApplication As Inventor.Application
     Private mPropertyList As List(Of PropertySourceInfo) = New List(Of PropertySourceInfo)
     Private mSettingsHandler As SettingsHandler
-    Private IsAdminModeActive As Boolean = Environment.MachineName = "DEVPC01"
+    Private IsAdminModeActive As Boolean = False
 
 #Region "Interface IOptionsControl"
     ''' <summary>
@@ -283,7 +283,7 @@ Public Class uctOptionsExport
     ''' depend on the same flag.
     ''' </summary>
     Public Sub ChangeAdminMode(Enabled As Boolean) Implements IOptionsControl.ChangeAdminMode
-        IsAdminModeActive = Enabled OrElse Environment.MachineName = "DEVPC01"
+        IsAdminModeActive = Enabled
 
         EnableButtons()
 

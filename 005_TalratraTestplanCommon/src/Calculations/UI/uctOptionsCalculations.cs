@@ -25,10 +25,9 @@ namespace Talratra.Testplan.Common.Calculations.UI
         private Talratra.Testplan.Common.Forms.Settings.SettingsHandler _formSettingsHandler;
         private ExportTypeInfo _selectedExportType;
         /// <summary>
-        /// Admin mode is on from the start on the two named machines; ChangeAdminMode sets it to
-        /// the value it is passed.
+        /// Admin mode starts off; ChangeAdminMode sets it to the value it is passed.
         /// </summary>
-        private bool _isAdminModeActive = (Environment.MachineName == "PCDEVUSER07" || Environment.MachineName == "DESKTOP01");
+        private bool _isAdminModeActive = false;
 
         #endregion
 

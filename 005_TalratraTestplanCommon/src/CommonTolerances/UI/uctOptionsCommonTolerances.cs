@@ -24,10 +24,9 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
 		public delegate void SettingsChangedEventHandler(EnumOptionChangedSource source);
 
 		/// <summary>
-		/// Admin mode starts on when the machine name matches one of the two hosts. ChangeAdminMode
-		/// applies the same rule again.
+		/// Admin mode starts off; ChangeAdminMode sets it to the value it is passed.
 		/// </summary>
-		private bool _isAdminModeActive = (Environment.MachineName == "ADMINHOST07") | (Environment.MachineName == "DESKTOP01");
+		private bool _isAdminModeActive = false;
 
 		public uctOptionsCommonTolerances()
 		{
@@ -95,10 +94,7 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
 
 		public void ChangeAdminMode(bool Enabled)
 		{
-			// The machine-name checks are ORed in again here, so on those two hosts admin mode
-			// stays on even when the caller passes false. The non-short-circuit | evaluates every
-			// operand, which has the same result as || for these bools.
-			_isAdminModeActive = Enabled | (Environment.MachineName == "ADMINHOST07") | (Environment.MachineName == "DESKTOP01");
+			_isAdminModeActive = Enabled;
 			EnableSetButtons();
 			EnableClassButtons();
 		}

@@ -23,7 +23,7 @@ namespace Talratra.Testplan.Common.CustomProperties.UI
 		private Forms.Settings.SettingsHandler _formSettingsHandler;
 		private TestplanTypes.Settings.SettingsHandler _testplanTypeSettingsHandler;
 
-		private bool _isAdminModeActive = System.Environment.MachineName == "WORKSTATION07" || System.Environment.MachineName == "DESKTOP01";
+		private bool _isAdminModeActive = false;
 		public event SettingsChangedHandler SettingsChanged;
 
 		#region Initialization & Base Properties
@@ -83,8 +83,7 @@ namespace Talratra.Testplan.Common.CustomProperties.UI
 
 		public void ChangeAdminMode(bool Enabled)
 		{
-			// Some machines stay in admin mode even when Enabled is false.
-			_isAdminModeActive = Enabled || System.Environment.MachineName == "WORKSTATION07" || System.Environment.MachineName == "DESKTOP01";
+			_isAdminModeActive = Enabled;
 			UpdateButtonStatus();
 		}
 

@@ -40,7 +40,7 @@ namespace Talratra.Testplan.Common.Export.UI
         /// <summary>
         /// Saves if Admin Mode is active.
         /// </summary>
-        private bool _isAdminModeActive = Environment.MachineName == "WORKSTATION07" | Environment.MachineName == "DESKTOP01";  // initial only
+        private bool _isAdminModeActive = false;
 
         public delegate void SettingsChangedEventHandler(EnumOptionChangedSource source);
         public event SettingsChangedHandler SettingsChanged;
@@ -368,8 +368,7 @@ namespace Talratra.Testplan.Common.Export.UI
 
         public void ChangeAdminMode(bool Enabled)
         {
-            // The machine name check here differs from the one used for the field's initial value.
-            _isAdminModeActive = Enabled || Environment.MachineName == "WORKSTATION07";
+            _isAdminModeActive = Enabled;
 
             UpdateButtonStatus();
         }

@@ -15,10 +15,9 @@ namespace Talratra.Testplan.Common.Project.UI
         private Forms.Settings.SettingsHandler? _formSettingsHandler;
 
         /// <summary>
-        /// Admin mode starts on for the two named machines; ChangeAdminMode keeps them on whatever
-        /// value is passed in.
+        /// Admin mode starts off; ChangeAdminMode sets it to the value it is passed.
         /// </summary>
-        bool _isAdminModeActive = Environment.MachineName == "devpc07.example" || Environment.MachineName == "DESKTOP01";
+        bool _isAdminModeActive = false;
 
 		public event SettingsChangedHandler? SettingsChanged;
 
@@ -187,7 +186,7 @@ namespace Talratra.Testplan.Common.Project.UI
 
         public void ChangeAdminMode(bool Enabled)
         {
-            _isAdminModeActive = Enabled || Environment.MachineName == "devpc07.example" || Environment.MachineName == "DESKTOP01";
+            _isAdminModeActive = Enabled;
 
             UpdateButtonStatus();
         }

@@ -16,10 +16,10 @@ namespace Talratra.Testplan.Common.Tables.UI
     public partial class uctOptionsTables : UserControl, IOptionsControl
     {
         /// <summary>
-        /// Admin mode starts on only when the machine name matches a fixed name; every editing
-        /// button checks this flag in UpdateButtonState.
+        /// Admin mode starts off, until ChangeAdminMode turns it on; every editing button checks
+        /// this flag in UpdateButtonState.
         /// </summary>
-        private Boolean _isAdminModeActive = Environment.MachineName == "WORKSTATION07";
+        private Boolean _isAdminModeActive = false;
 
         // Settings
         private ISettingsHandler _commonSettingsHandler = null;
@@ -112,9 +112,7 @@ namespace Talratra.Testplan.Common.Tables.UI
 
         public void ChangeAdminMode(Boolean enabled)
         {
-            // Certain machine names keep admin mode on even when enabled is false, so switching
-            // admin mode off has no effect on those machines.
-            _isAdminModeActive = enabled || Environment.MachineName == "WORKSTATION07" || Environment.MachineName == "DESKTOP01";
+            _isAdminModeActive = enabled;
             UpdateButtonState();
         }
 

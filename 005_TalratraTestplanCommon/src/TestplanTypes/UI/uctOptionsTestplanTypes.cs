@@ -26,10 +26,9 @@ namespace Talratra.Testplan.Common.TestplanTypes.UI
         private Forms.Settings.SettingsHandler _formSettings;
         private CustomProperties.Settings.SettingsHandler _customPropertySettings;
         /// <summary>
-        /// Admin mode is on from the start on one named machine, whatever is later passed to
-        /// ChangeAdminMode.
+        /// Admin mode starts off; ChangeAdminMode sets it to the value it is passed.
         /// </summary>
-        private bool _isAdminModeActive = Environment.MachineName == "WORKSTATION01";
+        private bool _isAdminModeActive = false;
         private List<SymbolDefinition> _symbols = new List<SymbolDefinition>();
         private List<TestplanType> _testplanTypes = new List<TestplanType>();
         private List<string> _layers = new List<string>();
@@ -121,8 +120,7 @@ namespace Talratra.Testplan.Common.TestplanTypes.UI
 
         public void ChangeAdminMode(bool enabled)
         {
-            // Switching admin mode off keeps it on for that same machine.
-            _isAdminModeActive = enabled || Environment.MachineName == "WORKSTATION01";
+            _isAdminModeActive = enabled;
             UpdateButtonStatus();
         }
 
