@@ -243,6 +243,21 @@ namespace Talratra.Tests
         }
 
         [Fact]
+        public void CommandsOnTheDrawingDoNothingWhenNoDocumentIsOpen()
+        {
+            using (var s = new Session(Bracket))
+            {
+                s.Application.CloseDoc(s.Drawing);
+                s.Addin.CommandRefreshExecute();
+                s.Addin.CommandRefreshRenumberExecute();
+                s.Addin.CommandCreateAutomaticExecute();
+                s.Addin.CommandExportExecute();
+                Run(s.Addin.CommandDeleteAllExecute, Dialog(f => Click(f, "Yes")));
+                Assert.Null(s.Application.ActiveDoc);
+            }
+        }
+
+        [Fact]
         public void DeletionsFollowAndSavedStepsOfEveryTypeComeBackOnReopening()
         {
             using (var s = new Session(Bracket))

@@ -39,6 +39,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
         public void Execute()
         {
             global::SolidWorks.Interop.sldworks.ModelDoc2 document = _swxApplication.ActiveDoc;
+            if (document == null) return;
             var mathUtility = _swxApplication.IGetMathUtility();
             var drawingUnit = document.LengthUnit;
             // The cast to DrawingDoc below is only valid for drawings, so every other document

@@ -34,6 +34,7 @@ namespace Talratra.Testplan.SolidWorks.Data
         public void ExportData()
         {
             ModelDoc2 activeDoc = _swxApplication.ActiveDoc;
+            if (activeDoc == null) return;
             ExportOptionsSettings exportOptions = _addinApplication.SettingsHandler.ExportSettingsHandler.ExportOptions;
 
             exportOptions.TargetFileName = System.IO.Path.GetFileNameWithoutExtension(activeDoc.GetPathName());

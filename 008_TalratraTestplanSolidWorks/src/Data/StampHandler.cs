@@ -160,6 +160,7 @@ namespace Talratra.Testplan.SolidWorks.Data
         public void DeleteAll()
         {
             var model = _sldWorksApplication.ActiveDoc as SolidWorks.Interop.sldworks.ModelDoc2;
+            if (model == null) return;
             var swSketchManager = model.SketchManager;
             var project = _addinApplication.ProjectHandler.GetProject();
             var deleted = new List<SolidWorks.Interop.sldworks.SketchBlockInstance>();
