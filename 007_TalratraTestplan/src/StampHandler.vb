@@ -619,7 +619,7 @@ Public Class StampHandler
     Public Sub InsertStamp(
                           ByVal DrawingElement As DrawingElement,
                           ByVal AutoNumbering As Boolean)
-        InsertStamp(DrawingElement, AutoNumbering, CType(-1, EnumTestStepType))
+        InsertStamp(DrawingElement, AutoNumbering, EnumTestStepType.Undefined)
     End Sub
     Public Sub InsertStamp(
                           ByVal DrawingElement As DrawingElement,

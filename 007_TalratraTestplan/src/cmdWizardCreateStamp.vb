@@ -104,7 +104,7 @@ Friend Class cmdWizardCreateStamp
                         mMouseClickPosition.GetPointData(PointData)
                         If (CType(cd.ActiveDocument, Document).SelectSet.Count > 0) Then
                             Dim entity = CType(cd.ActiveDocument, Document).SelectSet.Item(1)
-                            If (CInt(entity.Type) = 117448704) Then
+                            If (CInt(entity.Type) = ObjectTypeEnum.kSketchedSymbolObject) Then
                                 Dim symbol As SketchedSymbol = CType(entity, SketchedSymbol)
                                 symbol.Position = cd.TransientGeometry.CreatePoint2d(PointData(0), PointData(1))
                             End If

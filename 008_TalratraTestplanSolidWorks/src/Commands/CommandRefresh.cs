@@ -17,8 +17,8 @@ namespace Talratra.Testplan.SolidWorks.Commands
             Position = -1;
             Id = 66113;
             ImageIndex = 3;
-            Options = 2;
-            TextDisplayOptions = 2;
+            Options = (int)swCommandItemType_e.swToolbarItem;
+            TextDisplayOptions = (int)swCommandTabButtonTextDisplay_e.swCommandTabButton_TextBelow;
             // These names must match the public methods SOLIDWORKS calls back by name.
             CallbackFunction = "CommandRefreshExecute";
             EnabledFunction = "CommandRefreshEnabled";

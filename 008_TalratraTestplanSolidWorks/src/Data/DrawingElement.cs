@@ -165,9 +165,9 @@ namespace Talratra.Testplan.SolidWorks.Data
 
         public DrawingElement(DisplayDimension dimension, byte[] persistenceId, ModelDoc2 document, MathUtility mathUtility)
         {
-            // Dimension type 10 is recorded as a chamfer; every other type counts as a plain
+            // A chamfer dimension is recorded as a chamfer; every other type counts as a plain
             // dimension.
-            if (dimension.Type2 == 10)
+            if (dimension.Type2 == (int)global::SolidWorks.Interop.swconst.swDimensionType_e.swChamferDimension)
             {
                 ElementType = EnumElementType.Chamfer;
             }

@@ -143,7 +143,7 @@ namespace Talratra.Testplan.SolidWorks.Data
                         var breakLine = new BreakLine
                         {
                             SWBreakLine = bl,
-                            Horizontal = (bl.Orientation == 1),
+                            Horizontal = (bl.Orientation == (int)swBreakLineOrientation_e.swBreakLineHorizontal),
                             Start = bl.GetPosition(0),
                             End = bl.GetPosition(1),
                             Gap = element.View.BreakLineGap

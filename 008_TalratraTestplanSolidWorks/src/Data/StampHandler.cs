@@ -57,8 +57,8 @@ namespace Talratra.Testplan.SolidWorks.Data
 
         public void InsertStamp(DrawingElement element, bool autoNumbering)
         {
-            // -1 cast to the enum marks that no test step type was given.
-            InsertStamp(element, autoNumbering, (EnumTestStepType)(-1));
+            // Undefined marks that no test step type was given.
+            InsertStamp(element, autoNumbering, EnumTestStepType.Undefined);
         }
 
         public void InsertStamp(DrawingElement element)

@@ -112,11 +112,11 @@ namespace Talratra.Testplan.SolidWorks.Settings
             defTestplanType.SymbolDefinition.Color = Constants.STAMP_COLOR;
             defTestplanType.SymbolDefinition.CreateArrow = true;
             defTestplanType.SymbolDefinition.FillArrow = true;
-            defTestplanType.SymbolDefinition.FontSize = 2.0d;
-            defTestplanType.SymbolDefinition.LineDistance = 0.05d;
-            defTestplanType.SymbolDefinition.OffsetX = 5.0d;
-            defTestplanType.SymbolDefinition.OffsetY = 2.5d;
-            defTestplanType.SymbolDefinition.Radius = 2.5d;
+            defTestplanType.SymbolDefinition.FontSize = Constants.STAMP_FONTSIZE;
+            defTestplanType.SymbolDefinition.LineDistance = Constants.STAMP_FILLARROW_LINEDISTANCE;
+            defTestplanType.SymbolDefinition.OffsetX = Constants.STAMP_INSERT_DELTA_X;
+            defTestplanType.SymbolDefinition.OffsetY = Constants.STAMP_INSERT_DELTA_Y;
+            defTestplanType.SymbolDefinition.Radius = Constants.STAMP_RADIUS;
 
             TestplanTypeSettings = new Common.TestplanTypes.Settings.SettingsHandler(CommonSettings.CommonSettingsPath, defTestplanType, CommonToleranceSettings, PropertySettingsHandler);
             // The static handler is set before ActiveType is read through Instance, so Instance
