@@ -150,7 +150,7 @@ Public Class frmOptions
         ' Kontrolle anzeigen
         If tvNavigation.SelectedNode IsNot Nothing Then
             ' The registered instance is reused, so a page keeps its state between selections.
-            vCurrentControl = DirectCast(DirectCast(tvNavigation.SelectedNode, ControlNode).Control, IOptionsControl)
+            vCurrentControl = DirectCast(tvNavigation.SelectedNode, ControlNode).Control
             DirectCast(vCurrentControl, Control).Dock = DockStyle.Fill
             spcMain.Panel2.Controls.Add(DirectCast(vCurrentControl, Control))
         End If

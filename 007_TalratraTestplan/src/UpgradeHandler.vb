@@ -185,7 +185,7 @@ Public Class UpgradeHandler
 	End Sub
 
 	Private Sub DeleteNumber(ByVal InventorObject As Object, ByVal TypeKey As String, AttributeName As String, ByVal Number As Integer)
-		Dim Numbers As List(Of ObjectNumberInfo) = ObjectNumberInfo.GetNumbers(AttributeHelper.GetStringValue(AttributeName, CType(InventorObject, Object)))
+		Dim Numbers As List(Of ObjectNumberInfo) = ObjectNumberInfo.GetNumbers(AttributeHelper.GetStringValue(AttributeName, InventorObject))
 
 		Dim Value As ObjectNumberInfo = Numbers.Where(Function(n) n.Number = Number AndAlso n.TypeKey = TypeKey).FirstOrDefault
 		If Value IsNot Nothing Then
@@ -194,9 +194,9 @@ Public Class UpgradeHandler
 
 		' The attribute is written back only if entries remain, so an object with no numbers
 		' left has no attribute; only the first matching entry is removed.
-		AttributeHelper.DeleteAttribute(CType(InventorObject, Object), AttributeName)
+		AttributeHelper.DeleteAttribute(InventorObject, AttributeName)
 		If Numbers.Count > 0 Then
-			AttributeHelper.SetStringValue(AttributeName, ObjectNumberInfo.GetString(Numbers), CType(InventorObject, Object))
+			AttributeHelper.SetStringValue(AttributeName, ObjectNumberInfo.GetString(Numbers), InventorObject)
 		End If
 	End Sub
 

@@ -142,7 +142,7 @@ Public Class InventorAddInTests
         Dim lFile As String = Path.Combine(Path.GetTempPath(), "InventorAddInTests.csv")
         Dim lHasBubbles As Boolean
 
-        Assert.True(CBool(CType(mAddIn.Automation, Object).Export(lFile, "", True, False, False, False, "", lHasBubbles)))
+        Assert.True(CBool(mAddIn.Automation.Export(lFile, "", True, False, False, False, "", lHasBubbles)))
 
         Dim lLines As String() = System.IO.File.ReadAllLines(lFile)
         Assert.Contains(lLines, Function(l) l.EndsWith(";160.0;-0.1;0.1;mm"))

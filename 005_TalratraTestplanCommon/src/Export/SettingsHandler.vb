@@ -111,7 +111,7 @@ Public Class SettingsHandler
                 mExportOptionsSettings.DefaultToleranceClass = Row.SelectedTolerance
             End If
             If Not Row.IsUseCustomToleranceNull Then
-                mExportOptionsSettings.DefaultCustomToleranceActive = CBool(Row.UseCustomTolerance)
+                mExportOptionsSettings.DefaultCustomToleranceActive = Row.UseCustomTolerance
             End If
             ' The tolerance objects are created here only, so they exist only when the options
             ' file had a row.

@@ -98,14 +98,14 @@ namespace Talratra.Testplan.Common.Calculations
 					args.Result = number;
 					break;
 				case "REPLACE":
-					var text = (string)((object[])args.EvaluateParameters())[0];
-					var oldValue = (string)((object[])args.EvaluateParameters())[1];
-					var newValue = (string)((object[])args.EvaluateParameters())[2];
+					var text = (string)args.EvaluateParameters()[0];
+					var oldValue = (string)args.EvaluateParameters()[1];
+					var newValue = (string)args.EvaluateParameters()[2];
 					args.Result = text.Replace(oldValue, newValue);
 					break;
 				case "COUNTDOUBLES":
-					var src = (string)((object[])args.EvaluateParameters())[0];
-					var separator = (string)((object[])args.EvaluateParameters())[1];
+					var src = (string)args.EvaluateParameters()[0];
+					var separator = (string)args.EvaluateParameters()[1];
 					// The separator is escaped with a backslash inside the pattern. With "," the
 					// pattern matches items like "12,5" or "3, 4", each counted once.
 					var regex = $@"\d+\{separator} *\d*";
@@ -114,9 +114,9 @@ namespace Talratra.Testplan.Common.Calculations
 					break;
 				case "GETDOUBLE":
 					double nr = 0;
-					var string1 = (string)((object[])args.EvaluateParameters())[0];
-					var index = System.Convert.ToInt32(((object[])args.EvaluateParameters())[1]);
-					var separator1 = (string)((object[])args.EvaluateParameters())[2];
+					var string1 = (string)args.EvaluateParameters()[0];
+					var index = System.Convert.ToInt32(args.EvaluateParameters()[1]);
+					var separator1 = (string)args.EvaluateParameters()[2];
 					// The index is 1-based. An index beyond the number of matches returns 0.
 					var ret1 = Regex.Matches(string1, $@"\d+\{separator1} *\d*");
 					if (index - 1 < ret1.Count)

@@ -93,9 +93,7 @@ namespace Talratra.Testplan.SolidWorks.Data
                 return null;
             }
 
-            var result = new Point(x, y, z);
-
-            return result;
+            return new Point(x, y, z);
         }
     }
 }
