@@ -123,8 +123,8 @@ namespace Talratra.Testplan.Common.Project.UI
 				// Ranking neu vergeben
 				if (_projectSettingsHandler.ParameterDefinitions.Count > 0)
 				{
-					// Ranks are renumbered by previous rank order, 0 to n-1, so gaps left by the delete
-					// disappear. This follows the previous rank order, not the list order.
+					// Ranks are renumbered 0 to n-1 in their previous rank order, so the gap left by
+					// the delete disappears and earlier moves are kept.
 					var ordered = _projectSettingsHandler.ParameterDefinitions.OrderBy(p => p.Rank).ToList();
 					for (int i = 0; i < ordered.Count; i++)
 						ordered[i].Rank = i;

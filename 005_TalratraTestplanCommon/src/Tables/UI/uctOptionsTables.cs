@@ -369,10 +369,13 @@ namespace Talratra.Testplan.Common.Tables.UI
                 // Delete
                 table.Columns.Remove(column);
                 // After a removal the ranks are renumbered in their current rank order, giving
-                // 0..n-1. For example, removing the middle one of three
-                // columns leaves ranks 0 and 1.
+                // 0..n-1. For example, removing the middle one of three columns leaves ranks 0 and 1.
                 if (table.Columns.Count > 0)
-                    table.Columns.OrderBy(c => c.Rank).Select((c, i) => new { c, i }).ToList().ForEach(x => x.c.Rank = x.i);
+                {
+                    var orderedColumns = table.Columns.OrderBy(c => c.Rank).ToList();
+                    for (int i = 0; i < orderedColumns.Count; i++)
+                        orderedColumns[i].Rank = i;
+                }
                 _tableSettingsHandler.Save();
                 this.gridControlColumn.RefreshDataSource();
                 // Focus moves to the row above the removed one. When the grid is empty, nothing is
@@ -527,7 +530,11 @@ namespace Talratra.Testplan.Common.Tables.UI
                 // The remaining rows are renumbered in their current rank order, giving
                 // 0..n-1.
                 if (table.Rows.Count > 0)
-                    table.Rows.OrderBy(c => c.Rank).Select((c, i) => new { c, i }).ToList().ForEach(x => x.c.Rank = x.i);
+                {
+                    var orderedRows = table.Rows.OrderBy(r => r.Rank).ToList();
+                    for (int i = 0; i < orderedRows.Count; i++)
+                        orderedRows[i].Rank = i;
+                }
                 _tableSettingsHandler.Save();
                 this.gridControlRow.RefreshDataSource();
                 if (this.gridViewRow.RowCount > 0)
