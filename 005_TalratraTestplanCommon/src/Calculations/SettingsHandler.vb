@@ -53,13 +53,14 @@ Public Class SettingsHandler
         Dim newFile = System.IO.Path.Combine (CommonSettingsPath, CALCULATIONSETTINGS_FILENAME)
 
         ' Copies only when the new folder has no calculation file, so an existing file there is
-        ' never overwritten. If the copy fails, the new path is loaded as it is, possibly with no
-        ' calculations.
+        ' never overwritten. If the copy fails, the calculations already loaded are kept and not
+        ' reloaded from the new path.
         If System.IO.File.Exists (oldFile) AndAlso System.IO.File.Exists (newFile) = False Then
             Try
                 System.IO.File.Copy (oldFile, newFile)
             Catch ex As Exception
                 'skip files which could not be copied
+                Return
             End Try
         End If
 
