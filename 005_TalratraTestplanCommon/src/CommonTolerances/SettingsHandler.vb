@@ -270,7 +270,8 @@ Namespace Talratra.Testplan.Common.CommonTolerances
                     Item.Delete()
                 Next
                 For Each Item In ToleranceSet.GetClassToSetRows
-                    mCommonToleranceClassList.Where(Function(c) Not c.BuildIn And c.ID = Item.ClassID).FirstOrDefault.Sets.Remove(SetInfo)
+                    Dim UserClass = mCommonToleranceClassList.Where(Function(c) Not c.BuildIn And c.ID = Item.ClassID).FirstOrDefault
+                    If UserClass IsNot Nothing Then UserClass.Sets.Remove(SetInfo)
                     Item.Delete()
                 Next
                 ToleranceSet.Delete()
@@ -317,10 +318,12 @@ Namespace Talratra.Testplan.Common.CommonTolerances
         Public Sub DeleteCommonToleranceClass(ClassInfo As ClassInfo)
             Dim SettingsDB = ReadCustomToleranceSettings()
             Dim ToleranceClass = SettingsDB.ToleranceClass.FindByID(ClassInfo.ID)
-            For Each item In ToleranceClass.GetClassToSetRows
-                item.Delete()
-            Next
-            ToleranceClass.Delete()
+            If ToleranceClass IsNot Nothing Then
+                For Each item In ToleranceClass.GetClassToSetRows
+                    item.Delete()
+                Next
+                ToleranceClass.Delete()
+            End If
 
             mCommonToleranceClassList.Remove(ClassInfo)
 
