@@ -698,6 +698,7 @@ Namespace Talratra.Testplan.Common.Export
                 ' Child state is reset for each relation so that a child value or translator from
                 ' the previous mapping is not applied to this one.
                 childItem = Nothing
+                sourceValue = Nothing
                 childPropertyName = ""
                 childPropertyDefinition = Nothing
                 childTranslator = Nothing
@@ -989,6 +990,7 @@ Namespace Talratra.Testplan.Common.Export
                             ' The formula result itself becomes the source value for the JALNENOR
                             ' fields.
                             sourceValue = CalculationSolver.CreateExpression(valueDefinition.Calculation.Formula, calculationValues).Evaluate
+                            childItem = Nothing
 
 
                     End Select
@@ -1003,7 +1005,13 @@ Namespace Talratra.Testplan.Common.Export
 
                         End If
 
+                        Dim rawSourceValue As Object = sourceValue
+                        Dim rawChildItem As Object = childItem
+
                         For Each jalnenorValue As ValueInfo In relation.JALNENORValues
+
+                            sourceValue = rawSourceValue
+                            childItem = rawChildItem
 
                             If jalnenorValue.HasPredefindedValues AndAlso relation.Value.HasPredefinedValues Then
 
