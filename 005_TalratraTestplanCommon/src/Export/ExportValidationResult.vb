@@ -111,13 +111,13 @@ Public Class ExportValidationResult
                 If Not CurrentDeviation.LowerDeviation.Equals(CompareDeviation.LowerDeviation) Then
                     Dim lowerDeviationError = New ExportValidationError(My.Resources.Resources.ExportValidationMessage_LowerDeviation,
                                              CurrentDeviation.LowerDeviation.GetValueOrDefault.ToString("N" & CurrentDeviation.Precision),
-                                             CompareDeviation.LowerDeviation.GetValueOrDefault.ToString("N" & CurrentDeviation.Precision))
+                                             CompareDeviation.LowerDeviation.GetValueOrDefault.ToString("N" & CompareDeviation.Precision))
                     ValidationErrors.Add(lowerDeviationError)
                 End If
                 If Not CurrentDeviation.UpperDeviation.Equals(CompareDeviation.UpperDeviation) Then
                     Dim upperDeviationError = New ExportValidationError(My.Resources.Resources.ExportValidationMessage_UpperDeviation,
                                                  CurrentDeviation.UpperDeviation.GetValueOrDefault.ToString("N" & CurrentDeviation.Precision),
-                                                 CompareDeviation.UpperDeviation.GetValueOrDefault.ToString("N" & CurrentDeviation.Precision))
+                                                 CompareDeviation.UpperDeviation.GetValueOrDefault.ToString("N" & CompareDeviation.Precision))
                     ValidationErrors.Add(upperDeviationError)
                 End If
             Case EnumDeviationType.ISO
