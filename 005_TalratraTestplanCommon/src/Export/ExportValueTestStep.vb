@@ -74,14 +74,17 @@ Namespace Talratra.Testplan.Common.Export
         End Property
 
         ''' <summary>
-        ''' The type comes from ChildProperty when set, otherwise from ValueProperty.
-        ''' NextChildProperty is not considered here. ValueProperty must not be Nothing.
+        ''' The type comes from NextChildProperty when set, then ChildProperty, otherwise from ValueProperty.
+        ''' ValueProperty must not be Nothing.
         ''' </summary>
         Public Overrides ReadOnly Property HasPredefinedValues As Boolean
             Get
                 Dim propType As Type = ValueProperty.PropertyType
                 If ChildProperty IsNot Nothing Then
                     propType = ChildProperty.PropertyType
+                End If
+                If NextChildProperty IsNot Nothing Then
+                    propType = NextChildProperty.PropertyType
                 End If
                 Return propType.IsEnum
             End Get
