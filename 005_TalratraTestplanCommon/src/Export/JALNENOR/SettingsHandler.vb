@@ -356,6 +356,7 @@ Public Class SettingsHandler
         ' the reload then seeds the new folder from the defaults if it still has no file.
         If File.Exists(OldPath) AndAlso Not File.Exists(NewPath) Then
             Try
+                Directory.CreateDirectory(CommonSettingsPath)
                 File.Copy(OldPath, NewPath)
             Catch ex As Exception
             End Try
@@ -365,9 +366,10 @@ Public Class SettingsHandler
     End Sub
 
     Public Sub ReloadSettings()
-        ' Only the value mappings are cleared here. InitMappings empties the parameter mappings
-        ' itself.
+        ' Both lists are cleared here, so nothing from the previous folder remains when no file
+        ' is loaded.
         Mappings.Clear()
+        ParameterMappings.Clear()
         InitExportSettings()
     End Sub
 End Class
