@@ -183,10 +183,10 @@ Namespace Talratra.Testplan.Common.Forms
         Public Sub SaveWindowSettings(Form As Form, Name As String)
             Dim formSettings As FormInfo
             formSettings = GetFormSettingsByName(Name, Form.WindowState, Form.DesktopBounds)
-            ' DesktopBounds is taken as it is; when the form is maximized this is the maximized
-            ' rectangle.
-            formSettings.Position = Form.DesktopBounds
-            formSettings.WindowState = Form.WindowState
+            ' DesktopBounds is taken as it is for a normal form; a minimized or maximized form
+            ' stores its normal bounds, and a minimized form is stored as normal.
+            formSettings.Position = If(Form.WindowState = FormWindowState.Normal, Form.DesktopBounds, Form.RestoreBounds)
+            formSettings.WindowState = If(Form.WindowState = FormWindowState.Minimized, FormWindowState.Normal, Form.WindowState)
 
             Save()
         End Sub
