@@ -94,10 +94,12 @@ Namespace Talratra.Testplan.Common.Project
                         row.StampAngle = testStep.StampAngle
                         row.OverwriteStampAngle = testStep.OverwriteStampAngle
                         row.Page = testStep.Page
-                        ' Value.Value requires the chamfer distance to have a value; a distance of
-                        ' Nothing throws InvalidOperationException here. The same holds for the
-                        ' chamfer angle and for the dimension's nominal value.
-                        row.Distance = testStepChamfer.Distance.Value.Value
+                        ' The chamfer distance is written only when it has a value; otherwise the
+                        ' column stays null. The same holds for the chamfer angle and for the
+                        ' dimension's nominal value.
+                        If testStepChamfer.Distance.Value.HasValue Then
+                            row.Distance = testStepChamfer.Distance.Value.Value
+                        End If
                         row.DistancePrecision = testStepChamfer.Distance.Precision
                         row.DistanceDeviationType = CInt(testStepChamfer.Distance.Deviation.DeviationType)
                         row.DistanceUnit = testStepChamfer.Distance.Unit.Unit
@@ -113,7 +115,9 @@ Namespace Talratra.Testplan.Common.Project
                             row.DistanceUpperDeviation = testStepChamfer.Distance.Deviation.UpperDeviation.Value
                         End If
 
-                        row.Angle = testStepChamfer.Angle.Value.Value
+                        If testStepChamfer.Angle.Value.HasValue Then
+                            row.Angle = testStepChamfer.Angle.Value.Value
+                        End If
                         row.AnglePrecision = testStepChamfer.Angle.Precision
                         row.AngleDeviationType = CInt(testStepChamfer.Angle.Deviation.DeviationType)
                         row.AngleUnit = testStepChamfer.Angle.Unit.Unit
@@ -152,7 +156,9 @@ Namespace Talratra.Testplan.Common.Project
                         row.OverwriteStampAngle = testStep.OverwriteStampAngle
                         row.Page = testStep.Page
                         row.DimensionType = CInt(testStepDimension.NominalValue.ValueType)
-                        row.NominalValue = testStepDimension.NominalValue.Value.Value
+                        If testStepDimension.NominalValue.Value.HasValue Then
+                            row.NominalValue = testStepDimension.NominalValue.Value.Value
+                        End If
                         row.DeviationType = CInt(testStepDimension.NominalValue.Deviation.DeviationType)
 
                         If testStepDimension.NominalValue.Deviation.LowerDeviation.HasValue Then
@@ -616,8 +622,8 @@ Namespace Talratra.Testplan.Common.Project
                 ' There are three cases. With a type and both limits, a new Deviation holds the
                 ' limits and any ISO text is ignored. With a type and a non-empty ISO text but a
                 ' missing limit, a new Deviation holds the ISO text. With only the type, the
-                ' existing Deviation just gets that type. Without a type, nothing here touches the
-                ' Deviation.
+                ' existing Deviation gets that type and any single stored limit. Without a type,
+                ' nothing here touches the Deviation.
                 If (Not row.IsDeviationTypeNull() AndAlso
                     Not row.IsLowerDeviationValueNull() AndAlso
                     Not row.IsUpperDeviationValueNull()) Then
@@ -647,6 +653,8 @@ Namespace Talratra.Testplan.Common.Project
                     ' This branch keeps the existing Deviation's precision instead of copying the
                     ' nominal one.
                     testStepDimension.NominalValue.Deviation.DeviationType = CType(row.DeviationType, EnumDeviationType)
+                    If (Not row.IsLowerDeviationValueNull()) Then testStepDimension.NominalValue.Deviation.LowerDeviation = row.LowerDeviationValue
+                    If (Not row.IsUpperDeviationValueNull()) Then testStepDimension.NominalValue.Deviation.UpperDeviation = row.UpperDeviationValue
                 End If
 
                 ' Tolerance precision and reference data are applied after the branches above so
@@ -706,6 +714,8 @@ Namespace Talratra.Testplan.Common.Project
 
                 ElseIf (Not row.IsDistanceDeviationTypeNull()) Then
                     testStepChamfer.Distance.Deviation.DeviationType = CType(row.DistanceDeviationType, EnumDeviationType)
+                    If (Not row.IsDistanceLowerDeviationNull()) Then testStepChamfer.Distance.Deviation.LowerDeviation = row.DistanceLowerDeviation
+                    If (Not row.IsDistanceUpperDeviationNull()) Then testStepChamfer.Distance.Deviation.UpperDeviation = row.DistanceUpperDeviation
                 End If
 
                 ' This comes after the branch so that it applies to a replacing Deviation as well.
@@ -725,6 +735,8 @@ Namespace Talratra.Testplan.Common.Project
 
                 ElseIf (Not row.IsAngleDeviationTypeNull()) Then
                     testStepChamfer.Angle.Deviation.DeviationType = CType(row.AngleDeviationType, EnumDeviationType)
+                    If (Not row.IsAngleLowerDeviationNull()) Then testStepChamfer.Angle.Deviation.LowerDeviation = row.AngleLowerDeviation
+                    If (Not row.IsAngleUpperDeviationNull()) Then testStepChamfer.Angle.Deviation.UpperDeviation = row.AngleUpperDeviation
                 End If
 
                 If (Not row.IsAngleTolPrecisionNull()) Then testStepChamfer.Angle.Deviation.Precision = CType(row.AngleTolPrecision, Integer)
