@@ -121,7 +121,10 @@ Public Class SettingsHandler
         If valuesRow IsNot Nothing Then
             ' Values are read with en-US so they match what SetDblValue writes. For example, 1.5
             ' is stored as "1.5", not as "1,5" under a comma-decimal locale.
-            d = Double.Parse(valuesRow.Value, Globalization.CultureInfo.GetCultureInfo("en-US"))
+            If Not Double.TryParse(valuesRow.Value, Globalization.NumberStyles.Float Or Globalization.NumberStyles.AllowThousands, Globalization.CultureInfo.GetCultureInfo("en-US"), d) Then
+                ' return default if value is not parseabe
+                d = DefaultValue
+            End If
         End If
         Return d
     End Function
@@ -255,11 +258,13 @@ Public Class SettingsHandler
             ' precedence over the current values.
             If File.Exists(old) And Not File.Exists([new]) Then File.Copy(old, [new])
 
-            ' The path is updated before reading. If no file exists at the new location, the
-            ' common store stays empty there.
+            ' The new file is read before the path changes, so an unreadable file leaves path and
+            ' values as they were. If no file exists at the new location, the common store stays
+            ' empty there.
+            Dim store As New SettingsStore
+            If File.Exists([new]) Then store.ReadXml([new])
             CommonSettingsPath = NewSettingsPath
-            mCommonSettings = New SettingsStore
-            mCommonSettings.ReadXml(CommonSettingsFileName)
+            mCommonSettings = store
         Catch ex As Exception
         End Try
     End Sub
