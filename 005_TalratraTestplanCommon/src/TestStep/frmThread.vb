@@ -122,6 +122,9 @@ Public Class frmThread
                     If mValueObject Is Nothing Then
                         mValueObject = mNameList.FirstOrDefault(Function(v) v.DisplayName.Equals(CurrentThread.Name, StringComparison.OrdinalIgnoreCase))
                     End If
+                    If mValueObject Is Nothing Then
+                        mValueObject = mNameList.FirstOrDefault(Function(v) v.Id.Equals(CurrentThread.TPIPitch.ToString("N5"), StringComparison.OrdinalIgnoreCase))
+                    End If
 
                     If mValueObject IsNot Nothing Then
                         cmbName.SelectedItem = mValueObject
