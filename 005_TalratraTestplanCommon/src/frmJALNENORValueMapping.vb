@@ -95,6 +95,7 @@ Public Class frmJALNENORValueMapping
             _MappingForm.Save(_Mapping.Mapping)
             _Mapping.RefreshData()
         End If
+        _MappingForm.Dispose()
 
     End Sub
 
@@ -138,6 +139,7 @@ Public Class frmJALNENORValueMapping
             _MappingForm.Save(_Mapping)
             lvMappings.Items.Add(New ValueMappingItem(_Mapping))
         End If
+        _MappingForm.Dispose()
     End Sub
 End Class
 End Namespace
