@@ -25,6 +25,7 @@ Public Class frmListValue
 
     Public Sub Init(value As ListValueDefinition)
         txtDisplayText.Text = value.DisplayName
+        btnOk.Enabled = txtDisplayText.Text.Length > 0
     End Sub
 
     Public Sub Save(value As ListValueDefinition)
