@@ -216,6 +216,8 @@ Public Class frmOptions
             Else
                 vCanceled = True
             End If
+            RemoveHandler vfrmUnlock.RequestPasswordChange, AddressOf Unlock_RequestPasswordChange
+            vfrmUnlock.Dispose()
         Loop Until vValid Or vCanceled
     End Sub
 
