@@ -109,6 +109,7 @@ Public Class frmProperty
             dialog.Save(value)
             lvValues.Items.Add(New Properties.ListValueItem(value))
         End If
+        dialog.Dispose()
     End Sub
 
     Private Sub cmbPropertyType_SelectedIndexChanged(sender As Object, e As EventArgs) Handles cmbPropertyType.SelectedIndexChanged
@@ -163,7 +164,7 @@ Public Class frmProperty
         btnMoveUp.Enabled = (selectedItem IsNot Nothing)
     End Sub
 
-    Private Sub lbValues_SelectedIndexChanged(sender As Object, e As EventArgs)
+    Private Sub lbValues_SelectedIndexChanged(sender As Object, e As EventArgs) Handles lvValues.SelectedIndexChanged
         UpdateButtonStatus()
     End Sub
 
@@ -180,6 +181,7 @@ Public Class frmProperty
                 dialog.Save(value)
                 lvItem.RefreshData()
             End If
+            dialog.Dispose()
         End If
     End Sub
 
