@@ -77,6 +77,13 @@ Public Class frmSelectSymbol
         End If
     End Sub
 
+    Private Sub frmSelectSymbol_Disposed(sender As Object, e As EventArgs) Handles Me.Disposed
+        If mSymbolFont IsNot Nothing Then
+            mSymbolFont.Dispose()
+            mSymbolFont = Nothing
+        End If
+    End Sub
+
     Private Sub frmSelectSymbol_SizeChanged(sender As Object, e As EventArgs) Handles Me.SizeChanged
         If IsLoading = False Then
             If mFormSettingsHandler IsNot Nothing Then
