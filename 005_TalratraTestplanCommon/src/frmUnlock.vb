@@ -55,16 +55,17 @@ Public Class frmUnlock
 
     Private Sub btnChangePassword_Click(sender As Object, e As EventArgs) Handles btnChangePassword.Click
         ' Shares this form's settings handler, but the child saves under its own form name.
-        Dim frm = New frmChangePassword(mFormSettingsHandler)
-        If frm.ShowDialog() = DialogResult.OK Then
-            ' Starts False, so with no handler attached to RequestPasswordChange the change is
-            ' reported as failed.
-            Dim Valid As Boolean
-            RaiseEvent RequestPasswordChange(frm.OldPassword, frm.NewPassword, Valid)
-            If Not Valid Then
-                MessageBox.Show(My.Resources.Msg_ErrorChangePassword, My.Resources.Msg_TitleError, MessageBoxButtons.OK, MessageBoxIcon.Error)
+        Using frm = New frmChangePassword(mFormSettingsHandler)
+            If frm.ShowDialog() = DialogResult.OK Then
+                ' Starts False, so with no handler attached to RequestPasswordChange the change is
+                ' reported as failed.
+                Dim Valid As Boolean
+                RaiseEvent RequestPasswordChange(frm.OldPassword, frm.NewPassword, Valid)
+                If Not Valid Then
+                    MessageBox.Show(My.Resources.Msg_ErrorChangePassword, My.Resources.Msg_TitleError, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                End If
             End If
-        End If
+        End Using
     End Sub
 
     ''' <summary>
