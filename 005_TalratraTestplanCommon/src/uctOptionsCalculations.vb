@@ -119,22 +119,23 @@ Public Class uctOptionsCalculations : Implements IOptionsControl
 
     Private Sub btnNewCalculation_Click(sender As Object, e As EventArgs) Handles btnNewCalculation.Click
 
-        Dim frmCalc As New frmCalculation(mFormSettingsHandler)
-        frmCalc.Init(mSelectedExportType)
+        Using frmCalc As New frmCalculation(mFormSettingsHandler)
+            frmCalc.Init(mSelectedExportType)
 
-        If frmCalc.ShowDialog = DialogResult.OK Then
+            If frmCalc.ShowDialog = DialogResult.OK Then
 
-            Dim calc As New CalculationDefinition
-            calc.Id = Guid.NewGuid
-            calc.ExportType = mSelectedExportType
-            frmCalc.Save(calc)
+                Dim calc As New CalculationDefinition
+                calc.Id = Guid.NewGuid
+                calc.ExportType = mSelectedExportType
+                frmCalc.Save(calc)
 
-            mCalculationSettings.Calculations.Add(calc)
-            ' The item is added to the list directly, without a rebuild. This holds because the
-            ' new calculation always belongs to mSelectedExportType.
-            lvCalculations.Items.Add(New CalculationItem(calc))
+                mCalculationSettings.Calculations.Add(calc)
+                ' The item is added to the list directly, without a rebuild. This holds because the
+                ' new calculation always belongs to mSelectedExportType.
+                lvCalculations.Items.Add(New CalculationItem(calc))
 
-        End If
+            End If
+        End Using
 
     End Sub
 
@@ -145,16 +146,17 @@ Public Class uctOptionsCalculations : Implements IOptionsControl
         Dim listItem = DirectCast(lvCalculations.SelectedItems(0), CalculationItem)
         Dim calc As CalculationDefinition = listItem.Calculation
 
-        Dim frmCalc As New frmCalculation(mFormSettingsHandler)
-        frmCalc.Init(calc)
+        Using frmCalc As New frmCalculation(mFormSettingsHandler)
+            frmCalc.Init(calc)
 
-        If frmCalc.ShowDialog = DialogResult.OK Then
+            If frmCalc.ShowDialog = DialogResult.OK Then
 
-            ' The form writes into the same object held in the settings, so no re-add is needed.
-            frmCalc.Save(calc)
-            listItem.RefreshData()
+                ' The form writes into the same object held in the settings, so no re-add is needed.
+                frmCalc.Save(calc)
+                listItem.RefreshData()
 
-        End If
+            End If
+        End Using
 
     End Sub
 
