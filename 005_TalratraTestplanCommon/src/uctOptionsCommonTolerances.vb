@@ -150,6 +150,10 @@ Public Class uctOptionsCommonTolerances
             End Select
 
             mCommonToleranceSettings.SaveCommonToleranceSet(lSetInfo)
+            ' Replaces the row so it shows the set's new name, dimension class and definition type.
+            Dim lIndex As Integer = lItem.Index
+            lvSets.Items(lIndex) = New SetItem(lSetInfo)
+            lvSets.Items(lIndex).Selected = True
         End If
     End Sub
 
