@@ -61,7 +61,7 @@ Partial Class uctOptionsExportMapping
         Me.tlpColumns.Controls.Add(Me.btnMoveDown, 3, 5)
         Me.tlpColumns.Controls.Add(Me.btnDeleteColumn, 3, 3)
         Me.tlpColumns.Controls.Add(Me.btnEditColumn, 3, 2)
-        Me.tlpColumns.Controls.Add(Me.btnNewColumn, 2, 1)
+        Me.tlpColumns.Controls.Add(Me.btnNewColumn, 3, 1)
         Me.tlpColumns.Controls.Add(Me.lbColumns, 1, 1)
         Me.tlpColumns.Name = "tlpColumns"
         '
