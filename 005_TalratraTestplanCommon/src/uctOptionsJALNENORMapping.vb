@@ -143,14 +143,15 @@ Public Class uctOptionsJALNENORMapping
             ' Mapping. Except compares ValueInfo with its default equality.
             Dim availableValueInfos As List(Of ValueInfo) = allValueInfos.Except(usedValueInfos).ToList
 
-            Dim frm As New frmJALNENORMapping(mFormSettingsHandler)
-            frm.Init(selectedEntry.Mapping, availableValueInfos)
-            If frm.ShowDialog = DialogResult.OK Then
-                ' The dialog writes into the mapping object held by the row. Nothing is persisted
-                ' until Save in admin mode or a settings-change notification.
-                frm.Save(selectedEntry.Mapping)
-                selectedEntry.RefreshData()
-            End If
+            Using frm As New frmJALNENORMapping(mFormSettingsHandler)
+                frm.Init(selectedEntry.Mapping, availableValueInfos)
+                If frm.ShowDialog = DialogResult.OK Then
+                    ' The dialog writes into the mapping object held by the row. Nothing is persisted
+                    ' until Save in admin mode or a settings-change notification.
+                    frm.Save(selectedEntry.Mapping)
+                    selectedEntry.RefreshData()
+                End If
+            End Using
         End If
     End Sub
 
@@ -201,12 +202,13 @@ Public Class uctOptionsJALNENORMapping
 
             Dim availableValueInfos As List(Of ValueInfo) = allValueInfos.Except(usedValueInfos).ToList
 
-            Dim frm As New frmJALNENORParameterMapping(mFormSettingsHandler)
-            frm.Init(selectedEntry.Mapping, availableValueInfos)
-            If frm.ShowDialog = DialogResult.OK Then
-                frm.Save(selectedEntry.Mapping)
-                selectedEntry.RefreshData()
-            End If
+            Using frm As New frmJALNENORParameterMapping(mFormSettingsHandler)
+                frm.Init(selectedEntry.Mapping, availableValueInfos)
+                If frm.ShowDialog = DialogResult.OK Then
+                    frm.Save(selectedEntry.Mapping)
+                    selectedEntry.RefreshData()
+                End If
+            End Using
         End If
     End Sub
 
