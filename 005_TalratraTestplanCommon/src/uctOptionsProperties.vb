@@ -110,6 +110,7 @@ Public Class uctOptionsProperties
             wrapper.Selected = True
             mPropertySettingsHandler.Save()
         End If
+        frmProperty.Dispose()
         UpdateButtonStatus()
     End Sub
 
@@ -129,6 +130,7 @@ Public Class uctOptionsProperties
                 wrapper.RefreshData()
                 mPropertySettingsHandler.Save()
             End If
+            frmProperty.Dispose()
         End If
     End Sub
 
