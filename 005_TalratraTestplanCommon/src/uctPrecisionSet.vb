@@ -63,6 +63,7 @@ Public Class uctPrecisionSet
             mRows.Add(NewRow)
             Call RefreshListView(NewRow)
         End If
+        f.Dispose()
     End Sub
 
     Private Sub btnEdit_Click(sender As Object, e As EventArgs) Handles btnEdit.Click
@@ -78,6 +79,7 @@ Public Class uctPrecisionSet
             Row.Deviation = f.Deviation
             Call RefreshListView(Row)
         End If
+        f.Dispose()
 
     End Sub
 
