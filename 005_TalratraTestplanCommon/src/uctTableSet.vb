@@ -51,6 +51,7 @@ Public Class uctTableSet
             mRows.Add(NewRow)
             Call RefreshListView(NewRow)
         End If
+        f.Dispose()
     End Sub
 
     Private Sub btnEdit_Click(sender As Object, e As EventArgs) Handles btnEdit.Click
@@ -69,6 +70,7 @@ Public Class uctTableSet
             Row.UpperDeviation = f.Deviation        'Use symetric tolerances
             Call RefreshListView(Row)
         End If
+        f.Dispose()
 
     End Sub
 
