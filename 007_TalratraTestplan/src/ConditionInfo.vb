@@ -75,7 +75,7 @@ Public Class ConditionInfo
 
     ''' <summary>
     ''' Counts runs of characters that parse as a number. The character that breaks a run is
-    ''' dropped, not used to start the next run. A run may not end in "-", so "10-20" and "10x20"
+    ''' dropped unless it parses as a number itself, in which case it starts the next run. A run may not end in "-", so "10-20" and "10x20"
     ''' both count 2.
     ''' </summary>
     Private Function ValueCount(ByVal Text As String) As Boolean
@@ -94,8 +94,13 @@ Public Class ConditionInfo
                 If (PrevNumeric = True) Then
                     NumericValueCount += 1
                 End If
-                PrevNumeric = False
-                s = ""
+                If (IsNumeric(c) And Not (c.EndsWith("-"))) Then
+                    PrevNumeric = True
+                    s = c
+                Else
+                    PrevNumeric = False
+                    s = ""
+                End If
             End If
         Next
         If (PrevNumeric = True) Then
