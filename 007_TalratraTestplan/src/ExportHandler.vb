@@ -139,23 +139,26 @@ Public Class ExportHandler
     If ExportOptions.CreatePDF Then
       'additional ouput
       tmpFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(tmpTargetFile), System.IO.Path.GetFileNameWithoutExtension(tmpTargetFile) & ".pdf")
-      PDFFileTarget = tmpFile
-      Me.ExportPDF(tmpFile, True)
+      If Me.ExportPDF(tmpFile, True) Then
+        PDFFileTarget = tmpFile
+      End If
     End If
 
     If ExportOptions.CreatePDFSource Then
       'additional ouput
       tmpFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(mInventorApplication.ActiveDocument.FullFileName), System.IO.Path.GetFileNameWithoutExtension(tmpTargetFile) & ".pdf")
-      PDFFileSource = tmpFile
-      Me.ExportPDF(tmpFile, True)
+      If Me.ExportPDF(tmpFile, True) Then
+        PDFFileSource = tmpFile
+      End If
     End If
 
     If ExportOptions.ExportAuthorData Then
       Dim oDocument = mInventorApplication.ActiveDocument
       tmpFile = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(tmpTargetFile), System.IO.Path.GetFileNameWithoutExtension(tmpTargetFile) & "_Author" & ".pdf")
-      PDFFileAuthor = tmpFile
       ' Only the author copy hides the marker layer; the other copies show it.
-      Me.ExportPDF(tmpFile, True, True)
+      If Me.ExportPDF(tmpFile, True, True) Then
+        PDFFileAuthor = tmpFile
+      End If
     End If
   End Sub
 
@@ -255,17 +258,20 @@ Public Class ExportHandler
   ''' </summary>
   Private Function ExportPDF(FileName As String, Silent As Boolean, HideSymbols As Boolean) As Boolean
     Dim tmpSuccess As Boolean = False
+    Dim oLayerVisibility As Boolean = False
+    Dim tmpLayerChanged As Boolean = False
+    Dim oDrawingDocument As DrawingDocument = Nothing
     Try
       ' The translator add-in is looked up by its fixed id.
       Dim oTranslator As TranslatorAddIn = mInventorApplication.ApplicationAddIns.ItemById("{0AC6FD96-2F4D-42CE-8BE0-8AEA580399E4}")
       Dim oDocument As Document = mInventorApplication.ActiveDocument
       ' The layer's visibility is kept so it can be restored once the copy is written.
-      Dim oLayerVisibility As Boolean = False
       ' A document that is not a drawing fails this cast and ends in the error branch.
-      Dim oDrawingDocument = DirectCast(oDocument, DrawingDocument)
+      oDrawingDocument = DirectCast(oDocument, DrawingDocument)
       Dim oLayer = mStampHandler.GetLayer(oDrawingDocument)
       If oLayer IsNot Nothing Then
         oLayerVisibility = oLayer.Visible
+        tmpLayerChanged = True
         ' The visibility is set with each sheet active in turn, and the sheet that was active is
         ' reactivated afterwards.
         Dim tmpActiveSheet = oDrawingDocument.ActiveSheet
@@ -299,6 +305,20 @@ Public Class ExportHandler
       End If
       tmpSuccess = True
     Catch ex As Exception
+      If tmpLayerChanged Then
+        Try
+          Dim tmpLayer = mStampHandler.GetLayer(oDrawingDocument)
+          If tmpLayer IsNot Nothing Then
+            Dim tmpSheet = oDrawingDocument.ActiveSheet
+            For Each oSheet As Sheet In oDrawingDocument.Sheets
+              oSheet.Activate()
+              tmpLayer.Visible = oLayerVisibility
+            Next
+            tmpSheet.Activate()
+          End If
+        Catch
+        End Try
+      End If
       If Not Silent Then
         ' The resource text holds "{\n}" and "{ERROR}" placeholders, which are replaced with a
         ' line break and the exception message.
