@@ -15,7 +15,6 @@ Public Class FilePropertyHandler
         ' property is created below instead of updated.
         Try
             userDefProp = usDefined.Item(Name)
-            userDefProp.Value = Value
         Catch ex As Exception
 
         End Try
@@ -23,6 +22,8 @@ Public Class FilePropertyHandler
         If userDefProp Is Nothing Then
             ' Add takes the value first and the name second.
             userDefProp = usDefined.Add(Value, Name)
+        Else
+            userDefProp.Value = Value
         End If
     End Sub
 
