@@ -82,7 +82,7 @@ Public Class PatternCalculationInfo
 
         Dim Result As New System.Text.StringBuilder
         Dim IsInPattern = False
-        For Each c As Char In Text
+        For Each c As Char In If(Text, "")
             Select Case Char.ToUpperInvariant(c).ToString
                 Case "{"
                     IsInPattern = True
