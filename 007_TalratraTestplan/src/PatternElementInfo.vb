@@ -21,7 +21,7 @@ Public Class PatternElementInfo
     Public Property TargetValue As Common.TestStep.TestStepValueInfo = Nothing
 
     Public Function Clone() As PatternElementInfo
-        Return New PatternElementInfo With {.Name = Name, .Exported = Exported, .Quantity = Quantity, .Position = Position, .Tolerance = Tolerance, .TargetValue = TargetValue}
+        Return New PatternElementInfo With {.Name = Name, .Exported = Exported, .Quantity = Quantity, .Position = Position, .Tolerance = Tolerance, .DimensionClass = DimensionClass, .TargetValue = TargetValue}
     End Function
 
 End Class
