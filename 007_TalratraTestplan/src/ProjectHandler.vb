@@ -655,13 +655,14 @@ Public Class ProjectHandler
         If lMatchingList.Count = 0 Then
             Exit Sub
         ElseIf lMatchingList.Count > 1 Then
-            Dim lFrm As New frmPatternSelector
+            Using lFrm As New frmPatternSelector
 
-            lFrm.Init(lMatchingList, Text)
-            If lFrm.ShowDialog() = DialogResult.Cancel Then
-                Exit Sub
-            End If
-            lPattern = lFrm.SelectedPattern
+                lFrm.Init(lMatchingList, Text)
+                If lFrm.ShowDialog() = DialogResult.Cancel Then
+                    Exit Sub
+                End If
+                lPattern = lFrm.SelectedPattern
+            End Using
         End If
 
         If lPattern Is Nothing Then
