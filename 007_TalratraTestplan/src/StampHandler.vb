@@ -1093,6 +1093,7 @@ Public Class StampHandler
                 oinfo = mObjectCache2.Where(Function(o) o.Number = StampNumber AndAlso o.TypeKey = testplanTypeString).FirstOrDefault
                 If Not oinfo Is Nothing Then
                     Dim DrawingElement As Object = oinfo.InventorObject
+                    NumberAttribute = "NUMBER"
 
                     ' Table numbers are stored on the table as "NUMBER_column.row". The cell name
                     ' is used only if that attribute exists, and "NUMBER" otherwise. Feature
