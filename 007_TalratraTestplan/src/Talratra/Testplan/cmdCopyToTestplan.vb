@@ -38,10 +38,10 @@ Namespace Talratra.Testplan
                 ' afterwards. UpdateButtonState and the ribbon setup both read this property, so
                 ' the first of them triggers creation.
                 If m_CmdDef Is Nothing Then
-                    ' This button is registered as query-only, while the other commands are
-                    ' created as shape-edit commands.
+                    ' This button is registered as a shape-edit command, like the other
+                    ' commands.
                     m_CmdDef = CreateButton(m_InvApp, False, My.Resources.Cmd_CopyToTestplan_Name,
-                        "TALRATRA:InventorTestplanAutomation:CmdCopyToTestplan", CommandTypesEnum.kQueryOnlyCmdType,
+                        "TALRATRA:InventorTestplanAutomation:CmdCopyToTestplan", CommandTypesEnum.kShapeEditCmdType,
                         mAddInCLSIDString, My.Resources.Cmd_CopyToTestplan_Description,
                         My.Resources.Cmd_CopyToTestplan_Description, My.Resources.VDA_Copy,
                         My.Resources.VDA_Copy, ButtonDisplayEnum.kDisplayTextInLearningMode)
