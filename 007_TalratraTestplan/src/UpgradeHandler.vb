@@ -98,9 +98,9 @@ Public Class UpgradeHandler
 								If Stamp IsNot Nothing Then
 									CreateTestStep(TestplanType, RtTableCell, iSheet, NumberInfo)
 								Else
-									' Without a stamp, the cell's whole attribute is removed,
-									' not only this type's entry.
-									AttributeHelper.DeleteAttribute(table, key)
+									' Without a stamp, only this type's entry is removed from
+									' the cell's attribute.
+									DeleteNumber(table, TestplanType.Key, key, NumberInfo.Number)
 								End If
 							End If
 						Next
