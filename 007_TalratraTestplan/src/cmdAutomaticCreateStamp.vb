@@ -235,7 +235,14 @@ Friend Class cmdAutomaticCreateStamp
                     ' One transaction per stamp, so each stamp is its own undo step.
                     lTransaction = mTransactionManager.StartTransaction(cd.ActiveDocument, My.Resources.Cmd_CreateStamps_Name)
 
-                    mStampHandler.InsertStamp(lNewDrawingElement, True)
+                    Try
+                        mStampHandler.InsertStamp(lNewDrawingElement, True)
+                    Catch
+                        lTransaction.Abort()
+                        cd.ScreenUpdating = True
+                        lActiveSheet.Activate()
+                        Throw
+                    End Try
 
                     lTransaction.End()
                 Next
