@@ -38,135 +38,147 @@ Friend Class cmdCopyToTestplan
     ''' </summary>
     Public Overrides Sub ExecuteCommand()
         ' Bild-Formular anzeigen
-        Dim p As New frmCopy
-        Dim imageNumber As Integer
-        If p.ShowDialog = DialogResult.OK Then
-            Dim activePage As Integer
-            ' Testspan-Typen merken
-            Dim activeTestplanType = TestplanTypeHandler.Instance.ActiveType
-            Dim sourceTestplanType = p.SelectedSourceTestplan
-            Dim targetTestplanType = p.SelectedTargetTestplan
+        Using p As New frmCopy
+            Dim imageNumber As Integer
+            If p.ShowDialog = DialogResult.OK Then
+                Dim activePage As Integer
+                ' Testspan-Typen merken
+                Dim activeTestplanType = TestplanTypeHandler.Instance.ActiveType
+                Dim sourceTestplanType = p.SelectedSourceTestplan
+                Dim targetTestplanType = p.SelectedTargetTestplan
 
-            ' Schreiben von Bildschirmmeldungen deaktivieren
-            cd.ScreenUpdating = False
+                ' Schreiben von Bildschirmmeldungen deaktivieren
+                cd.ScreenUpdating = False
+                Dim t As Transaction = Nothing
+                Dim activeSheet As Sheet = Nothing
+                Try
 
-            ' Transaktion starten
-            Dim t As Transaction = mTransactionManager.StartTransaction(cd.ActiveDocument, My.Resources.Cmd_Delete_Name)
+                    ' Transaktion starten
+                    t = mTransactionManager.StartTransaction(cd.ActiveDocument, My.Resources.Cmd_Delete_Name)
 
-            ' Gewünschten Testplan-Typ einstellen
-            TestplanTypeHandler.Instance.ActiveType = targetTestplanType
-            mApplication.StampHandler.UpdateStampCache()
-            mApplication.StampHandler.UpdateSketchedSymbolDefinitionCache()
-            mApplication.StampHandler.UpdateObjectCache()
+                    ' Gewünschten Testplan-Typ einstellen
+                    TestplanTypeHandler.Instance.ActiveType = targetTestplanType
+                    mApplication.StampHandler.UpdateStampCache()
+                    mApplication.StampHandler.UpdateSketchedSymbolDefinitionCache()
+                    mApplication.StampHandler.UpdateObjectCache()
 
-            ' Runs once, before the sheet loop, while the target type is active and its caches
-            ' have just been rebuilt, so the copies inserted below are not deleted again.
-            mStampHandler.DeleteAll()
+                    ' Runs once, before the sheet loop, while the target type is active and its caches
+                    ' have just been rebuilt, so the copies inserted below are not deleted again.
+                    mStampHandler.DeleteAll()
 
-            ' Ursprüngliche aktive Seite merken
-            Dim activeSheet = CType(cd.ActiveDocument, DrawingDocument).ActiveSheet
+                    ' Ursprüngliche aktive Seite merken
+                    activeSheet = CType(cd.ActiveDocument, DrawingDocument).ActiveSheet
 
 
-            Dim sheets As List(Of Sheet) = SheetHandler.GetSheetList(CType(cd.ActiveDocument, DrawingDocument))
+                    Dim sheets As List(Of Sheet) = SheetHandler.GetSheetList(CType(cd.ActiveDocument, DrawingDocument))
 
-            ' On each sheet the type is switched twice: first to the source type to collect
-            ' stamps, then to the target type to insert copies. Each switch is followed by the
-            ' three cache updates.
-            For Each s As Sheet In sheets
-                ' Gewünschten Testplan-Typ einstellen
-                TestplanTypeHandler.Instance.ActiveType = sourceTestplanType
-                ' Despite its name, targetType holds the source type's key here; it is compared
-                ' with each symbol's TESTPLANTYPE attribute.
-                Dim targetType As String = TestplanTypeHandler.Instance.ActiveType.Key
+                    ' On each sheet the type is switched twice: first to the source type to collect
+                    ' stamps, then to the target type to insert copies. Each switch is followed by the
+                    ' three cache updates.
+                    For Each s As Sheet In sheets
+                        ' Gewünschten Testplan-Typ einstellen
+                        TestplanTypeHandler.Instance.ActiveType = sourceTestplanType
+                        ' Despite its name, targetType holds the source type's key here; it is compared
+                        ' with each symbol's TESTPLANTYPE attribute.
+                        Dim targetType As String = TestplanTypeHandler.Instance.ActiveType.Key
 
-                ' The sheet must be active before GetActivePage reads the page number from the
-                ' application.
-                s.Activate()
-                ' Seiten-Nummer ermitteln
-                activePage = PageHelper.GetActivePage(mApplication.InventorApplication)
+                        ' The sheet must be active before GetActivePage reads the page number from the
+                        ' application.
+                        s.Activate()
+                        ' Seiten-Nummer ermitteln
+                        activePage = PageHelper.GetActivePage(mApplication.InventorApplication)
 
-                ' Testplan laden
-                Dim prj = mApplication.ProjectHandler.GetProject()
+                        ' Testplan laden
+                        Dim prj = mApplication.ProjectHandler.GetProject()
 
-                ' Bildliste laden
-                mApplication.StampHandler.UpdateStampCache()
-                mApplication.StampHandler.UpdateSketchedSymbolDefinitionCache()
-                mApplication.StampHandler.UpdateObjectCache
+                        ' Bildliste laden
+                        mApplication.StampHandler.UpdateStampCache()
+                        mApplication.StampHandler.UpdateSketchedSymbolDefinitionCache()
+                        mApplication.StampHandler.UpdateObjectCache
 
-                Dim copyInfos As New List(Of CopyInfo)
+                        Dim copyInfos As New List(Of CopyInfo)
 
-                ' Bilder für Kopie suchen
-                For Each s1 As SketchedSymbol In s.SketchedSymbols
-                    ' Case-insensitive prefix match; sketched symbols without the prefix are not
-                    ' stamps and are ignored.
-                    If s1.Name.ToUpper.StartsWith("VDA_Stamp_".ToUpper) Then
-                        Dim stampType As String = AttributeHelper.GetStringValue("TESTPLANTYPE", s1)
-                        If stampType = targetType Then
+                        ' Bilder für Kopie suchen
+                        For Each s1 As SketchedSymbol In s.SketchedSymbols
+                            ' Case-insensitive prefix match; sketched symbols without the prefix are not
+                            ' stamps and are ignored.
+                            If s1.Name.ToUpper.StartsWith("VDA_Stamp_".ToUpper) Then
+                                Dim stampType As String = AttributeHelper.GetStringValue("TESTPLANTYPE", s1)
+                                If stampType = targetType Then
 
-                            imageNumber = AttributeHelper.GetIntValue("NUMBER", s1)
-                            ' Bild suchen
-                            Dim de = mApplication.StampHandler.GetDrawingElement(imageNumber, stampType)
-                            ' A stamp with no matching drawing element is still copied, using an
-                            ' empty DrawingElement.
-                            If de Is Nothing Then de = New DrawingElement
+                                    imageNumber = AttributeHelper.GetIntValue("NUMBER", s1)
+                                    ' Bild suchen
+                                    Dim de = mApplication.StampHandler.GetDrawingElement(imageNumber, stampType)
+                                    ' A stamp with no matching drawing element is still copied, using an
+                                    ' empty DrawingElement.
+                                    If de Is Nothing Then de = New DrawingElement
 
-                            Dim info As New CopyInfo
-                            info.DrawingElement = de
+                                    Dim info As New CopyInfo
+                                    info.DrawingElement = de
 
-                            ' -1 means no page number, so the first test step with that number on
-                            ' any page is used.
-                            If activePage = -1 Then
-                                info.TestStep = prj.TestSteps.FirstOrDefault(Function(t1) t1.Number = imageNumber)
-                            Else
-                                info.TestStep = prj.TestSteps.FirstOrDefault(Function(t1) t1.Number = imageNumber AndAlso t1.Page = activePage)
+                                    ' -1 means no page number, so the first test step with that number on
+                                    ' any page is used.
+                                    If activePage = -1 Then
+                                        info.TestStep = prj.TestSteps.FirstOrDefault(Function(t1) t1.Number = imageNumber)
+                                    Else
+                                        info.TestStep = prj.TestSteps.FirstOrDefault(Function(t1) t1.Number = imageNumber AndAlso t1.Page = activePage)
+                                    End If
+
+                                    ' Stamps without a matching test step in the project are not copied.
+                                    If info.TestStep IsNot Nothing Then copyInfos.Add(info)
+
+                                End If
                             End If
+                        Next
 
-                            ' Stamps without a matching test step in the project are not copied.
-                            If info.TestStep IsNot Nothing Then copyInfos.Add(info)
+                        ' The target type must be active again before CopyTestStep and InsertStamp run.
+                        TestplanTypeHandler.Instance.ActiveType = targetTestplanType
+                        targetType = TestplanTypeHandler.Instance.ActiveType.Key
+                        mApplication.StampHandler.UpdateStampCache()
+                        mApplication.StampHandler.UpdateSketchedSymbolDefinitionCache()
+                        mApplication.StampHandler.UpdateObjectCache()
 
-                        End If
+                        ' Bilder kopieren
+                        For Each i As CopyInfo In copyInfos
+                            ' Neuen TestStep anlegen an aktuellen TestStep kopieren
+                            Dim ts = mApplication.ProjectHandler.CopyTestStep(i.TestStep)
+
+                            ' Bild kopieren
+                            mApplication.StampHandler.InsertStamp(ts, i.DrawingElement)
+                        Next
+                    Next
+
+                    ' Replaces the target's project parameters with copies of the source's; an empty
+                    ' source list leaves the target with none.
+                    If p.CopyProjectParameter Then
+                        Dim sourcePrj = mApplication.ProjectHandler.GetProject(sourceTestplanType.Key)
+                        Dim targetPrj = mApplication.ProjectHandler.GetProject(targetTestplanType.Key)
+                        targetPrj.ProjectParameters.Clear()
+                        targetPrj.ProjectParameters.AddRange(sourcePrj.ProjectParameters.Select(Function(p1) p1.Copy).ToArray)
+                        mApplication.ProjectHandler.SaveProject(targetPrj, targetTestplanType.Key)
                     End If
-                Next
 
-                ' The target type must be active again before CopyTestStep and InsertStamp run.
-                TestplanTypeHandler.Instance.ActiveType = targetTestplanType
-                targetType = TestplanTypeHandler.Instance.ActiveType.Key
-                mApplication.StampHandler.UpdateStampCache()
-                mApplication.StampHandler.UpdateSketchedSymbolDefinitionCache()
-                mApplication.StampHandler.UpdateObjectCache()
+                Catch
+                    If t IsNot Nothing Then
+                        t.Abort()
+                        t = Nothing
+                    End If
+                    Throw
+                Finally
+                    ' Testplan-Typ wieder auf Ursprungswert zurücksetzen
+                    TestplanTypeHandler.Instance.ActiveType = activeTestplanType
 
-                ' Bilder kopieren
-                For Each i As CopyInfo In copyInfos
-                    ' Neuen TestStep anlegen an aktuellen TestStep kopieren
-                    Dim ts = mApplication.ProjectHandler.CopyTestStep(i.TestStep)
+                    ' Zuletzt aktive Seite wieder aktivieren
+                    If activeSheet IsNot Nothing Then activeSheet.Activate()
 
-                    ' Bild kopieren
-                    mApplication.StampHandler.InsertStamp(ts, i.DrawingElement)
-                Next
-            Next
+                    ' Transaktion beenden
+                    If t IsNot Nothing Then t.End()
 
-            ' Replaces the target's project parameters with copies of the source's; an empty
-            ' source list leaves the target with none.
-            If p.CopyProjectParameter Then
-                Dim sourcePrj = mApplication.ProjectHandler.GetProject(sourceTestplanType.Key)
-                Dim targetPrj = mApplication.ProjectHandler.GetProject(targetTestplanType.Key)
-                targetPrj.ProjectParameters.Clear()
-                targetPrj.ProjectParameters.AddRange(sourcePrj.ProjectParameters.Select(Function(p1) p1.Copy).ToArray)
-                mApplication.ProjectHandler.SaveProject(targetPrj, targetTestplanType.Key)
+                    ' Aktualisierung des Bildschirms wieder freigeben
+                    cd.ScreenUpdating = True
+                End Try
             End If
-
-            ' Testplan-Typ wieder auf Ursprungswert zurücksetzen
-            TestplanTypeHandler.Instance.ActiveType = activeTestplanType
-
-            ' Zuletzt aktive Seite wieder aktivieren
-            If activeSheet IsNot Nothing Then activeSheet.Activate()
-
-            ' Transaktion beenden
-            t.End()
-
-            ' Aktualisierung des Bildschirms wieder freigeben
-            cd.ScreenUpdating = True
-        End If
+        End Using
     End Sub
 
 End Class
