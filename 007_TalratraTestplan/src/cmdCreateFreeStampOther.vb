@@ -11,7 +11,7 @@ Friend Class cmdCreateFreeStampOther
     Private mStampHandler As StampHandler
     Private mApplication As AddInApplication
     Private mFormSettingsHandler As Common.Forms.SettingsHandler
-    Private mInteractionEvents As InteractionEvents
+    Private WithEvents mInteractionEvents As InteractionEvents
 
     Private WithEvents mMouseEvents As MouseEvents
 
@@ -43,16 +43,23 @@ Friend Class cmdCreateFreeStampOther
 
         result = f.ShowDialog
         ' Only Cancel stops here; every other result continues with the selected type.
-        If result = DialogResult.Cancel Then Exit Sub
+        If result = DialogResult.Cancel Then
+            f.Dispose()
+            Exit Sub
+        End If
 
         ' Does nothing while the stamp wizard's transaction is open.
-        If mTransactionManager.CurrentTransaction.DisplayName = My.Resources.Cmd_WizardCreateStamp_Name Then Exit Sub
+        If mTransactionManager.CurrentTransaction.DisplayName = My.Resources.Cmd_WizardCreateStamp_Name Then
+            f.Dispose()
+            Exit Sub
+        End If
 
         Dim t As Transaction = mTransactionManager.StartTransaction(cd.ActiveDocument, My.Resources.Cmd_CreateIndependentStampValue_Name)
         mStampHandler.UpdateStampCache()
         mStampHandler.UpdateSketchedSymbolDefinitionCache()
         ' The test step type comes from the dialog's selection.
         mStampHandler.InsertStamp(elm, False, f.SelectedTestStepType)
+        f.Dispose()
 
         ' The click handler moves the first selected item; with nothing selected there is nothing
         ' to place and the transaction ends at once.
@@ -62,7 +69,7 @@ Friend Class cmdCreateFreeStampOther
             mMouseEvents.MouseMoveEnabled = True
             mInteractionEvents.Start()
             EndCommand = False
-            ' Pumps messages until the click handler sets EndCommand, keeping the transaction open
+            ' Pumps messages until the click or terminate handler sets EndCommand, keeping the transaction open
             ' so insert and move form one step.
             Do
                 System.Windows.Forms.Application.DoEvents()
@@ -94,6 +101,10 @@ Friend Class cmdCreateFreeStampOther
         Catch ex As Exception
 
         End Try
+        EndCommand = True
+    End Sub
+
+    Private Sub mInteractionEvents_OnTerminate() Handles mInteractionEvents.OnTerminate
         EndCommand = True
     End Sub
 
