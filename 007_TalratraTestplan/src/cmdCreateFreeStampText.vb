@@ -7,7 +7,7 @@ Imports Talratra.Testplan.Common
 Friend Class cmdCreateFreeStampText
     Inherits Command
     Private mStampHandler As StampHandler
-    Private mInteractionEvents As InteractionEvents
+    Private WithEvents mInteractionEvents As InteractionEvents
 
     Private WithEvents mMouseEvents As MouseEvents
 
@@ -83,6 +83,13 @@ Friend Class cmdCreateFreeStampText
         Catch ex As Exception
 
         End Try
+        EndCommand = True
+    End Sub
+
+    ''' <summary>
+    ''' Ends the wait when the interaction is terminated without a click (Escape or another command).
+    ''' </summary>
+    Private Sub mInteractionEvents_OnTerminate() Handles mInteractionEvents.OnTerminate
         EndCommand = True
     End Sub
 End Class
