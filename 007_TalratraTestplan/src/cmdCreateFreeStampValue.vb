@@ -37,11 +37,12 @@ Friend Class cmdCreateFreeStampValue
         ' to place and the transaction ends at once.
         If cd.ActiveDocument.SelectSet.Count > 0 Then
             mInteractionEvents = cd.CommandManager.CreateInteractionEvents
+            AddHandler mInteractionEvents.OnTerminate, AddressOf mInteractionEvents_OnTerminate
             mMouseEvents = mInteractionEvents.MouseEvents
             mMouseEvents.MouseMoveEnabled = True
             mInteractionEvents.Start()
             EndCommand = False
-            ' Pumps messages until the click handler sets EndCommand, keeping the transaction open
+            ' Pumps messages until the click or terminate handler sets EndCommand, keeping the transaction open
             ' so insert and move form one step.
             Do
                 System.Windows.Forms.Application.DoEvents()
@@ -73,6 +74,10 @@ Friend Class cmdCreateFreeStampValue
         Catch ex As Exception
 
         End Try
+        EndCommand = True
+    End Sub
+
+    Private Sub mInteractionEvents_OnTerminate()
         EndCommand = True
     End Sub
 
