@@ -134,6 +134,10 @@ Friend Class cmdCreateStamp
                             firstElement = SettingsHandler.GetHandler.MultiSelectAutonumber
                         Catch ex As CancelProcessException
                             Exit For
+                        Catch
+                            mStampHandler.EndStampProcess()
+                            t.Abort()
+                            Throw
                         End Try
                     Next
                     mStampHandler.EndStampProcess()
