@@ -71,6 +71,7 @@ Class cmdCreateTable
                 Dim transaction = mTransactionManager.StartTransaction(mInventorApplication.ActiveDocument, My.Resources.Cmd_CreateIndependentStampValue_Name)
 
                 mInteractionEvents = mInventorApplication.CommandManager.CreateInteractionEvents
+                AddHandler mInteractionEvents.OnTerminate, Sub() EndCommand = True
                 mMouseEvents = mInteractionEvents.MouseEvents
                 mMouseEvents.MouseMoveEnabled = True
 
@@ -78,7 +79,7 @@ Class cmdCreateTable
                 EndCommand = False
 
                 ' This loop pumps messages so Inventor stays responsive. ExecuteCommand blocks
-                ' here until a mouse click sets EndCommand.
+                ' here until a mouse click or the end of the interaction sets EndCommand.
                 Do
                     Application.DoEvents()
                 Loop While EndCommand = False
@@ -104,7 +105,7 @@ Class cmdCreateTable
 
             CreateTable(point)
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, My.Resources.Cmd_CreateTable_Name, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
         EndCommand = True
     End Sub
