@@ -91,6 +91,8 @@ Class cmdEditStamp
                         ' them in millimetres. For example, (2.5, 4.0) is stored as (25, 40).
                         testStep.StampPosition = New Common.PointD(newPosition.X * 10, newPosition.Y * 10)
                         mApplication.ProjectHandler.SaveTestStep(testStep, mProject)
+                    Else
+                        Return
                     End If
 
                     '*** Display editFormTestStep.
