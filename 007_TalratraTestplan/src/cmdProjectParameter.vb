@@ -37,14 +37,15 @@ Class cmdProjectParameter
 
     Public Overrides Sub ExecuteCommand()
         Dim testplanProject As Common.Project.Project = mApplication.ProjectHandler.GetProject
-        Dim frm = New frmProjectParameter(True, mFormSettingsHandler)
-        ' The dialog raises RefreshParameter with its parameter list. The handler below passes
-        ' that list on to the project handler.
-        AddHandler frm.RefreshParameter, AddressOf RefreshParameter
-        frm.Init(testplanProject.ProjectParameters)
-        If frm.ShowDialog = DialogResult.OK Then
-            mApplication.ProjectHandler.SaveProject(testplanProject)
-        End If
+        Using frm As New frmProjectParameter(True, mFormSettingsHandler)
+            ' The dialog raises RefreshParameter with its parameter list. The handler below passes
+            ' that list on to the project handler.
+            AddHandler frm.RefreshParameter, AddressOf RefreshParameter
+            frm.Init(testplanProject.ProjectParameters)
+            If frm.ShowDialog = DialogResult.OK Then
+                mApplication.ProjectHandler.SaveProject(testplanProject)
+            End If
+        End Using
     End Sub
 
     Private Function RefreshParameter(parameterList As List(Of ProjectParameter)) As frmProjectParameter.RefreshParameterEventHandler
