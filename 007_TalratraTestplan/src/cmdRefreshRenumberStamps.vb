@@ -72,8 +72,8 @@ Friend Class cmdRefreshRenumberStamps
 
         'Aktuallsieren von allen Objekten in einer ForSchleife über alle Objekte in Liste
         i = 0
-        ' The first exception ends the loop without a message. Stamps after it keep their old
-        ' numbers.
+        ' The first exception ends the loop, rolls back the whole renumbering and shows a
+        ' message.
         Try
             For Each oSketchedSymbol In StampList
                 ' Numbers start at 1. Example: the third stamp after sorting gets 3.
@@ -83,7 +83,10 @@ Friend Class cmdRefreshRenumberStamps
                 mStampHandler.RefreshStamp(oSketchedSymbol, i, SettingsHandler.GetHandler.RefreshStampData)
             Next
         Catch ex As Exception
-            'NOP
+            oTransaction.Abort()
+            oActiveSheet.Activate()   ' Aktives Blatt wieder aktivieren 
+            MsgBox(ex.Message, MsgBoxStyle.Exclamation)
+            Exit Sub
         Finally
             mStampHandler.RefreshRenumberActive = False
         End Try
