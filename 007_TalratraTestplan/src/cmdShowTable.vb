@@ -57,6 +57,7 @@ Class cmdShowTable
         projectView.ShowDialog()
         ' ShowDialog blocks, so every edit arrives while the handler is attached.
         RemoveHandler projectView.TestStepChanged, AddressOf TableView_TestStepChanged
+        projectView.Dispose()
     End Sub
 
     ''' <summary>
@@ -76,7 +77,7 @@ Class cmdShowTable
 
     ''' <summary>
     ''' Numbers are compared with those captured when the project was loaded, and the cache is
-    ''' never updated here. A step missing from it throws KeyNotFoundException.
+    ''' refreshed after each change. A step missing from it throws KeyNotFoundException.
     ''' </summary>
     Private Sub TableView_TestStepChanged(ByVal teststep As Common.TestStep.TestStepBase)
         Dim originalTsNumber As Object = mNumberCache(teststep)
@@ -91,6 +92,10 @@ Class cmdShowTable
             ' Other stamps shift only when the save succeeds.
             mApplication.StampHandler.IncremetStampNumbers(teststep.Number, CInt(originalTsNumber))
         End If
+        mProject.TestSteps.ForEach(
+            Sub(t As Common.TestStep.TestStepBase)
+                mNumberCache(t) = t.Number
+            End Sub)
 
         If originalTsNumber <> teststep.Number Then
             mApplication.StampHandler.UpdateStampNumber(-1, teststep.Number)
