@@ -30,6 +30,8 @@ Friend Class cmdWizardCreateStamp
     ''' </summary>
     Protected Overrides Sub ButtonDefinition_OnExecute(ByVal context As NameValueMap)
         If mCommandIsRunning = True Then
+            mMainTransaction.Abort()
+            CType(cd.ActiveDocument, Document).Update()
             StopCommand()
         End If
         StartCommand()
