@@ -17,7 +17,7 @@ Public NotInheritable Class frmInfo
     Private mFormSettingsHandler As Talratra.Testplan.Common.Forms.SettingsHandler
 
     ' Name of this Form
-    Private Const FORM_NAME As String = "Inventor.Maintenance"
+    Private Const FORM_NAME As String = "Inventor.Info"
 
     ' LicEXT object
     Private mLicenseManager As Norverio.Common.LicenseManager
