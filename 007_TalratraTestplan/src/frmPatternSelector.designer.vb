@@ -76,7 +76,7 @@ Partial Class frmPatternSelector
         '
         'frmPatternSelector
         '
-        Me.AcceptButton = Me.btnCancel
+        Me.AcceptButton = Me.btnOK
         resources.ApplyResources(Me, "$this")
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.CancelButton = Me.btnCancel
