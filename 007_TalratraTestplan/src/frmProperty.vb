@@ -95,6 +95,7 @@ Public Class frmProperty
                 numRowIndex.Value = GetNextIndex()
             End If
         End If
+        dlg.Dispose()
         EnableButtons()
     End Sub
 
