@@ -179,23 +179,24 @@ Public Class frmTestPatternParser
 
     Private Sub btnUnlock_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnUnlock.Click
 
-        Dim PasswordForm As New Common.frmUnlock(mFormSettingsHandler)
+        Using PasswordForm As New Common.frmUnlock(mFormSettingsHandler)
 
-        AddHandler PasswordForm.RequestPasswordChange, AddressOf ChangePassword
+            AddHandler PasswordForm.RequestPasswordChange, AddressOf ChangePassword
 
-        ' Cancelling the dialog leaves the edit buttons as they are.
-        If PasswordForm.ShowDialog() = DialogResult.OK Then
-            Dim HashPassword As String = SettingsHandler.GetHandler.OptionsPassword
-            If Not Talratra.Security.PasswordHash.ValidatePassword(PasswordForm.Password, HashPassword) Then
-                MessageBox.Show(My.Resources.Msg_ErrorUnlock, My.Resources.Msg_TitleError, _
-                               MessageBoxButtons.OK, MessageBoxIcon.Error)
-                ' A wrong password locks editing again, even if it was unlocked earlier.
-                uctExportPatternEditor.UnlockEditButtons(False)
-                Return
+            ' Cancelling the dialog leaves the edit buttons as they are.
+            If PasswordForm.ShowDialog() = DialogResult.OK Then
+                Dim HashPassword As String = SettingsHandler.GetHandler.OptionsPassword
+                If Not Talratra.Security.PasswordHash.ValidatePassword(PasswordForm.Password, HashPassword) Then
+                    MessageBox.Show(My.Resources.Msg_ErrorUnlock, My.Resources.Msg_TitleError, _
+                                   MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    ' A wrong password locks editing again, even if it was unlocked earlier.
+                    uctExportPatternEditor.UnlockEditButtons(False)
+                    Return
+                End If
+
+                uctExportPatternEditor.UnlockEditButtons(True)
             End If
-
-            uctExportPatternEditor.UnlockEditButtons(True)
-        End If
+        End Using
 
     End Sub
 
