@@ -79,16 +79,17 @@ Public Module modHelperFunctions
     '''</summary>
     '''<param name="FileName">Filename to check.</param>
     Public Function MD5FileHash(ByVal FileName As String) As String
-        Dim MD5CryptoService As New MD5CryptoServiceProvider
-        ' FileShare.Read lets other readers keep the file open while it is hashed; 8192 is the
-        ' read buffer size.
-        Dim fs As New FileStream(FileName, FileMode.Open,
-            FileAccess.Read, FileShare.Read, 8192)
-        MD5CryptoService.ComputeHash(fs)
-        fs.Close()
-        ' Hash is only filled after ComputeHash; removing the hyphens gives 32 uppercase hex
-        ' characters.
-        Return Replace(BitConverter.ToString(MD5CryptoService.Hash), "-", "")
+        Using MD5CryptoService As New MD5CryptoServiceProvider
+            ' FileShare.Read lets other readers keep the file open while it is hashed; 8192 is the
+            ' read buffer size.
+            Using fs As New FileStream(FileName, FileMode.Open,
+                FileAccess.Read, FileShare.Read, 8192)
+                MD5CryptoService.ComputeHash(fs)
+            End Using
+            ' Hash is only filled after ComputeHash; removing the hyphens gives 32 uppercase hex
+            ' characters.
+            Return Replace(BitConverter.ToString(MD5CryptoService.Hash), "-", "")
+        End Using
     End Function
 
 
