@@ -62,6 +62,9 @@ Public Class uctExportPatternEditor
 #Region "Pattern Management"
     Private Sub btnNewPattern_Click(sender As Object, e As EventArgs) Handles btnNewPattern.Click
         Dim name = InputBox("Pattern Name:")
+        If (name = "") Then
+            Return
+        End If
         mCurrentPattern = New PatternDefinitionInfo(name, mCurrentType, "")
         mPatternList.Add(mCurrentPattern)
         cmbPattern.Items.Add(mCurrentPattern)
@@ -94,6 +97,12 @@ Public Class uctExportPatternEditor
                     cmbPattern.Items.Remove(mCurrentPattern)
                     If (cmbPattern.Items.Count > 0) Then
                         cmbPattern.SelectedIndex = 0
+                    Else
+                        mCurrentPattern = Nothing
+                        txtEndMarker.Text = ""
+                        lvConditions.Items.Clear()
+                        lvElements.Items.Clear()
+                        lvCalculatedValues.Items.Clear()
                     End If
                 End If
             End If
@@ -121,7 +130,11 @@ Public Class uctExportPatternEditor
     Private Sub btnSaveAs_Click(sender As Object, e As EventArgs) Handles btnSaveAs.Click
         If (mCurrentPattern IsNot Nothing) Then
             Dim name = InputBox("Pattern Name:")
+            If (name = "") Then
+                Return
+            End If
             Dim newPattern As PatternDefinitionInfo = mCurrentPattern.Clone(name)
+            newPattern.EndMarker = txtEndMarker.Text
             mPatternList.Add(newPattern)
             cmbPattern.Items.Add(newPattern)
             ' Selecting the copy first makes it mCurrentPattern, so the save below stores the copy
@@ -212,8 +225,10 @@ Public Class uctExportPatternEditor
         mCurrentPattern.Elements.Remove(item.Element)
         lvElements.Items.Remove(item)
         ' Closes the gap left by the removal: positions 0, 1, 2, 3 with 1 removed become 0, 1, 2.
-        For Each el In mCurrentPattern.Elements
-            el.Position = mCurrentPattern.Elements.IndexOf(el)
+        Dim pos As Integer = 0
+        For Each el In mCurrentPattern.Elements.OrderBy(Function(pe) pe.Position).ToList()
+            el.Position = pos
+            pos += 1
         Next
 
         UpdatePosition()
