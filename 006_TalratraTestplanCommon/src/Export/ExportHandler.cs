@@ -1389,6 +1389,7 @@ namespace Talratra.Testplan.Common.Export
                         // Evaluate runs with whatever parameters were found; a parameter dropped
                         // above is absent from calcValues when the formula is solved.
                         preResult = CalculationSolver.CreateExpression(calcExportValue.Calculation.Formula, calcValues).Evaluate();
+                        childValue = null;
                         break;
                 }
 
@@ -1402,8 +1403,14 @@ namespace Talratra.Testplan.Common.Export
                         characteristic = new JALNENORCharacteristic();
                     }
 
+                    object rawPreResult = preResult;
+                    object rawChildValue = childValue;
+
                     foreach (ValueInfo jalnenorValue in mapping.JALNENORValues)
                     {
+                        preResult = rawPreResult;
+                        childValue = rawChildValue;
+
                         if (jalnenorValue.HasPredefindedValues && mapping.Value.HasPredefinedValues)
                         {
                             // The lookup key is the child value when one was read, else the
@@ -1418,9 +1425,9 @@ namespace Talratra.Testplan.Common.Export
                             }
 
                             // After a value mapping matches, both preResult and childValue are
-                            // replaced by the target value, so later JALNENOR fields of the same
-                            // mapping, and the child branch below, see the mapped value rather
-                            // than the source value.
+                            // replaced by the target value, so the child branch below sees the
+                            // mapped value; the next JALNENOR field starts from the source value
+                            // again.
                             preResult = valueMapping.TargetValue;
                             childValue = preResult;
                         }

@@ -80,9 +80,10 @@ namespace Talratra.Testplan.Common.Export
         {
             get
             {
-                // Only the first child level is checked; NextChildProperty is ignored here, unlike
-                // in IsTextSource.
+                // The deepest property that is set decides the type, as in IsTextSource.
                 var type = ChildProperty == null ? ValueProperty.PropertyType : ChildProperty.PropertyType;
+                if (NextChildProperty != null)
+                    type = NextChildProperty.PropertyType;
                 return type.IsEnum;
             }
         }
