@@ -38,8 +38,8 @@ namespace Talratra.Testplan.Common.Calculations.Settings
 
             string newPath = Path.Combine(CommonSettingsPath, CALCULATIONSETTINGS_FILENAME);
 
-            // An existing file in the new folder is never overwritten; a failed copy is ignored
-            // and the reload then simply finds no file.
+            // An existing file in the new folder is never overwritten. If the copy fails, the
+            // calculations already loaded are kept and not reloaded from the new path.
             if (File.Exists(oldPath) && !File.Exists(newPath))
                 try
                 { 
@@ -47,6 +47,7 @@ namespace Talratra.Testplan.Common.Calculations.Settings
                 } 
                 catch (System.Exception)
                 {
+                    return;
                 }
 
             // Reloads from the new folder, so the list always reflects the file there, not the old
