@@ -238,9 +238,10 @@ namespace Talratra.Testplan.Common.Export.Settings.JALNENOR
         /// </summary>
         public void ReloadSettings()
         {
-            // Only Mappings is cleared here; InitMappings clears ParameterMappings itself, so both
-            // end up rebuilt from the file.
+            // Both lists are cleared here, so nothing from the previous folder remains when no file
+            // is loaded.
             this.Mappings.Clear();
+            this.ParameterMappings.Clear();
             InitSettings();
         }
 
