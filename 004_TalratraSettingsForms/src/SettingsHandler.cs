@@ -91,14 +91,16 @@ namespace Talratra.Settings.Forms
                 _settings.FormSettings.Rows.Add(window);
             }
 
-            // A minimized window's bounds are not stored, so the last normal or maximized size and
-            // position are kept; only Mode records the minimized state.
+            // A minimized window's bounds are not stored, so the last normal size and position are
+            // kept; only Mode records the minimized state. A maximized window stores its normal
+            // bounds.
             if (form.WindowState != FormWindowState.Minimized)
             {
-                window.Top = form.DesktopBounds.Top;
-                window.Left = form.DesktopBounds.Left;
-                window.Width = form.DesktopBounds.Width;
-                window.Height = form.DesktopBounds.Height;
+                var bounds = form.WindowState == FormWindowState.Maximized ? form.RestoreBounds : form.DesktopBounds;
+                window.Top = bounds.Top;
+                window.Left = bounds.Left;
+                window.Width = bounds.Width;
+                window.Height = bounds.Height;
             }
             window.Mode = form.WindowState.ToString();
 
