@@ -122,9 +122,12 @@ namespace Talratra.Testplan.Common.Settings
                 string newFile = Path.Combine(newSettingsPath, COMMONSETTINGS_FILENAME);
                 if (!File.Exists(newFile)) _commonSettings.WriteXml(newFile);
 
+                // The new file is read before the path changes, so an unreadable file leaves path
+                // and values as they were.
+                var store = new SettingsStore();
+                store.ReadXml(newFile);
                 CommonSettingsPath = newSettingsPath;
-                _commonSettings = new SettingsStore();
-                _commonSettings.ReadXml(CommonSettingsFileName);
+                _commonSettings = store;
             }
             catch (Exception)
             {
