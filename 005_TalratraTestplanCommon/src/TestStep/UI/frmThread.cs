@@ -147,6 +147,10 @@ namespace Talratra.Testplan.Common.TestStep.UI
       {
         item = this._names.FirstOrDefault(n => string.Equals(n.DisplayName, thread.Name, StringComparison.OrdinalIgnoreCase));
       }
+      if (item == null)
+      {
+        item = this._names.FirstOrDefault(n => string.Equals(n.Id, thread.TPIPitch.ToString("N5"), StringComparison.OrdinalIgnoreCase));
+      }
 
       if (item == null)
       {
