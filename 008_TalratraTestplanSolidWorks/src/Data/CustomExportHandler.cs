@@ -104,7 +104,8 @@ namespace Talratra.Testplan.SolidWorks.Data
             if (exportOptions.CreatePDF)
             {
                 pdfFileTarget = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(exportOptions.TargetFileName), System.IO.Path.GetFileNameWithoutExtension(exportOptions.TargetFileName) + ".pdf");
-                ExportPdf(pdfFileTarget, exportOptions.TestplanType);
+                if (!ExportPdf(pdfFileTarget, exportOptions.TestplanType))
+                    pdfFileTarget = "";
             }
             if (exportOptions.CreatePDFSource)
             {
@@ -112,13 +113,15 @@ namespace Talratra.Testplan.SolidWorks.Data
                 // Written next to the drawing, not the export target. For example C:\a\part.SLDDRW
                 // gives C:\a\part.pdf.
                 pdfFileSource = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(activeDoc.GetPathName()), System.IO.Path.GetFileNameWithoutExtension(activeDoc.GetPathName()) + ".pdf");
-                ExportPdf(pdfFileSource, exportOptions.TestplanType);
+                if (!ExportPdf(pdfFileSource, exportOptions.TestplanType))
+                    pdfFileSource = "";
             }
             if (exportOptions.ExportAuthorData)
             {
                 pdfFileAuthor = System.IO.Path.Combine(System.IO.Path.GetDirectoryName(exportOptions.TargetFileName), System.IO.Path.GetFileNameWithoutExtension(exportOptions.TargetFileName) + "_Author.pdf");
                 // The author copy is the only one exported with the symbol layer hidden.
-                ExportPdf(pdfFileAuthor, true, exportOptions.TestplanType);
+                if (!ExportPdf(pdfFileAuthor, true, exportOptions.TestplanType))
+                    pdfFileAuthor = "";
             }
         }
 
@@ -182,16 +185,17 @@ namespace Talratra.Testplan.SolidWorks.Data
             return project.GetTestStepData(exportOptions, _addinApplication.SettingsHandler.ExportSettingsHandler, false);
         }
 
-        private void ExportPdf(string filename, TestplanType testplanType)
+        private bool ExportPdf(string filename, TestplanType testplanType)
         {
-            ExportPdf(filename, false, testplanType);
+            return ExportPdf(filename, false, testplanType);
         }
 
         /// <summary>
         /// Exports every sheet, not just the active one. The symbol layer's visibility is changed
-        /// only for the export and restored afterwards.
+        /// only for the export and restored afterwards, also when the export throws. Returns whether
+        /// the file was saved.
         /// </summary>
-        private void ExportPdf(string filename, bool hideSymbols, TestplanType testplanType)
+        private bool ExportPdf(string filename, bool hideSymbols, TestplanType testplanType)
         {
             ModelDoc2 activeDoc = _swxApplication.ActiveDoc;
 
@@ -208,38 +212,41 @@ namespace Talratra.Testplan.SolidWorks.Data
                 symbolLayerVisible = layer.Visible;
                 layer.Visible = !hideSymbols;
             }
-            ExportPdfData swExportData = _swxApplication.GetExportFileData((int)swExportDataFileType_e.swExportData_FileType_PDF);
-
-            int sheetCount = drawingDoc.GetSheetCount();
-            string[] sheetNames = drawingDoc.GetSheetNames();
-            var sheets = new System.Runtime.InteropServices.DispatchWrapper[sheetCount];
-
-            // Activating each sheet is needed because GetCurrentSheet returns only the active
-            // sheet. The last sheet is left active afterwards.
-            for (int i = 0; i < sheetCount; i++)
+            try
             {
-                drawingDoc.ActivateSheet(sheetNames[i]);
-                sheets[i] = new System.Runtime.InteropServices.DispatchWrapper(drawingDoc.GetCurrentSheet());
+                ExportPdfData swExportData = _swxApplication.GetExportFileData((int)swExportDataFileType_e.swExportData_FileType_PDF);
+
+                int sheetCount = drawingDoc.GetSheetCount();
+                string[] sheetNames = drawingDoc.GetSheetNames();
+                var sheets = new System.Runtime.InteropServices.DispatchWrapper[sheetCount];
+
+                // Activating each sheet is needed because GetCurrentSheet returns only the active
+                // sheet. The last sheet is left active afterwards.
+                for (int i = 0; i < sheetCount; i++)
+                {
+                    drawingDoc.ActivateSheet(sheetNames[i]);
+                    sheets[i] = new System.Runtime.InteropServices.DispatchWrapper(drawingDoc.GetCurrentSheet());
+                }
+
+                // DispatchWrapper lets the sheet objects marshal as IDispatch in the array passed to
+                // SetSheets.
+                swExportData.SetSheets((int)swExportDataSheetsToExport_e.swExportData_ExportSpecifiedSheets, sheets);
+                swExportData.ViewPdfAfterSaving = false;
+
+                int errors = 0;
+                int warnings = 0;
+                // Errors and warnings from SaveAs are not checked; its result tells whether the file
+                // was saved.
+                return activeDoc.Extension.SaveAs(filename, (int)swSaveAsVersion_e.swSaveAsCurrentVersion,
+                                           (int)swSaveAsOptions_e.swSaveAsOptions_Silent, swExportData, ref errors,
+                                           ref warnings);
             }
-
-            // DispatchWrapper lets the sheet objects marshal as IDispatch in the array passed to
-            // SetSheets.
-            swExportData.SetSheets((int)swExportDataSheetsToExport_e.swExportData_ExportSpecifiedSheets, sheets);
-            swExportData.ViewPdfAfterSaving = false;
-
-            int errors = 0;
-            int warnings = 0;
-            // Errors and warnings from SaveAs are not checked, so a failed save goes unreported
-            // here.
-            activeDoc.Extension.SaveAs(filename, (int)swSaveAsVersion_e.swSaveAsCurrentVersion,
-                                       (int)swSaveAsOptions_e.swSaveAsOptions_Silent, swExportData, ref errors,
-                                       ref warnings);
-
-            // Runs only when SaveAs returns. An exception before this point leaves the layer in
-            // its export state.
-            if (layer != null)
+            finally
             {
-                layer.Visible = symbolLayerVisible;
+                if (layer != null)
+                {
+                    layer.Visible = symbolLayerVisible;
+                }
             }
         }
     }
