@@ -46,6 +46,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
             form.ShowDialog();
 
             form.TestStepChanged -= TableView_TestStepChanged;
+            form.Dispose();
         }
 
         private void ProjectCallback(ref Project project)
