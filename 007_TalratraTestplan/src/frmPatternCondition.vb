@@ -4,7 +4,7 @@ Public Class frmPatternCondition
 
     Private IsLoading As Boolean = True
     Private mFormSettingsHandler As Common.Forms.SettingsHandler
-    Private Const FORM_NAME As String = "Inventor.Maintenance"
+    Private Const FORM_NAME As String = "Inventor.PatternCondition"
 
     Public Sub New()
         InitializeComponent()

@@ -16,7 +16,7 @@ Public Class frmProperty
     Private IsLoading As Boolean = True
 
     Private mFormSettingsHandler As Common.Forms.SettingsHandler
-    Private Const FORM_NAME As String = "Inventor.Maintenance"
+    Private Const FORM_NAME As String = "Inventor.Property"
 
 #End Region
 
