@@ -77,12 +77,14 @@ namespace Talratra.Testplan.Common
 
         private bool ShowMapping(ValueMappingDefinition mapping)
         {
-            var form = new frmValueMapping((SettingsHandler)_formSettingsHandler);
-            form.Init(mapping, mapping.JALNENORValue.PredefinedValues);
-            if (form.ShowDialog() != DialogResult.OK) return false;
-            if (mapping.IsTextMapping) mapping.SourceValueText = form.SourceValueText;
-            mapping.TargetValue = form.TargetValue;
-            return true;
+            using (var form = new frmValueMapping((SettingsHandler)_formSettingsHandler))
+            {
+                form.Init(mapping, mapping.JALNENORValue.PredefinedValues);
+                if (form.ShowDialog() != DialogResult.OK) return false;
+                if (mapping.IsTextMapping) mapping.SourceValueText = form.SourceValueText;
+                mapping.TargetValue = form.TargetValue;
+                return true;
+            }
         }
 
         private void Delete()

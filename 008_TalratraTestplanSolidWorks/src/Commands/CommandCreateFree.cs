@@ -35,24 +35,26 @@ namespace Talratra.Testplan.SolidWorks.Commands
                 return;
             }
 
-            var typeDialog = new UI.frmSelectTestStepType(_addinApplication.SettingsHandler.FormSettings);
-            if (typeDialog.ShowDialog() != System.Windows.Forms.DialogResult.OK)
+            using (var typeDialog = new UI.frmSelectTestStepType(_addinApplication.SettingsHandler.FormSettings))
             {
-                return;
-            }
+                if (typeDialog.ShowDialog() != System.Windows.Forms.DialogResult.OK)
+                {
+                    return;
+                }
 
-            var mouse = document.ActiveView.GetMouse();
-            mouse.MouseSelectNotify += Mouse_MouseSelectNotify;
-            _waitForPoint = true;
-            while (_waitForPoint)
-            {
-                System.Windows.Forms.Application.DoEvents();
-            }
-            mouse.MouseSelectNotify -= Mouse_MouseSelectNotify;
+                var mouse = document.ActiveView.GetMouse();
+                mouse.MouseSelectNotify += Mouse_MouseSelectNotify;
+                _waitForPoint = true;
+                while (_waitForPoint)
+                {
+                    System.Windows.Forms.Application.DoEvents();
+                }
+                mouse.MouseSelectNotify -= Mouse_MouseSelectNotify;
 
-            var element = new Data.DrawingElement();
-            element.StampPosition = new Data.Point(_pointSelected);
-            _addinApplication.StampHandler.InsertStamp(element, false, typeDialog.SelectedTestStepType);
+                var element = new Data.DrawingElement();
+                element.StampPosition = new Data.Point(_pointSelected);
+                _addinApplication.StampHandler.InsertStamp(element, false, typeDialog.SelectedTestStepType);
+            }
         }
 
         /// <summary>

@@ -47,6 +47,7 @@ namespace Talratra.Testplan.SolidWorks.Commands
             if (form.ShowDialog() == DialogResult.OK) {
                 _addinApplication.ProjectHandler.SaveProject(project);
             }
+            form.Dispose();
         }
 
         /// <summary>

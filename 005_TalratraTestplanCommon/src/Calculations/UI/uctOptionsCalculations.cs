@@ -133,6 +133,7 @@ namespace Talratra.Testplan.Common.Calculations.UI
                 // states.
                 lvCalculations.SelectedItem = calc;
             }
+            frm.Dispose();
         }
 
         private void BtnEditCalculation_Click(object sender, EventArgs e)
@@ -150,6 +151,7 @@ namespace Talratra.Testplan.Common.Calculations.UI
                 calc.Formula = frm.Formula;
                 calc.ResultType = frm.ResultType;
             }
+            frm.Dispose();
 
             // Refreshing shows a changed Name, because list items display through ToString.
             lvCalculations.Refresh();

@@ -73,6 +73,7 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
                 // it.
                 gridViewPrecision.FocusedRowHandle = gridViewPrecision.RowCount - 1;
             }
+            frmEditPrecisionRow.Dispose();
         }
 
         private void BtnEdit_Click(object sender, EventArgs e)
@@ -94,6 +95,7 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
                 // left as is.
                 gridViewPrecision.RefreshRow(selectedRowHandle);
             }
+            frmEditPrecisionRow.Dispose();
         }
 
         private void BtnDelete_Click(object sender, EventArgs e)

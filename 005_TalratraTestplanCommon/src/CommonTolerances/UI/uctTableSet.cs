@@ -71,6 +71,7 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
                 // The new row was appended, so the last row handle focuses it.
                 gridViewTableSet.FocusedRowHandle = gridViewTableSet.RowCount - 1;
             }
+            frmEditTableRow.Dispose();
         }
 
         private void BtnEdit_Click(object sender, EventArgs e)
@@ -94,6 +95,7 @@ namespace Talratra.Testplan.Common.CommonTolerances.UI
 
                 gridViewTableSet.RefreshRow(selectedRowHandle);
             }
+            frmEditTableRow.Dispose();
         }
 
         private void BtnDelete_Click(object sender, EventArgs e)

@@ -124,6 +124,7 @@ namespace Talratra.Testplan.Common.CustomProperties.UI
                 // The new row is last by rank, so focusing the last handle selects it.
                 gridView.FocusedRowHandle = gridView.RowCount - 1;
             }
+            frm.Dispose();
         }
 
         private void BtnEditValue_Click(object sender, EventArgs e)
@@ -143,6 +144,7 @@ namespace Talratra.Testplan.Common.CustomProperties.UI
                 definition.DisplayName = frm.DisplayName;
                 gridView.RefreshRow(rowHandle);
             }
+            frm.Dispose();
         }
 
         private void BtnDeleteValue_Click(object sender, EventArgs e)

@@ -217,6 +217,7 @@ namespace Talratra.Testplan.Common.CustomProperties.UI
 				_propertySettingsHandler.Save();
 				activeGridControl.RefreshDataSource();
 			}
+			frm.Dispose();
 
 			// Button states are refreshed even when the dialog is cancelled.
 			UpdateButtonStatus();
@@ -248,6 +249,7 @@ namespace Talratra.Testplan.Common.CustomProperties.UI
 
 				activeGridView.RefreshRow(iRowHandle);
 			}
+			frm.Dispose();
 		}
 
 		private void DeleteProperty(DevExpress.XtraGrid.Views.Grid.GridView activeGridView, List<PropertyDefinition> properties)

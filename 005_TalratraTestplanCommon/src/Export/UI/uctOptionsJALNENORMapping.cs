@@ -212,6 +212,7 @@ namespace Talratra.Testplan.Common.Export.UI
                 mappingToEdit.JALNENORValues.AddRange(jalnenorMappingForm.JALNENORValues);
                 gridViewMapping.RefreshRow(focusedRowHandle);
             }
+            jalnenorMappingForm.Dispose();
         }
 
         private void BtnDeleteMapping_Click(object sender, EventArgs e)
@@ -282,6 +283,7 @@ namespace Talratra.Testplan.Common.Export.UI
                 mappingToEdit.JALNENORValues.AddRange(jalnenorParameterMappingForm.ValueInfos);
                 gridViewParameterMapping.RefreshRow(focusedRowHandle);
             }
+            jalnenorParameterMappingForm.Dispose();
         }
 
         private void BtnDeleteParameterMapping_Click(object sender, EventArgs e)

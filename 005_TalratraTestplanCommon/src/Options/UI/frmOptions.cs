@@ -210,6 +210,7 @@ namespace Talratra.Testplan.Common.Options.UI
                 }
                 else
                     returnCancel = true;
+                unlockForm.Dispose();
             } while (!valid ^ returnCancel);
         }
 

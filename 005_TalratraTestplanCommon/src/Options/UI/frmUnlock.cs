@@ -96,6 +96,7 @@ namespace Talratra.Testplan.Common.Options.UI
                         MessageBoxButtons.OK, MessageBoxIcon.Error);
                 }
             }
+            dialog.Dispose();
         }
 
         #endregion

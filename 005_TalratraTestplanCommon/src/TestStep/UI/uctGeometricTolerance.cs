@@ -354,6 +354,7 @@ namespace Talratra.Testplan.Common.TestStep.UI
                 // the symbol only for the preview.
                 txtSymbol.Text = symbolSelect.SelectedSymbol.Placeholder;
             }
+            symbolSelect.Dispose();
         }
         #endregion
 

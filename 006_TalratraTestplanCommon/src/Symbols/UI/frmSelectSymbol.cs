@@ -23,6 +23,7 @@ namespace Talratra.Testplan.Common.Symbols.UI
             // The font is created by family name; if it is not installed, Windows Forms
             // substitutes another font and the buttons show the raw characters in that font.
             _symbolFont = new Font("Y14.5M-2009", 10);
+            Disposed += (sender, e) => _symbolFont.Dispose();
         }
 
         #endregion

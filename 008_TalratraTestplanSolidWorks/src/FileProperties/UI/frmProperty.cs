@@ -138,6 +138,7 @@ namespace Talratra.Testplan.SolidWorks.FileProperties.UI
                 else
                     numRowIndex.Value = GetNextIndex();
             }
+            frm.Dispose();
 
             // Runs even when the selection dialog is cancelled, so the OK state always matches the
             // current name.
