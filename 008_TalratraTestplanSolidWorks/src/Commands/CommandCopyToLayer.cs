@@ -50,69 +50,74 @@ namespace Talratra.Testplan.SolidWorks.Commands
                 // Switches to the target type before DeleteAll so the existing stamps of the target
                 // plan are removed.
                 TestplanTypeHandler.Instance.ActiveType = targetType;
-                _addinApplication.StampHandler.DeleteAll();
-
-                if (copyParameters)
+                try
                 {
-                    var sourceProject = _addinApplication.ProjectHandler.GetProject(sourceType);
-                    var targetProject = _addinApplication.ProjectHandler.GetProject(targetType);
-                    // Replaces the target parameters with copies instead of merging, so the lists
-                    // share no instances.
-                    targetProject.Parameters.Clear();
-                    sourceProject.Parameters.ForEach(p => targetProject.Parameters.Add(p.Copy()));
-                    _addinApplication.ProjectHandler.SaveProject(targetProject);
-                }
+                    _addinApplication.StampHandler.DeleteAll();
 
-                var activeModelDoc = (ModelDoc2)_swxApplication.ActiveDoc;
-                var activeDrawingDoc = (DrawingDoc)activeModelDoc;
-                var mathUtility = (MathUtility)_swxApplication.GetMathUtility();
-                var vSheetNames = (Array)activeDrawingDoc.GetSheetNames();
-                var sheetList = new List<Sheet>();
-                foreach (dynamic vSheetName in vSheetNames)
-                {
-                    var swxSheet = (Sheet)activeDrawingDoc.Sheet[(string)vSheetName];
-                    if (swxSheet == null)
-                        continue;
-                    sheetList.Add(swxSheet);
-                }
-
-                foreach (var selectedSheet in sheetList)
-                {
-                    // The project read depends on the global active type, so each sheet toggles it to
-                    // the source type to read steps and back to the target type to write them.
-                    TestplanTypeHandler.Instance.ActiveType = sourceType;
-                    var sourceTypeKey = TestplanTypeHandler.Instance.ActiveType.Key;
-                    activeDrawingDoc.ActivateSheet(selectedSheet.GetName());
-                    // An empty name leaves the sheet itself active with no view selected.
-                    activeDrawingDoc.ActivateView("");
-                    var page = _addinApplication.StampHandler.GetPageNumber();
-                    testSteps = _addinApplication.ProjectHandler.GetProject().TestSteps.FindAll(t => t.Page == page);
-                    TestplanTypeHandler.Instance.ActiveType = targetType;
-                    var targetProject = _addinApplication.ProjectHandler.GetProject();
-                    foreach (var testStep in testSteps)
+                    if (copyParameters)
                     {
-                        object refEntity = activeModelDoc.Extension.GetObjectByPersistReference3(Convert.FromBase64String(testStep.GetElementId()), out int status);
-
-                        DrawingElement elementToCopy = DrawingElement.FromSwxObject(refEntity, activeModelDoc, _swxApplication.GetMathUtility());
-                        // An element that cannot be resolved becomes an empty DrawingElement so the
-                        // stamp is still inserted.
-                        if (elementToCopy == null)
-                        {
-                            elementToCopy = new DrawingElement();
-                        }
-
-                        var newTestStep = testStep.Copy();
-                        targetProject.TestSteps.Add(newTestStep);
-                        // Saved both before and after InsertStamp, because inserting changes the
-                        // step's stored stamp data, and that must be persisted too.
-                        _addinApplication.ProjectHandler.SaveProject(targetProject);
-                        _addinApplication.StampHandler.InsertStamp(elementToCopy, newTestStep);
+                        var sourceProject = _addinApplication.ProjectHandler.GetProject(sourceType);
+                        var targetProject = _addinApplication.ProjectHandler.GetProject(targetType);
+                        // Replaces the target parameters with copies instead of merging, so the lists
+                        // share no instances.
+                        targetProject.Parameters.Clear();
+                        sourceProject.Parameters.ForEach(p => targetProject.Parameters.Add(p.Copy()));
                         _addinApplication.ProjectHandler.SaveProject(targetProject);
                     }
-                }
 
-                // Restores the type that was active before the copy.
-                TestplanTypeHandler.Instance.ActiveType = curType;
+                    var activeModelDoc = (ModelDoc2)_swxApplication.ActiveDoc;
+                    var activeDrawingDoc = (DrawingDoc)activeModelDoc;
+                    var mathUtility = (MathUtility)_swxApplication.GetMathUtility();
+                    var vSheetNames = (Array)activeDrawingDoc.GetSheetNames();
+                    var sheetList = new List<Sheet>();
+                    foreach (dynamic vSheetName in vSheetNames)
+                    {
+                        var swxSheet = (Sheet)activeDrawingDoc.Sheet[(string)vSheetName];
+                        if (swxSheet == null)
+                            continue;
+                        sheetList.Add(swxSheet);
+                    }
+
+                    foreach (var selectedSheet in sheetList)
+                    {
+                        // The project read depends on the global active type, so each sheet toggles it to
+                        // the source type to read steps and back to the target type to write them.
+                        TestplanTypeHandler.Instance.ActiveType = sourceType;
+                        var sourceTypeKey = TestplanTypeHandler.Instance.ActiveType.Key;
+                        activeDrawingDoc.ActivateSheet(selectedSheet.GetName());
+                        // An empty name leaves the sheet itself active with no view selected.
+                        activeDrawingDoc.ActivateView("");
+                        var page = _addinApplication.StampHandler.GetPageNumber();
+                        testSteps = _addinApplication.ProjectHandler.GetProject().TestSteps.FindAll(t => t.Page == page);
+                        TestplanTypeHandler.Instance.ActiveType = targetType;
+                        var targetProject = _addinApplication.ProjectHandler.GetProject();
+                        foreach (var testStep in testSteps)
+                        {
+                            object refEntity = activeModelDoc.Extension.GetObjectByPersistReference3(Convert.FromBase64String(testStep.GetElementId()), out int status);
+
+                            DrawingElement elementToCopy = DrawingElement.FromSwxObject(refEntity, activeModelDoc, _swxApplication.GetMathUtility());
+                            // An element that cannot be resolved becomes an empty DrawingElement so the
+                            // stamp is still inserted.
+                            if (elementToCopy == null)
+                            {
+                                elementToCopy = new DrawingElement();
+                            }
+
+                            var newTestStep = testStep.Copy();
+                            targetProject.TestSteps.Add(newTestStep);
+                            // Saved both before and after InsertStamp, because inserting changes the
+                            // step's stored stamp data, and that must be persisted too.
+                            _addinApplication.ProjectHandler.SaveProject(targetProject);
+                            _addinApplication.StampHandler.InsertStamp(elementToCopy, newTestStep);
+                            _addinApplication.ProjectHandler.SaveProject(targetProject);
+                        }
+                    }
+                }
+                finally
+                {
+                    // Restores the type that was active before the copy, also when the copy throws.
+                    TestplanTypeHandler.Instance.ActiveType = curType;
+                }
             }
         }
 
