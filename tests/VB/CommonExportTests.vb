@@ -85,6 +85,10 @@ Public Class CommonExportTests
     Public Sub JalnenorHasACharacteristicPerReadingOfEveryValueThatIsSet()
         Dim settings As New CommonSettings
         Dim target = Path.Combine(settings.Folder, "plan.jalnenor")
+        ' The nominal value also goes to the text field K2091, before its numeric field K2101.
+        Dim jalnenorSettings = CType(settings.GetCustomSettingsHandlerByName(JALNENOR.SettingsHandler.SETTINGSHANDLER_NAME), JALNENOR.SettingsHandler)
+        jalnenorSettings.Mappings.Single(Function(m) m.Value.TypeInfo.ID = "Dimension" AndAlso m.JALNENORValues.Any(Function(v) v.Key = "K2101")).JALNENORValues.Insert(
+            0, Talratra.Testplan.Common.JALNENOR.ValueInfo.CharacteristicValues.Single(Function(v) v.Key = "K2091"))
 
         Assert.True(Export(settings, CommonTests.NewProject(settings), ".jalnenor", target))
 
@@ -95,6 +99,7 @@ Public Class CommonExportTests
         Assert.Contains("K2001/1 1", lines)
         Assert.Contains("K2002/1 D1", lines)
         Assert.Contains("K2101/1 12.5", lines)
+        Assert.Contains("K2091/1 12.50", lines)
         Assert.Contains("K2112/1 -0.05", lines)
         Assert.Contains("K2113/1 0.1", lines)
         Assert.Contains("K2001/2 2.1", lines)

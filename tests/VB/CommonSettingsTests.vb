@@ -28,6 +28,9 @@ Public Class CommonSettingsTests
         Assert.False(valuesAgain.GetCustomBoolValue("FillArrow", True))
         Assert.Equal("Stamps", valuesAgain.GetCommonStringValue("Layer", ""))
         Assert.Equal(7, valuesAgain.GetCommonIntValue("Missing", 7))
+        ' A value that is no number, as one left empty, reads as the default like a missing one.
+        values.SetCommonStringValue("TextHeight", "")
+        Assert.Equal(2.5, values.GetCommonDblValue("TextHeight", 2.5))
         ' A setting saved empty and then set again keeps one row.
         For Each value In {Nothing, "ISO 2768-m", Nothing, "ISO 2768-f"}
             values.SetCustomStringValue("TableToleranceClass", value)

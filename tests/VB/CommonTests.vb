@@ -90,6 +90,15 @@ Public Class CommonTests
     Public Sub ProjectIsSavedAndLoadedBackEqual()
         Dim settings As New CommonSettings
         Dim project = NewProject(settings)
+        ' A dimension toleranced by its upper limit alone and a chamfer whose angle is not given yet.
+        Dim upperOnly As New TestStepDimension With {.Number = 5, .Name = "D2", .Page = 2}
+        upperOnly.NominalValue.Value = 8
+        upperOnly.NominalValue.Deviation.DeviationType = EnumDeviationType.Value
+        upperOnly.NominalValue.Deviation.UpperDeviation = 0.1
+        Dim noAngle As New TestStepChamfer With {.Number = 6, .Name = "C2", .Page = 2}
+        noAngle.Distance.Value = 1
+        noAngle.Angle.Value = Nothing
+        project.TestSteps.AddRange({upperOnly, noAngle})
         Dim factory As New ProjectFactory(settings.ProjectSettings, settings.PropertySettings)
         Dim stream As New MemoryStream
         factory.SaveProject(project, stream, "part.idw")
@@ -97,11 +106,11 @@ Public Class CommonTests
         Dim loaded = factory.LoadProject(New MemoryStream(stream.ToArray()))
 
         Assert.Equal("part.idw", loaded.DrawingFile)
-        Dim dimension = loaded.TestSteps.OfType(Of TestStepDimension).Single()
+        Dim dimension = loaded.TestSteps.OfType(Of TestStepDimension).Single(Function(d) d.Number = 1)
         Assert.Equal(CType(project.TestSteps(0), TestStepDimension).NominalValue, dimension.NominalValue)
         Assert.Same(Unit.GetByUnit("in"), dimension.NominalValue.Deviation.ReferenceUnit)
         Assert.Equal("Micrometer", dimension.PropertyValues.Single(Function(p) p.Definition.DisplayName = "Measuring equipment").ValueList.DisplayName)
-        Dim chamfer = loaded.TestSteps.OfType(Of TestStepChamfer).Single()
+        Dim chamfer = loaded.TestSteps.OfType(Of TestStepChamfer).Single(Function(c) c.Number = 2)
         Assert.Equal(2, chamfer.MultiValue)
         Assert.Equal(CType(project.TestSteps(1), TestStepChamfer).Distance, chamfer.Distance)
         Assert.Equal(45.0, chamfer.Angle.Value)
@@ -113,6 +122,11 @@ Public Class CommonTests
         Assert.Equal(Calculator.GetFasteners().First().Id, holes(1).FastenerData.Fastener.Id)
         Assert.Equal(EnumFitType.Normal, holes(1).FastenerData.FitType)
         Assert.Equal(2, holes(1).Page)
+        Dim upperOnlyLoaded = loaded.TestSteps.OfType(Of TestStepDimension).Single(Function(d) d.Number = 5).NominalValue.Deviation
+        Assert.Equal(EnumDeviationType.Value, upperOnlyLoaded.DeviationType)
+        Assert.Equal(New Double?(0.1), upperOnlyLoaded.UpperDeviation)
+        Assert.Null(upperOnlyLoaded.LowerDeviation)
+        Assert.Equal(1.0, loaded.TestSteps.OfType(Of TestStepChamfer).Single(Function(c) c.Number = 6).Distance.Value)
     End Sub
 
     <Fact>

@@ -167,6 +167,10 @@ Public Class InventorOptionsTests
 
     <Fact>
     Public Sub OptionsPagesSaveTheirFilesOnCloseAndAreReadBackAtTheNextStart()
+        ' The shipped test step properties are in use, among them the list "Measuring equipment".
+        System.IO.File.Copy(Path.Combine(Path.GetDirectoryName(GetType(Talratra.Testplan.Common.Properties.SettingsHandler).Assembly.Location), "properties.settings.xml"),
+                            Path.Combine(Settings.CommonSettingsPath, "Properties.settings"))
+        ForgetSettings()
         Start()
         Settings.OptionsPassword = PasswordHash.CreateHash("secret")
         Dim lNewFolder As String = Path.Combine(mFolder, "shared")
@@ -174,8 +178,18 @@ Public Class InventorOptionsTests
 
         Run("CmdOptions", Function(f)
                               If f.GetType().Name = "frmUnlock" Then Return Unlock(f, New Queue(Of String)({"secret"}))
+                              If f.GetType().Name = "frmProperty" Then
+                                  ' The property's last list value is moved up a place.
+                                  Find(Of ListView)(f, "lvValues").Items(3).Selected = True
+                                  Find(Of Button)(f, "btnMoveUp").PerformClick()
+                                  Find(Of Button)(f, "btnOK").PerformClick()
+                                  Return True
+                              End If
                               ' Admin mode unlocks the licence page; the licence mode needs a restart.
                               Find(Of Button)(f, "btnUnlock").PerformClick()
+                              ShowPage(f, "Test step properties")
+                              Find(Of ListView)(f, "lvProperties").Items(0).Selected = True
+                              Find(Of Button)(f, "btnEditProperty").PerformClick()
                               ShowPage(f, "Licence")
                               Find(Of RadioButton)(f, "rdbNetworkLicensing").Checked = True
                               Find(Of System.Windows.Forms.TextBox)(f, "txtServerName").Text = "localhost"
@@ -208,6 +222,8 @@ Public Class InventorOptionsTests
         Assert.False(Settings.LicenseSettings.LocalMode)
         Assert.Equal("localhost", Settings.LicenseSettings.ServerName)
         Assert.Equal(9000, Settings.LicenseSettings.Port)
+        Dim lProperties = CType(Settings.GetCustomSettingsHandlerByName("PropertiesSettingsHandler"), Talratra.Testplan.Common.Properties.SettingsHandler)
+        Assert.Equal({"-", "Caliper", "Gauge", "Micrometer"}, lProperties.PropertyDefinitions(0).ListValues.Select(Function(v) v.DisplayName))
     End Sub
 
     <Fact>
