@@ -311,16 +311,23 @@ Public Class InventorStampTests
         Assert.Equal({"Overall length", "Diameter", "Chamfer", "Hardness"}, lSteps.Values.OrderBy(Function(s) s.Number).Select(Function(s) s.Name))
         Assert.Equal(58, CDbl(CType(lSteps(4), Object).NominalValue))
 
-        ' Cancel takes back all the wizard stamped.
+        ' Cancel takes back all the wizard stamped, also what it stamped before its button was pressed again.
         Execute("CmdWizardCreateStamp")
         lWizard = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Name = "frmWizard")
         lStep(Nothing, Nothing, "btnNext")
         lStep(mDocument.ActiveSheet.DrawingDimensions(2), Nothing, "btnNext")
         Assert.Equal(5, Stamps().Count)
+        ' Pressed again, the wizard starts anew: the diameter's stamp goes, the reference dimension's comes.
+        Execute("CmdWizardCreateStamp")
+        lWizard = System.Windows.Forms.Application.OpenForms.Cast(Of Form)().Single(Function(f) f.Name = "frmWizard")
+        lStep(Nothing, Nothing, "btnNext")
+        lStep(mDocument.ActiveSheet.DrawingDimensions(3), Nothing, "btnNext")
+        Assert.Equal(5, Stamps().Count)
         lStep(Nothing, Nothing, "btnCancel")
         Assert.Equal(Enumerable.Range(1, 4), Stamps().Keys.OrderBy(Function(n) n))
         Assert.Equal(Enumerable.Range(1, 4), Steps().Keys.OrderBy(Function(n) n))
         Assert.Empty(Numbers(mDocument.ActiveSheet.DrawingDimensions(2)))
+        Assert.Empty(Numbers(mDocument.ActiveSheet.DrawingDimensions(3)))
         mAddIn.Deactivate()
     End Sub
 
@@ -339,13 +346,13 @@ Public Class InventorStampTests
                                               SaveStep(Name:="Marking")(f)
                                           End Sub)
         ' Other: the type is chosen first.
+        Dim lSurface = Sub(f As Form)
+                           Dim lTypes = Find(Of ComboBox)(f, "cmbTestStepType")
+                           lTypes.SelectedItem = lTypes.Items.Cast(Of TestStepInfo)().First(Function(t) t.TestStepType = EnumTestStepType.Surface)
+                           Click(f, "OK")
+                       End Sub
         mClicks.Enqueue(New Point2d(34, 10))
-        Execute("CmdCreateFreeStampOther",
-                Sub(f)
-                    Dim lTypes = Find(Of ComboBox)(f, "cmbTestStepType")
-                    lTypes.SelectedItem = lTypes.Items.Cast(Of TestStepInfo)().First(Function(t) t.TestStepType = EnumTestStepType.Surface)
-                    Click(f, "OK")
-                End Sub, SaveStep())
+        Execute("CmdCreateFreeStampOther", lSurface, SaveStep())
 
         Dim lStamps = Stamps()
         Assert.Equal({30.0, 32.0, 34.0}, {1, 2, 3}.Select(Function(n) lStamps(n).Position.X))
@@ -355,6 +362,27 @@ Public Class InventorStampTests
         Assert.Equal({58.0, 3.0}, {CType(lSteps(1), TestStepValue).NominalValue, CType(lSteps(1), TestStepValue).Precision})
         Assert.Equal("HRC", CType(lSteps(1), TestStepValue).Unit)
         Assert.Equal("Batch number", CType(lSteps(2), TestStepText).Text)
+
+        ' Escape instead of a click ends each command; a click on the stopped interaction, noted, would be needed otherwise.
+        Dim lClicked As New List(Of String)
+        For Each lCommand In {"CmdCreateFreeStampValue", "CmdCreateFreeStampText", "CmdCreateFreeStampOther"}
+            Dim lStopped As InteractionEvents = Nothing
+            Using lEscape As New Timer With {.Interval = 50}
+                AddHandler lEscape.Tick, Sub()
+                                             If lStopped IsNot Nothing Then
+                                                 lClicked.Add(lCommand)
+                                                 lStopped.Click(MouseButtonEnum.kLeftMouseButton, New Point2d(40, 10), Nothing)
+                                                 lStopped = Nothing
+                                             ElseIf mApplication.CommandManager.ActiveInteraction IsNot Nothing Then
+                                                 lStopped = mApplication.CommandManager.ActiveInteraction
+                                                 lStopped.Stop()
+                                             End If
+                                         End Sub
+                lEscape.Start()
+                Execute(lCommand, If(lCommand.EndsWith("Other"), {lSurface, SaveStep()}, {SaveStep()}))
+            End Using
+        Next
+        Assert.Empty(lClicked)
         mAddIn.Deactivate()
     End Sub
 
