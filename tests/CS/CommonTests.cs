@@ -163,13 +163,15 @@ namespace Talratra.Tests
                 Assert.Equal(3, document.Root.Element("TestSteps").Elements().Count());
 
                 setup.Jalnenor.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Dimension, "49860778-5931-4C48-84A4-FE13882E3152")).JALNENORValues.Add(ValueInfo.CharacteristicValues.Single(v => v.Key == "K2001"));
-                setup.Jalnenor.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Dimension, "C41209CE-B261-48AE-896F-1C8EB2F47378")).JALNENORValues.Add(ValueInfo.CharacteristicValues.Single(v => v.Key == "K2101"));
+                // One step value feeds two fields: the nominal value as text (K2091) and as number (K2101).
+                setup.Jalnenor.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Dimension, "C41209CE-B261-48AE-896F-1C8EB2F47378")).JALNENORValues.AddRange(ValueInfo.CharacteristicValues.Where(v => v.Key == "K2091" || v.Key == "K2101"));
                 setup.Jalnenor.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Dimension, "956D3DAF-59AD-4DBA-8AED-328DF18ED785")).JALNENORValues.Add(ValueInfo.CharacteristicValues.Single(v => v.Key == "K2002"));
                 string jalnenor = Path.Combine(setup.Folder, "plan.jalnenor");
                 Assert.True(Export(setup, project, types.First(t => t.Extension == ".jalnenor"), jalnenor));
                 string[] kLines = File.ReadAllLines(jalnenor);
                 Assert.Contains("K2001/1 1", kLines);
                 Assert.Contains("K2101/1 25", kLines);
+                Assert.Contains("K2091/1 25.000", kLines);
             }
         }
 

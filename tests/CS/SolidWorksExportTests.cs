@@ -157,6 +157,11 @@ namespace Talratra.Tests
             Assert.Equal(Path.Combine(_folder, "Out_Author.pdf"), (string)project.Attribute("DrawingFileName"));
             Assert.Equal(2, project.Elements("TestStep").Count());
 
+            // Exported again while a viewer holds the author PDF open: it is not saved, so the project names no PDF.
+            using (File.Open(Path.Combine(_folder, "Out_Author.pdf"), FileMode.Open, FileAccess.Read, FileShare.None))
+                Export(".csv", pdf: true);
+            Assert.Equal("", (string)XElement.Load(Path.Combine(_folder, "Out.tpp")).Attribute("DrawingFileName"));
+
             // The chosen options are kept for the next export.
             string options = File.ReadAllText(Path.Combine(AddIn.SettingsHandler.ApplicationDataPath, "Export.options"));
             Assert.Contains("<FileType>.csv</FileType>", options);
