@@ -75,8 +75,8 @@ Public Class ConditionInfo
 
     ''' <summary>
     ''' Counts runs of characters that parse as a number. The character that breaks a run is
-    ''' dropped unless it parses as a number itself, in which case it starts the next run. A run may not end in "-", so "10-20" and "10x20"
-    ''' both count 2.
+    ''' dropped unless it parses as a number itself, in which case it starts the next run. A run
+    ''' may not end in "-", so "10-20" and "10x20" both count 2.
     ''' </summary>
     Private Function ValueCount(ByVal Text As String) As Boolean
         Dim c As String

@@ -6,7 +6,7 @@ Imports Inventor
 Friend Class cmdCreateFreeStampValue
     Inherits Command
     Private mStampHandler As StampHandler
-    Private mInteractionEvents As InteractionEvents
+    Private WithEvents mInteractionEvents As InteractionEvents
 
     Private WithEvents mMouseEvents As MouseEvents
 
@@ -37,7 +37,6 @@ Friend Class cmdCreateFreeStampValue
         ' to place and the transaction ends at once.
         If cd.ActiveDocument.SelectSet.Count > 0 Then
             mInteractionEvents = cd.CommandManager.CreateInteractionEvents
-            AddHandler mInteractionEvents.OnTerminate, AddressOf mInteractionEvents_OnTerminate
             mMouseEvents = mInteractionEvents.MouseEvents
             mMouseEvents.MouseMoveEnabled = True
             mInteractionEvents.Start()
@@ -77,7 +76,7 @@ Friend Class cmdCreateFreeStampValue
         EndCommand = True
     End Sub
 
-    Private Sub mInteractionEvents_OnTerminate()
+    Private Sub mInteractionEvents_OnTerminate() Handles mInteractionEvents.OnTerminate
         EndCommand = True
     End Sub
 
