@@ -156,22 +156,32 @@ namespace Talratra.Tests
                     Assert.Equal("'D-4711", Cell(5002, 2));
                 }
 
+                // A hole without a thread: its thread group yields no value, and the XML and
+                // JALNENOR exports still end with one entry for its drill point angle.
+                var hole = new TestStepHole { Number = 4 };
+                hole.DrillPointAngle.Value = 118;
+                project.TestSteps.Add(hole);
+                setup.Export.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Hole, "49860778-5931-4C48-84A4-FE13882E3152")).Column = setup.Export.Columns[0];
+                setup.Export.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Hole, "C8BEE98C-7698-4C88-BB2F-1A5EA839F39A")).Column = setup.Export.Columns[1];
                 string xml = Path.Combine(setup.Folder, "plan.xml");
                 Assert.True(Export(setup, project, types.First(t => t.Extension == ".xml"), xml));
                 XDocument document = XDocument.Load(xml);
                 Assert.Equal("D-4711", document.Descendants("Parameter").Single().Element("Value").Value);
-                Assert.Equal(3, document.Root.Element("TestSteps").Elements().Count());
+                Assert.Equal(new[] { "1", "2", "3", "4.1" }, document.Root.Element("TestSteps").Elements().Select(e => e.Element("Number").Value));
 
                 setup.Jalnenor.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Dimension, "49860778-5931-4C48-84A4-FE13882E3152")).JALNENORValues.Add(ValueInfo.CharacteristicValues.Single(v => v.Key == "K2001"));
                 // One step value feeds two fields: the nominal value as text (K2091) and as number (K2101).
                 setup.Jalnenor.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Dimension, "C41209CE-B261-48AE-896F-1C8EB2F47378")).JALNENORValues.AddRange(ValueInfo.CharacteristicValues.Where(v => v.Key == "K2091" || v.Key == "K2101"));
                 setup.Jalnenor.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Dimension, "956D3DAF-59AD-4DBA-8AED-328DF18ED785")).JALNENORValues.Add(ValueInfo.CharacteristicValues.Single(v => v.Key == "K2002"));
+                setup.Jalnenor.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Hole, "49860778-5931-4C48-84A4-FE13882E3152")).JALNENORValues.Add(ValueInfo.CharacteristicValues.Single(v => v.Key == "K2001"));
+                setup.Jalnenor.GetMappingByValue(CommonSetup.Value(EnumTestStepType.Hole, "C8BEE98C-7698-4C88-BB2F-1A5EA839F39A")).JALNENORValues.Add(ValueInfo.CharacteristicValues.Single(v => v.Key == "K2002"));
                 string jalnenor = Path.Combine(setup.Folder, "plan.jalnenor");
                 Assert.True(Export(setup, project, types.First(t => t.Extension == ".jalnenor"), jalnenor));
                 string[] kLines = File.ReadAllLines(jalnenor);
                 Assert.Contains("K2001/1 1", kLines);
                 Assert.Contains("K2101/1 25", kLines);
                 Assert.Contains("K2091/1 25.000", kLines);
+                Assert.Contains("K2001/2 4.1", kLines);
             }
         }
 

@@ -396,9 +396,9 @@ namespace Talratra.Testplan.Common.Export
                         }
                         else
                         {
-                            // A group that writes nothing steps the index back; the next written
-                            // element takes over that number.
-                            index--;
+                            // A group that writes nothing lowers max by one, as a skipped group
+                            // does, so the loop bound stays reachable.
+                            max = max - 1;
                         }
                     }
                 }
@@ -1090,11 +1090,9 @@ namespace Talratra.Testplan.Common.Export
                         }
                         else
                         {
-                            // A group that yields no characteristic moves the index back one, so
-                            // the next written characteristic reuses the number; if every group
-                            // keeps failing the index never reaches max and the loop does not end
-                            // on that basis.
-                            index--;
+                            // A group that yields no characteristic lowers max by one, as a
+                            // skipped group does, so the loop still ends.
+                            max = max - 1;
                         }
                     }
                 }
