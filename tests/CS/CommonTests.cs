@@ -247,6 +247,19 @@ namespace Talratra.Tests
                 All(grid).OfType<DevExpress.XtraEditors.SpinEdit>().Single().Value = 30m;
                 row.Save();
                 Assert.Equal(30.0, nominal.ValueDouble);
+
+                // A calculation on a step's check property sees the box's state.
+                var check = new Talratra.Testplan.Common.CustomProperties.PropertyDefinition { Id = Guid.NewGuid(), DisplayName = "Inspected", CalculationName = "inspected", PropertyType = Talratra.Testplan.Common.CustomProperties.EnumPropertyType.Check };
+                setup.Properties.CommonPropertyDefinitions.Add(check);
+                setup.Calculations.Calculations.Add(new Talratra.Testplan.Common.Calculations.Settings.CalculationDefinition { Id = Guid.NewGuid(), Name = "State", ResultType = Talratra.Testplan.Common.Calculations.Settings.EnumResultType.Text, ExportType = ExportTypeInfo.TypeList.First(t => t.TestStepType == EnumTestStepType.Dimension), Formula = "if({inspected}, 'done', 'open')" });
+                ExportTypeInfo.ResetTypeList();
+                var dimension = new TestStepDimension { Number = 1 };
+                dimension.NominalValue.Value = 25;
+                dimension.PropertyValues.Add(new TestStepProperty(check) { ValueBoolean = true });
+                var project = new Project();
+                project.TestSteps.Add(dimension);
+                var mapping = new Talratra.Testplan.Common.Export.Settings.MappingDefinition(ExportTypeInfo.TypeList.First(t => t.TestStepType == EnumTestStepType.Dimension).Values.Single(v => v.DisplayName == "State")) { Column = new ColumnDefinition { Name = "State", Position = 0 } };
+                Assert.Equal("done", project.GetTestStepData(new List<Talratra.Testplan.Common.Export.Settings.MappingDefinition> { mapping }, 1, null, false).Single()[0]);
             }
         }
 

@@ -426,12 +426,10 @@ namespace Talratra.Testplan.Common.TestStep
                                         variable.ValueList = propertyValue.ValueList;
                                     }
                                     break;
-                                // A Check value sets the method's result instead of the variable.
-                                // That result is overwritten later when the formula is evaluated.
                                 case EnumPropertyType.Check:
                                     if (propertyValue.ValueBoolean.HasValue)
                                     {
-                                        value = propertyValue.ValueBoolean.Value;
+                                        variable.ValueBoolean = propertyValue.ValueBoolean.Value;
                                     }
                                     break;
                             }
