@@ -353,11 +353,25 @@ namespace Talratra.Tests
                         SolidWorksSession.All(f).OfType<Button>().First(b => b.Text == "Edit").PerformClick();
                     },
                     f => { SolidWorksSession.Reach(f, "txtNumber").Text = "5"; SolidWorksSession.Click(f, "btnSave"); },
-                    f => { read(f); f.Close(); });
+                    f =>
+                    {
+                        read(f);
+                        // A second Init keeps one entry per tolerance class.
+                        var tolerances = SolidWorksSession.Find<ComboBoxEdit>(f, "cmbCommonTolerances").Properties.Items;
+                        int count = tolerances.Count;
+                        ((frmTableView)f).Init(session.Host.SettingsHandler, session.Host.SettingsHandler.ExportSettingsHandler.ExportOptions);
+                        Assert.Equal(count, tolerances.Count);
+                        SolidWorksSession.All(f).OfType<Button>().First(b => b.Text == "Edit").PerformClick();
+                    },
+                    // The selected first step is renumbered away; Edit then takes the step now in the focused first row.
+                    f => { SolidWorksSession.Reach(f, "txtNumber").Text = "7"; SolidWorksSession.Click(f, "btnSave"); },
+                    f => { read(f); SolidWorksSession.All(f).OfType<Button>().First(b => b.Text == "Edit").PerformClick(); },
+                    f => { Assert.Equal("5", SolidWorksSession.Reach(f, "txtNumber").Text); f.Close(); },
+                    f => f.Close());
 
-                Assert.Equal(new[] { new[] { "1", "2" }, new[] { "1", "5" } }, rows);
+                Assert.Equal(new[] { new[] { "1", "2" }, new[] { "1", "5" }, new[] { "5", "7" } }, rows);
                 var steps = session.Host.ProjectHandler.GetProject().TestSteps;
-                Assert.Equal(new[] { 1, 5 }, steps.Select(t => t.Number).OrderBy(n => n));
+                Assert.Equal(new[] { 5, 7 }, steps.Select(t => t.Number).OrderBy(n => n));
                 var edited = steps.Single(t => t.Number == 5);
                 Assert.Equal(second.GetElementId(), edited.GetElementId());
                 Assert.NotEqual(second.GetStampId(), edited.GetStampId());

@@ -97,6 +97,7 @@ namespace Talratra.Testplan.Common.TestStep.UI
             _defaultExportOptions = exportOptionsSettings.ToExportOptions(_commonSettings.GetCustomSettingsHandlerByName("CommonToleranceSettingsHandler") as Talratra.Testplan.Common.CommonTolerances.Settings.SettingsHandler);
             _gridSettingsFileName = Path.Combine(_exportSettings.CommonSettingsPath, "tableview.settings");
 
+            cmbCommonTolerances.Properties.Items.Clear();
             cmbCommonTolerances.Properties.Items.Add(Resources.Grid_CommonTolerance_None);
             cmbCommonTolerances.Properties.Items.AddRange(_commonTolerancesSettings.CommonToleranceClasses);
 
@@ -248,13 +249,14 @@ namespace Talratra.Testplan.Common.TestStep.UI
         private void RestoreSelection(string currentMultiNumber, string currentNumber)
         {
             int selectionIndex = -1;
+            DataRow foundRow = null;
             if (currentMultiNumber != "")
             {
                 // Single quotes are doubled so a number containing an apostrophe cannot break the
                 // DataTable filter expression. MULTINUMBER is tried first and NUMBER is the
                 // fallback, so a step whose multi-number changed is still found by its plain
                 // number.
-                var foundRow = _dataTable.Select("MULTINUMBER = '" + EscapeFilterValue(currentMultiNumber) + "'").FirstOrDefault();
+                foundRow = _dataTable.Select("MULTINUMBER = '" + EscapeFilterValue(currentMultiNumber) + "'").FirstOrDefault();
                 if (foundRow == null)
                 {
                     foundRow = _dataTable.Select("NUMBER = '" + EscapeFilterValue(currentNumber) + "'").FirstOrDefault();
@@ -277,10 +279,10 @@ namespace Talratra.Testplan.Common.TestStep.UI
                 gridMainView.FocusedRowHandle = selectionIndex;
             }
 
-            // With a non-empty number the focus change above has already raised the selection
-            // event. An empty number only comes from a cleared or never-set selection, so the
-            // event is raised here to publish the first row.
-            if (string.IsNullOrEmpty(currentNumber))
+            // A found row is published by the focus change above. Without one (no selection yet,
+            // or the selected step is gone) the focus may not change, so the event is raised here
+            // to publish the first row.
+            if (foundRow == null)
             {
                 UpdateSelectedTestStep();
             }
