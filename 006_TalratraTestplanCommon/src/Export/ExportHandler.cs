@@ -846,7 +846,7 @@ namespace Talratra.Testplan.Common.Export
                     // rows; more than 5000 data rows would overlap it.
                     doc.SetCellValue(5000 + metaInfo.Index + 1, 1, metaInfo.Key);
 
-                    if (metaInfo.Definition.ParameterType == EnumParameterType.Text)
+                    if (metaInfo.Definition == null || metaInfo.Definition.ParameterType == EnumParameterType.Text)
                     {
                         // The leading apostrophe keeps Excel from reinterpreting text values as
                         // numbers or dates.
@@ -857,8 +857,7 @@ namespace Talratra.Testplan.Common.Export
                         doc.SetCellValue(5000 + metaInfo.Index + 1, 2, metaInfo.Value);
                     }
 
-                    // Definition is already dereferenced just above, so this null branch only
-                    // helps if that line did not throw.
+                    // An entry without a definition is written as text.
                     if (metaInfo.Definition != null)
                     {
                         doc.SetCellValue(5000 + metaInfo.Index + 1, 3, metaInfo.Definition.SourceType.Key);
