@@ -18,6 +18,7 @@ Public Class frmJALNENORMapping
     Private Const FORM_NAME As String = "Testplan.JALNENORMapping"
 
     Private mMapping As Export.JALNENOR.MappingInfo
+    Private mValueMappings As List(Of ValueMappingInfo)
 
     Public Sub New(FormSettingsHandler As Forms.SettingsHandler)
 
@@ -36,10 +37,12 @@ Public Class frmJALNENORMapping
 
     ''' <summary>
     ''' AvailableValues fills the combo box as given, and Mapping.JALNENORValues fills the list box as
-    ''' given. Value mappings are later edited directly on this Mapping.
+    ''' given. Value mappings are later edited directly on this Mapping; Cancel puts back the list
+    ''' as it was here.
     ''' </summary>
     Public Sub Init(ByVal Mapping As Export.JALNENOR.MappingInfo, ByVal AvailableValues As List(Of ValueInfo))
         mMapping = Mapping
+        mValueMappings = Mapping.ValueMappings.ToList
         cmbJALNENORValue.Items.AddRange(AvailableValues.ToArray())
         If cmbJALNENORValue.Items.Count > 0 Then cmbJALNENORValue.SelectedIndex = 0
         txtExportValue.Text = Mapping.Value.DisplayName
@@ -64,6 +67,8 @@ Public Class frmJALNENORMapping
     End Sub
 
     Private Sub btnCancel_Click(sender As Object, e As EventArgs) Handles btnCancel.Click
+        mMapping.ValueMappings.Clear()
+        mMapping.ValueMappings.AddRange(mValueMappings)
         Me.DialogResult = DialogResult.Cancel
         Me.Close()
     End Sub

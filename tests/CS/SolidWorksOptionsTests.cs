@@ -63,6 +63,8 @@ namespace Talratra.Tests
             // The folder editor of the common page takes existing folders.
             var folder = Directory.CreateDirectory(Path.Combine(_home, "common")).FullName;
             bool lockedAtFirst = false, lockedAfterWrongPassword = false;
+            Talratra.Testplan.Common.Export.Settings.JALNENOR.MappingDefinition mapping = null;
+            List<Talratra.Testplan.Common.Export.Settings.JALNENOR.ValueMappingDefinition> valueMappings = null;
             using (var answers = new Answers(
                 options => { lockedAtFirst = !Find<Control>(Page(options, "uctOptionsLicense"), "rdbNetworkLicensing").Enabled; Click(options, "btnUnlock"); },
                 // The placeholder hash of the default settings validates no password.
@@ -97,7 +99,25 @@ namespace Talratra.Tests
                     Click(page, "btnEditMapping");
                 },
                 form => { Find<Button>(form, "btnAdd").PerformClick(); Click(form, "btnOK"); },
-                options => Click(Page(options, "uctOptionsProperties"), "btnNewCommon"),
+                // A value with predefined values mapped to a field with predefined values, then that field
+                // deleted and Cancel pressed: the field's value mappings stay.
+                options =>
+                {
+                    var view = (GridView)Find<GridControl>(Page(options, "uctOptionsJALNENORMapping"), "gridControlMapping").MainView;
+                    view.FocusedRowHandle = Enumerable.Range(0, view.RowCount).First(r => ((Talratra.Testplan.Common.Export.Settings.JALNENOR.MappingDefinition)view.GetRow(r)).Value.HasPredefinedValues);
+                    mapping = (Talratra.Testplan.Common.Export.Settings.JALNENOR.MappingDefinition)view.GetRow(view.FocusedRowHandle);
+                    Click(Page(options, "uctOptionsJALNENORMapping"), "btnEditMapping");
+                },
+                form =>
+                {
+                    var fields = Find<ComboBoxEdit>(form, "cmbJALNENORValue");
+                    fields.SelectedItem = fields.Properties.Items.Cast<Talratra.Testplan.Common.JALNENOR.ValueInfo>().First(v => v.HasPredefindedValues);
+                    Find<Button>(form, "btnAdd").PerformClick();
+                    Click(form, "btnOK");
+                },
+                options => { valueMappings = mapping.ValueMappings.ToList(); Assert.NotEmpty(valueMappings); Click(Page(options, "uctOptionsJALNENORMapping"), "btnEditMapping"); },
+                form => { var list = Find<ListBoxControl>(form, "lbJALNENORValues"); list.SelectedIndex = list.ItemCount - 1; Find<Button>(form, "btnDelete").PerformClick(); Click(form, "btnCancel"); },
+                options => { Assert.Equal(valueMappings, mapping.ValueMappings); Click(Page(options, "uctOptionsProperties"), "btnNewCommon"); },
                 form => Enter(form, "txtDisplayName", "Property T"),
                 options => Click(Page(options, "uctOptionsTestplanTypes"), "btnAddTestplanType"),
                 form => { Find<ComboBox>(form, "cmbLayer").SelectedIndex = 0; Enter(form, "txtDisplayName", "Type T"); },
@@ -113,7 +133,8 @@ namespace Talratra.Tests
             {
                 manager.Call("CommandOptionsExecute");
                 Assert.Equal(new[] { "frmOptions", "frmUnlock", "MessageBoxForm", "frmUnlock", "MessageBoxForm", "frmUnlock", "frmOptions",
-                    "frmEditToleranceClass", "frmOptions", "frmColumn", "frmOptions", "frmJALNENORMapping", "frmOptions", "frmProperty",
+                    "frmEditToleranceClass", "frmOptions", "frmColumn", "frmOptions", "frmJALNENORMapping", "frmOptions", "frmJALNENORMapping", "frmOptions",
+                    "frmJALNENORMapping", "frmOptions", "frmProperty",
                     "frmOptions", "frmTestplanType", "frmOptions", "frmProjectParameterDefinition", "frmOptions", "frmCalculation",
                     "frmOptions", "frmTable", "frmOptions", "MessageBoxForm" }, answers.Forms);
             }

@@ -175,9 +175,26 @@ Public Class InventorOptionsTests
         Settings.OptionsPassword = PasswordHash.CreateHash("secret")
         Dim lNewFolder As String = Path.Combine(mFolder, "shared")
         Directory.CreateDirectory(lNewFolder)
+        Dim lMappingItem As Talratra.Testplan.Common.Export.JALNENORMappingItem = Nothing
+        Dim lValueMappings As List(Of Talratra.Testplan.Common.ValueMappingInfo) = Nothing
 
         Run("CmdOptions", Function(f)
                               If f.GetType().Name = "frmUnlock" Then Return Unlock(f, New Queue(Of String)({"secret"}))
+                              If f.GetType().Name = "frmJALNENORMapping" Then
+                                  ' A field with predefined values is added, then deleted again and Cancel pressed.
+                                  If lValueMappings Is Nothing Then
+                                      Dim lFields = Find(Of ComboBox)(f, "cmbJALNENORValue")
+                                      lFields.SelectedItem = lFields.Items.Cast(Of Object)().First(Function(v) v.HasPredefindedValues)
+                                      Find(Of Button)(f, "btnAdd").PerformClick()
+                                      Find(Of Button)(f, "btnOK").PerformClick()
+                                  Else
+                                      Dim lList = Find(Of ListBox)(f, "lbJALNENORValues")
+                                      lList.SelectedIndex = lList.Items.Count - 1
+                                      Find(Of Button)(f, "btnDelete").PerformClick()
+                                      Find(Of Button)(f, "btnCancel").PerformClick()
+                                  End If
+                                  Return True
+                              End If
                               If f.GetType().Name = "frmProperty" Then
                                   ' The property's last list value is moved up a place.
                                   Find(Of ListView)(f, "lvValues").Items(3).Selected = True
@@ -190,6 +207,14 @@ Public Class InventorOptionsTests
                               ShowPage(f, "Test step properties")
                               Find(Of ListView)(f, "lvProperties").Items(0).Selected = True
                               Find(Of Button)(f, "btnEditProperty").PerformClick()
+                              ShowPage(f, "JALNENOR export")
+                              lMappingItem = Find(Of ListView)(f, "lvMapping").Items.Cast(Of Talratra.Testplan.Common.Export.JALNENORMappingItem)().First(Function(i) i.Mapping.Value.HasPredefinedValues)
+                              lMappingItem.Selected = True
+                              Find(Of Button)(f, "btnEditMapping").PerformClick()
+                              lValueMappings = lMappingItem.Mapping.ValueMappings.ToList()
+                              Assert.NotEmpty(lValueMappings)
+                              Find(Of Button)(f, "btnEditMapping").PerformClick()
+                              Assert.Equal(lValueMappings, lMappingItem.Mapping.ValueMappings)
                               ShowPage(f, "Licence")
                               Find(Of RadioButton)(f, "rdbNetworkLicensing").Checked = True
                               Find(Of System.Windows.Forms.TextBox)(f, "txtServerName").Text = "localhost"

@@ -17,6 +17,7 @@ namespace Talratra.Testplan.Common.Export.UI
     {
 
         MappingDefinition _mappingDefinition;
+        List<ValueMappingDefinition> _valueMappings;
         SettingsHandler _formSettings;
 
         public frmJALNENORMapping(SettingsHandler formSettings)
@@ -48,9 +49,10 @@ namespace Talratra.Testplan.Common.Export.UI
         /// </summary>
         public void Init(MappingDefinition mapping, List<ValueInfo> availableValues)
         {
-            // Kept so Add, Delete and value mapping can edit ValueMappings directly; those changes
-            // land on the caller's mapping even when the dialog is cancelled.
+            // Kept so Add, Delete and value mapping can edit ValueMappings directly; Cancel puts
+            // back the list as it was here.
             this._mappingDefinition = mapping;
+            this._valueMappings = mapping.ValueMappings.ToList();
 
             this.cmbJALNENORValue.Properties.Items.AddRange(availableValues);
             if (this.cmbJALNENORValue.Properties.Items.Count > 0)
@@ -87,6 +89,8 @@ namespace Talratra.Testplan.Common.Export.UI
 
         private void BtnCancel_Click(object sender, EventArgs e)
         {
+            this._mappingDefinition.ValueMappings.Clear();
+            this._mappingDefinition.ValueMappings.AddRange(this._valueMappings);
             this.DialogResult = DialogResult.Cancel;
             this.Close();
         }
