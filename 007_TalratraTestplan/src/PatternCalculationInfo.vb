@@ -35,6 +35,10 @@ Public Class PatternCalculationInfo
 
     End Function
 
+    Public Function Clone() As PatternCalculationInfo
+        Return New PatternCalculationInfo With {.Name = Name, .ValuePattern = ValuePattern, .ISOPattern = ISOPattern, .LowerTolerancePattern = LowerTolerancePattern, .UpperTolerancePattern = UpperTolerancePattern, .PrecisionPattern = PrecisionPattern, .TargetValue = TargetValue, .FixedValue = FixedValue}
+    End Function
+
 #Region " Evaluates "
 
     Private Function EvaluateStringPattern(Pattern As String, Values As List(Of Testplan.ParseResultValue)) As String

@@ -98,9 +98,9 @@ Public Class PatternDefinitionInfo
             v = GetText(Text).Chars(i)
             vLastExpression = vSum + v.ToString
             ' Grows the number one character at a time while the text still passes IsNumeric. A
-            ' trailing minus is refused, so a minus sign always goes into the next prefix. For
+            ' trailing minus or plus is refused, so a sign always goes into the next prefix. For
             ' example, "M8x1" gives 8 with prefix "M", then 1 with prefix "x".
-            If (IsNumeric(vLastExpression)) And (Not vLastExpression.EndsWith("-")) Then
+            If (IsNumeric(vLastExpression)) And (Not vLastExpression.EndsWith("-")) And (Not vLastExpression.EndsWith("+")) Then
                 vIsNumber = True
                 vSum = vLastExpression
             Else
@@ -278,6 +278,7 @@ Public Class PatternDefinitionInfo
 
         Result.Conditions.AddRange(From c In Conditions Select Copy = c.Clone)
         Result.Elements.AddRange(From e In Elements Select Copy = e.Clone)
+        Result.Calculations.AddRange(From c In Calculations Select Copy = c.Clone)
 
         Return Result
 

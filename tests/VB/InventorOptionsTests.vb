@@ -314,6 +314,7 @@ Public Class InventorOptionsTests
             "<Conditions><PatternId>1</PatternId><ConditionType>2</ConditionType><Negate>true</Negate><Value>M</Value></Conditions>" &
             "<Elements><PatternId>1</PatternId><Name>Diameter</Name><Position>1</Position><Quantity>0</Quantity><Exported>true</Exported></Elements>" &
             "<Elements><PatternId>1</PatternId><Name>Fit</Name><Position>2</Position><Quantity>0</Quantity><Exported>false</Exported><Tolerance>true</Tolerance></Elements>" &
+            "<Calculations><PatternId>1</PatternId><Name>Radius</Name><ValuePattern>{Diameter_VALUE}</ValuePattern></Calculations>" &
             "<PatternDefinitions><PatternId>2</PatternId><Name>Thread</Name><ObjectType>10</ObjectType></PatternDefinitions>" &
             "<Conditions><PatternId>2</PatternId><ConditionType>2</ConditionType><Negate>false</Negate><Value>M</Value></Conditions>" &
             "</PatternSettings>")
@@ -352,11 +353,16 @@ Public Class InventorOptionsTests
 
         Assert.Equal("Bore with fit", lMatching)
         Assert.Equal("Thread", lNotMatching)
-        Assert.Equal("Diameter 10 H7 0 0.015 0", lValues)
+        Assert.Equal("Diameter 10 H7 0 0.015 0|Radius 10    0", lValues)
         Assert.Equal("Contains Character M False False", lConditions)
         Assert.Empty(lHidden)
         Restart()
         Assert.Equal({"Bore with fit", "Thread", "Bore copy"}, Talratra.Testplan.PatternSettingsHandler.GetHandler().PatternDefinitionList.Select(Function(p) p.Name))
+        ' The copy keeps the calculation.
+        Assert.Equal({"Radius"}, Talratra.Testplan.PatternSettingsHandler.GetHandler().PatternDefinitionList(2).Calculations.Select(Function(c) c.Name))
+        ' A number directly followed by a signed one ("Ø10+0.1") gives both numbers.
+        Dim lPattern = Talratra.Testplan.PatternSettingsHandler.GetHandler().PatternDefinitionList(0)
+        Assert.Equal({"10", "10"}, lPattern.Parse("Ø10+0.1 THRU", "", Nothing, Nothing).Select(Function(v) v.Value))
     End Sub
 
     Private Shared Function Rows(ByVal List As ListView) As String
