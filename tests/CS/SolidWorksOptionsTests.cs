@@ -103,10 +103,11 @@ namespace Talratra.Tests
                 // deleted and Cancel pressed: the field's value mappings stay.
                 options =>
                 {
-                    var view = (GridView)Find<GridControl>(Page(options, "uctOptionsJALNENORMapping"), "gridControlMapping").MainView;
+                    var page = Page(options, "uctOptionsJALNENORMapping");
+                    var view = (GridView)Find<GridControl>(page, "gridControlMapping").MainView;
                     view.FocusedRowHandle = Enumerable.Range(0, view.RowCount).First(r => ((Talratra.Testplan.Common.Export.Settings.JALNENOR.MappingDefinition)view.GetRow(r)).Value.HasPredefinedValues);
                     mapping = (Talratra.Testplan.Common.Export.Settings.JALNENOR.MappingDefinition)view.GetRow(view.FocusedRowHandle);
-                    Click(Page(options, "uctOptionsJALNENORMapping"), "btnEditMapping");
+                    Click(page, "btnEditMapping");
                 },
                 form =>
                 {

@@ -360,7 +360,7 @@ Public Class InventorOptionsTests
         Assert.Equal({"Bore with fit", "Thread", "Bore copy"}, Talratra.Testplan.PatternSettingsHandler.GetHandler().PatternDefinitionList.Select(Function(p) p.Name))
         ' The copy keeps the calculation.
         Assert.Equal({"Radius"}, Talratra.Testplan.PatternSettingsHandler.GetHandler().PatternDefinitionList(2).Calculations.Select(Function(c) c.Name))
-        ' A number directly followed by a signed one ("Ø10+0.1") gives both numbers.
+        ' A number directly followed by a signed one ("Ø10+0.1") stays whole: the diameter and the radius calculated from it are 10.
         Dim lPattern = Talratra.Testplan.PatternSettingsHandler.GetHandler().PatternDefinitionList(0)
         Assert.Equal({"10", "10"}, lPattern.Parse("Ø10+0.1 THRU", "", Nothing, Nothing).Select(Function(v) v.Value))
     End Sub
